@@ -16,6 +16,8 @@ Imports System.Linq
 Imports System.Drawing.Printing
 Imports REQUISICIONES.ExcelHelper
 
+' A second copy of PDFRequi_Helper (PDFRequi_Helper.vb holds the one that is built).
+#If BUILD_SECOND_PDFREQUI_HELPER Then
 Public Class PDFRequi_Helper
     Private Folio As String
     Private Estatus As Integer
@@ -278,6 +280,7 @@ Public Class PDFRequi_Helper
         table.AddCell(cell)
     End Sub
 End Class
+#End If
 ''' <summary>
 ''' Builds the purchase-order email for a shopping list.
 ''' </summary>
