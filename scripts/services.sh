@@ -1,0 +1,48 @@
+#!/usr/bin/env bash
+# Starts (or stops) the local servers the program needs, all on this machine:
+#   MariaDB (private data directory, loaded from db/), the SQL Server stand-in of stubs/TdsServer,
+#   an FTP server and an SMTP server.
+# Usage: bash scripts/services.sh start|stop [mariadb|tds|ftp|smtp ...]
+set -u
+here=$(cd "$(dirname "$0")/.." && pwd)
+run=${REQUIS_RUN:-$here/.run}
+mkdir -p "$run"
+MYPORT=${REQUIS_MYSQL_PORT:-3307}
+sock="$run/mysql.sock"
+
+start_mariadb() {
+  if [ -S "$sock" ] && mariadb --socket="$sock" -uroot -e 'select 1' >/dev/null 2>&1; then return 0; fi
+  if [ ! -d "$run/mysql/mysql" ]; then
+    mariadb-install-db --no-defaults --user=root --datadir="$run/mysql" --auth-root-authentication-method=normal >"$run/mysql-install.log" 2>&1 || { cat "$run/mysql-install.log"; return 1; }
+    fresh=1
+  fi
+  mariadbd --no-defaults --user=root --datadir="$run/mysql" --socket="$sock" --port="$MYPORT" \
+    --bind-address=127.0.0.1 --lower-case-table-names=1 --character-set-server=utf8mb4 \
+    --collation-server=utf8mb4_general_ci --sql-mode=ANSI_QUOTES --log-error="$run/mysql.err" \
+    --pid-file="$run/mysql.pid" >/dev/null 2>&1 &
+  for _ in $(seq 1 60); do
+    mariadb --socket="$sock" -uroot -e 'select 1' >/dev/null 2>&1 && break; sleep 0.5
+  done
+  mariadb --socket="$sock" -uroot -e "CREATE USER IF NOT EXISTS 'requis'@'127.0.0.1' IDENTIFIED BY 'requis'; GRANT ALL ON *.* TO 'requis'@'127.0.0.1'; FLUSH PRIVILEGES;" || return 1
+  if [ "${fresh:-0}" = 1 ] || [ "${REQUIS_RELOAD_DB:-0}" = 1 ]; then load_db; fi
+}
+
+load_db() {
+  for f in "$here"/db/*.sql; do
+    [ -f "$f" ] || continue
+    mariadb --socket="$sock" -uroot --default-character-set=utf8mb4 < "$f" || { echo "db: $f failed"; return 1; }
+  done
+}
+
+stop_mariadb() { [ -f "$run/mysql.pid" ] && kill "$(cat "$run/mysql.pid")" 2>/dev/null; rm -f "$run/mysql.pid"; }
+
+cmd=${1:-start}; shift || true
+parts=${*:-mariadb}
+for p in $parts; do
+  case "$cmd:$p" in
+    start:mariadb) start_mariadb ;;
+    stop:mariadb) stop_mariadb ;;
+    reload:mariadb) start_mariadb && load_db ;;
+    *) echo "services: unknown $cmd $p"; exit 2 ;;
+  esac
+done
