@@ -850,10 +850,10 @@ Public Class frmRequisicionMaterialEmpaque
                           "</tr>"
         Dim idLC As Integer
         Using cmd As New SqlCommand(String.Format("SELECT  id_ListaCompra FROM ListaCompra  WHERE id_requisicion = {0}", _IdRequisicionInserted), conexion)
-            Using reader As SqlDataReader = cmd.ExecuteReader()
+            Using readerLC As SqlDataReader = cmd.ExecuteReader()
 
-                If reader.Read() Then
-                    idLC = Convert.ToInt32(reader("id_ListaCompra"))
+                If readerLC.Read() Then
+                    idLC = Convert.ToInt32(readerLC("id_ListaCompra"))
                 End If
             End Using
         End Using
