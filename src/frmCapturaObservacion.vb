@@ -65,8 +65,9 @@ Public Class frmCapturaObservacion
             commandUpdateDetail.ExecuteNonQuery()
 
             'Actualiza fecha de revision
-            Dim SqlUpdate As New SqlCommand("UPDATE fechas_requisicion SET fecha_revision=@fechaRevision ", conexion)
+            Dim SqlUpdate As New SqlCommand("UPDATE fechas_requisicion SET fecha_revision=@fechaRevision WHERE id_requi = @idRequi ", conexion)
             SqlUpdate.Parameters.AddWithValue("@fechaRevision", date_format)
+            SqlUpdate.Parameters.AddWithValue("@idRequi", idRequi)
             SqlUpdate.ExecuteNonQuery()
         End If
 

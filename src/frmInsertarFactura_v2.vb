@@ -81,7 +81,7 @@ Public Class frmInsertarFactura_v2
             dgv_Facturas.Columns(0).Visible = False
             dgv_Facturas.Columns(1).Visible = False
 
-            ' When asociarFacturaServicio is True, the grid only offers viewing the PDF.
+            ' When asociarFacturaServicio is True, the Asociar column opens frmAsociarOrden (service order).
             If asociarFacturaServicio = False Then
                 Dim btnAsociarOrden As New DataGridViewButtonColumn()
                 btnAsociarOrden.HeaderText = ""
@@ -89,6 +89,8 @@ Public Class frmInsertarFactura_v2
                 btnAsociarOrden.Text = "Asociar"
                 btnAsociarOrden.UseColumnTextForButtonValue = True
                 dgv_Facturas.Columns.Add(btnAsociarOrden)
+            Else
+                dgv_Facturas.Columns.Add(New DataGridViewButtonColumn() With {.HeaderText = "", .Name = "btnAsociarOrden", .Text = "Asociar", .UseColumnTextForButtonValue = True})
             End If
 
             Dim btnVerpdf As New DataGridViewButtonColumn()
