@@ -36,6 +36,34 @@ load_db() {
 
 stop_mariadb() { [ -f "$run/mysql.pid" ] && kill "$(cat "$run/mysql.pid")" 2>/dev/null; rm -f "$run/mysql.pid"; }
 
+FILES=${REQUIS_FILES:-/var/lib/requisiciones/files}   # FilePath of App.config: the FTP root
+MAILHOSTS="mail.empresa.example mail.zalriro.example mail.company.example smtp.company.example mail.notificaciones.example smtp.correo.example"
+
+start_ftp() {
+  mkdir -p "$FILES/Requisiciones/FOTOS PRODUCTOS" "$FILES/Facturas" "$FILES/REQUISICIONES/assets"
+  pgrep -f "pyftpdlib -i 127.0.0.1" >/dev/null && return 0
+  /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 2121 -w -d "$FILES" -u requis -P requis -r 30000-30009 >"$run/ftp.log" 2>&1 &
+}
+
+# SMTP: the host names the code sends to resolve to this machine; ports 25 and 587 offer STARTTLS with a
+# self-signed certificate that Mono trusts (stubs/MailServer). Each mail lands in $run/mail as an .eml file.
+start_smtp() {
+  for h in $MAILHOSTS; do grep -q " $h\$" /etc/hosts || echo "127.0.0.1 $h" >> /etc/hosts; done
+  if [ ! -f "$run/smtp.pem" ]; then
+    san=$(for h in $MAILHOSTS; do printf 'DNS:%s,' "$h"; done)
+    openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=mail.empresa.example" \
+      -addext "subjectAltName=${san%,}" -keyout "$run/smtp.key" -out "$run/smtp.pem" >/dev/null 2>&1
+    cert-sync --user "$run/smtp.pem" >/dev/null 2>&1 || cert-sync "$run/smtp.pem" >/dev/null 2>&1
+  fi
+  printf 'openssl_conf = c\n[c]\nssl_conf = s\n[s]\nsystem_default = d\n[d]\nCipherString = DEFAULT@SECLEVEL=0\nMinProtocol = TLSv1\n' > "$run/openssl.cnf"
+  mkdir -p "$run/mail"
+  pgrep -f "MailServer.dll" >/dev/null && return 0
+  dotnet build -v q -nologo "$here/stubs/MailServer/MailServer.vbproj" -o "$run/bin/MailServer" >"$run/mailserver-build.log" 2>&1 || { cat "$run/mailserver-build.log"; return 1; }
+  OPENSSL_CONF="$run/openssl.cnf" dotnet "$run/bin/MailServer/MailServer.dll" "$run/mail" "$run/smtp.pem" "$run/smtp.key" >"$run/smtp.log" 2>&1 &
+}
+
+stop_proc() { pkill -f "$1" 2>/dev/null; true; }
+
 cmd=${1:-start}; shift || true
 parts=${*:-mariadb}
 for p in $parts; do
@@ -43,6 +71,10 @@ for p in $parts; do
     start:mariadb) start_mariadb ;;
     stop:mariadb) stop_mariadb ;;
     reload:mariadb) start_mariadb && load_db ;;
+    start:ftp) start_ftp ;;
+    stop:ftp) stop_proc "pyftpdlib -i 127.0.0.1" ;;
+    start:smtp) start_smtp ;;
+    stop:smtp) stop_proc "MailServer.dll" ;;
     *) echo "services: unknown $cmd $p"; exit 2 ;;
   esac
 done
