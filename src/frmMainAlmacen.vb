@@ -218,9 +218,8 @@ Public Class frmMainAlmacen
             End If
 
             frmRequisicionMaterialEmpaque._isEditMode = True
-            ' idRequi holds the folio stored by the last CellClick or reception. It is not derived
-            ' from idDetalle above.
-            frmRequisicionMaterialEmpaque._IdRequisicionInserted = idRequi
+            ' The folio of the right-clicked row, which dgvPartidas_MouseDown makes the current row.
+            frmRequisicionMaterialEmpaque._IdRequisicionInserted = dgvPartidas.CurrentRow.Cells("FOLIOOC").Value
 
             If frmRequisicionMaterialEmpaque.ShowDialog = DialogResult.OK Then
             End If
@@ -1074,6 +1073,7 @@ Public Class frmMainAlmacen
                 If infoGridView.RowIndex >= 0 Then
                     dgvPartidas.ClearSelection()
                     dgvPartidas.Rows(infoGridView.RowIndex).Selected = True
+                    dgvPartidas.CurrentCell = dgvPartidas.Rows(infoGridView.RowIndex).Cells(infoGridView.ColumnIndex)
 
                     ' For units without a menu, contextMenu is Nothing here, and the empty Catch
                     ' leaves the right-click without effect.
