@@ -242,14 +242,15 @@ Namespace Microsoft.Office.Interop.Excel
                 Dim widths = cols.Select(Function(c) Math.Max(ws.Column(c).Width, 0.5) * 5.25).ToList()
                 Dim total = widths.Sum()
                 Dim sec = doc.AddSection()
-                sec.PageSetup.PageFormat = MD.PageFormat.A4
-                sec.PageSetup.PageWidth = MD.Unit.FromPoint(595) : sec.PageSetup.PageHeight = MD.Unit.FromPoint(842)
+                Dim land = ws.PageSetup.PageOrientation = XLPageOrientation.Landscape
                 Dim margin = 28.0
-                sec.PageSetup.TopMargin = margin : sec.PageSetup.BottomMargin = margin
-                sec.PageSetup.LeftMargin = margin : sec.PageSetup.RightMargin = margin
-                If total > 595 - 2 * margin Then sec.PageSetup.Orientation = MD.Orientation.Landscape
-                Dim avail = If(total > 595 - 2 * margin, 842, 595) - 2 * margin
-                Dim scale = Math.Min(1.0, avail / total)
+                With sec.PageSetup
+                    .PageFormat = MD.PageFormat.A4
+                    .PageWidth = MD.Unit.FromPoint(If(land, 842, 595)) : .PageHeight = MD.Unit.FromPoint(If(land, 595, 842))
+                    .TopMargin = margin : .BottomMargin = margin : .LeftMargin = margin : .RightMargin = margin
+                End With
+                ' Like "fit to page width": the columns (and fonts) shrink when the sheet is wider than the page.
+                Dim scale = Math.Min(1.0, (If(land, 842, 595) - 2 * margin) / total)
                 Dim tbl = sec.AddTable()
                 tbl.Borders.Visible = False
                 tbl.TopPadding = 1 : tbl.BottomPadding = 1 : tbl.LeftPadding = 1 : tbl.RightPadding = 1
@@ -259,10 +260,20 @@ Namespace Microsoft.Office.Interop.Excel
                 For Each r In rows
                     Dim mr = tbl.AddRow()
                     If ws.Row(r).Height > 0 Then mr.Height = MD.Unit.FromPoint(ws.Row(r).Height * scale)
+                    Dim covered = -1
                     For i = 0 To cols.Count - 1
+                        If i <= covered Then Continue For
                         Dim cell = ws.Cell(r, cols(i))
                         Dim mc = mr.Cells(i)
                         Dim s = cell.Style
+                        ' Text runs on over the empty cells to its right, as in Excel.
+                        If cell.Value.IsText AndAlso Not s.Alignment.WrapText AndAlso (s.Alignment.Horizontal = XLAlignmentHorizontalValues.General OrElse s.Alignment.Horizontal = XLAlignmentHorizontalValues.Left) Then
+                            Dim k = i
+                            While k + 1 < cols.Count AndAlso ws.Cell(r, cols(k + 1)).Value.IsBlank
+                                k += 1
+                            End While
+                            If k > i Then mc.MergeRight = k - i : covered = k
+                        End If
                         Dim p = mc.AddParagraph(cell.GetFormattedString())
                         p.Format.Font.Size = Math.Max(4, s.Font.FontSize * scale)
                         p.Format.Font.Bold = s.Font.Bold

@@ -294,6 +294,8 @@ Namespace iText
         Friend Sub Save(doc As MD.Document, path As String)
             Dim r As New PdfDocumentRenderer() With {.Document = doc}
             r.RenderDocument()
+            ' Flate output written under Mono fails its zlib checksum in some readers; store streams as they are.
+            r.PdfDocument.Options.NoCompression = True
             r.PdfDocument.Save(path)
         End Sub
 
@@ -366,7 +368,7 @@ Namespace iText
                 ' Default cell border 0.5pt; NO_BORDER hides it.
                 Dim bw As Single = If(c.BorderSet, If(c.Border Is Nothing, 0, c.Border.Width), 0.5F)
                 If bw > 0 Then
-                    mc.Borders.Width = bw : mc.Borders.Color = MD.Colors.Black
+                    mc.Borders.Visible = True : mc.Borders.Width = bw : mc.Borders.Color = MD.Colors.Black
                 Else
                     mc.Borders.Visible = False
                 End If
