@@ -292,11 +292,14 @@ Namespace iText
         End Function
 
         Friend Sub Save(doc As MD.Document, path As String)
-            Dim r As New PdfDocumentRenderer() With {.Document = doc}
+            ' PDFsharp's Flate streams come out truncated under Mono (the last deflate block is not flushed), so
+            ' everything is stored uncompressed.
+            Dim pdf As New PdfSharp.Pdf.PdfDocument()
+            pdf.Options.NoCompression = True
+            pdf.Options.CompressContentStreams = False
+            Dim r As New PdfDocumentRenderer() With {.Document = doc, .PdfDocument = pdf}
             r.RenderDocument()
-            ' Flate output written under Mono fails its zlib checksum in some readers; store streams as they are.
-            r.PdfDocument.Options.NoCompression = True
-            r.PdfDocument.Save(path)
+            pdf.Save(path)
         End Sub
 
         Private Function ToColor(c As Kernel.Colors.Color) As MD.Color
