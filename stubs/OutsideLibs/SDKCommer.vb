@@ -104,6 +104,10 @@ Namespace REQUISICIONES
             If String.IsNullOrEmpty(path) Then path = Environment.GetEnvironmentVariable("REQUIS_CONTPAQI_JOURNAL")
             If String.IsNullOrEmpty(path) Then path = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "contpaqi", "journal.tsv")
             Directory.CreateDirectory(IO.Path.GetDirectoryName(path))
+            If Not File.Exists(path) Then
+                File.WriteAllText(path, "# hora  DOC  id  concepto  serie  folio  fecha  cliente/proveedor  moneda  tipo de cambio  empresa" & Environment.NewLine &
+                                        "# hora  MOV  id documento  id movimiento  producto  unidades  almacén  precio" & Environment.NewLine)
+            End If
             Dim line = Date.Now.ToString("s") & vbTab & String.Join(vbTab, fields.Select(Function(f) Convert.ToString(f, CultureInfo.InvariantCulture)?.Replace(vbTab, " ")))
             File.AppendAllText(path, line & Environment.NewLine)
         End Sub
