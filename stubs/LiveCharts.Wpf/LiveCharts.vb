@@ -31,7 +31,6 @@ Namespace LiveCharts.Wpf.Charts.Base
     Public MustInherit Class Chart
         Inherits UserControl
         Implements Definitions.Charts.IChartView
-        Public Property Series As SeriesCollection
     End Class
 End Namespace
 
@@ -52,7 +51,6 @@ Namespace LiveCharts.Wpf
 
     Public Class Gauge
         Inherits UserControl
-        Public Property Value As Double
     End Class
 End Namespace
 

@@ -8,10 +8,7 @@ Imports System.Windows.Forms
 
 Namespace WinFormAnimation
     Public Enum KnownAnimationFunctions
-        None
         Liner
-        CubicEaseIn
-        CubicEaseOut
         CubicEaseInOut
     End Enum
 End Namespace

@@ -8,12 +8,10 @@ Imports MD = MigraDoc.DocumentObjectModel
 Namespace Microsoft.Office.Interop.Excel
     Public Enum XlFixedFormatType
         xlTypePDF = 0
-        xlTypeXPS = 1
     End Enum
 
     Public Enum XlFixedFormatQuality
         xlQualityStandard = 0
-        xlQualityMinimum = 1
     End Enum
 
     Public Class Application
@@ -77,9 +75,7 @@ Namespace Microsoft.Office.Interop.Excel
             Book.SaveAs(Path)
         End Sub
 
-        Public Sub Close(Optional SaveChanges As Object = Nothing, Optional Filename As Object = Nothing)
-            If Filename IsNot Nothing Then Path = CStr(Filename)
-            If SaveChanges IsNot Nothing AndAlso CBool(SaveChanges) Then Save()
+        Public Sub Close()
             Book.Dispose()
         End Sub
 
@@ -99,16 +95,10 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Sub New(owner As Workbook)
             Me.owner = owner
         End Sub
-        ''' <summary>A sheet by 1-based position or by name.</summary>
+        ''' <summary>A sheet by 1-based position.</summary>
         Default Public ReadOnly Property Item(Index As Object) As Worksheet
             Get
-                If TypeOf Index Is String Then Return New Worksheet(owner.Book.Worksheet(CStr(Index)))
                 Return New Worksheet(owner.Book.Worksheet(CInt(Index)))
-            End Get
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return owner.Book.Worksheets.Count
             End Get
         End Property
     End Class
@@ -137,41 +127,25 @@ Namespace Microsoft.Office.Interop.Excel
             Me.ws = ws : Me.r1 = r1 : Me.c1 = c1 : Me.r2 = r2 : Me.c2 = c2 : Me.isRows = isRows
         End Sub
 
-        ''' <summary>(row, column) relative to this range; on Rows also a row number or "first:last".</summary>
+        ''' <summary>(row, column) relative to this range; on Rows, "first:last" (or one row number).</summary>
         Default Public ReadOnly Property Item(RowIndex As Object, Optional ColumnIndex As Object = Nothing) As Range
             Get
                 If ColumnIndex IsNot Nothing Then
                     Dim r = r1 + CInt(RowIndex) - 1, c = c1 + CInt(ColumnIndex) - 1
                     Return New Range(ws, r, c, r, c)
                 End If
-                If TypeOf RowIndex Is String AndAlso CStr(RowIndex).Contains(":") Then
-                    Dim p = CStr(RowIndex).Split(":"c)
-                    If isRows Then Return New Range(ws, CInt(p(0)), c1, CInt(p(1)), c2, True)
-                    Dim a = ws.Range(CStr(RowIndex)).RangeAddress
-                    Return New Range(ws, a.FirstAddress.RowNumber, a.FirstAddress.ColumnNumber, a.LastAddress.RowNumber, a.LastAddress.ColumnNumber)
-                End If
-                If isRows Then Return New Range(ws, r1 + CInt(RowIndex) - 1, c1, r1 + CInt(RowIndex) - 1, c2, True)
-                Dim n = c2 - c1 + 1, i = CInt(RowIndex) - 1
-                Return Item(i \ n + 1, i Mod n + 1)
+                If Not isRows Then Throw New NotSupportedException("Use Cells(row, column).")
+                Dim p = CStr(RowIndex).Split(":"c)
+                Return New Range(ws, CInt(p(0)), c1, CInt(p(p.Length - 1)), c2, True)
             End Get
         End Property
 
-        Public Function Resize(Optional RowSize As Object = Nothing, Optional ColumnSize As Object = Nothing) As Range
-            Dim nr = If(RowSize Is Nothing, r2 - r1 + 1, CInt(RowSize)), nc = If(ColumnSize Is Nothing, c2 - c1 + 1, CInt(ColumnSize))
-            Return New Range(ws, r1, c1, r1 + nr - 1, c1 + nc - 1)
+        Public Function Resize(RowSize As Object, ColumnSize As Object) As Range
+            Return New Range(ws, r1, c1, r1 + CInt(RowSize) - 1, c1 + CInt(ColumnSize) - 1)
         End Function
 
-        ''' <summary>The value of the first cell; setting writes one value to every cell, or an array across the cells in order.</summary>
-        Public Property Value As Object
-            Get
-                Dim v = ws.Cell(r1, c1).Value
-                If v.IsBlank Then Return Nothing
-                If v.IsText Then Return v.GetText()
-                If v.IsBoolean Then Return v.GetBoolean()
-                If v.IsDateTime Then Return v.GetDateTime()
-                If v.IsNumber Then Return v.GetNumber()
-                Return v.ToString()
-            End Get
+        ''' <summary>Writes one value to every cell, or an array across the cells in order.</summary>
+        Public WriteOnly Property Value As Object
             Set(value As Object)
                 Dim arr = TryCast(value, Array)
                 Dim i = 0
@@ -205,20 +179,14 @@ Namespace Microsoft.Office.Interop.Excel
             End If
         End Sub
 
-        Public Property NumberFormat As Object
-            Get
-                Return ws.Cell(r1, c1).Style.NumberFormat.Format
-            End Get
+        Public WriteOnly Property NumberFormat As Object
             Set(value As Object)
                 ws.Range(r1, c1, r2, c2).Style.NumberFormat.Format = CStr(value)
             End Set
         End Property
 
         ''' <summary>Hides or shows the rows of the range.</summary>
-        Public Property Hidden As Object
-            Get
-                Return ws.Row(r1).IsHidden
-            End Get
+        Public WriteOnly Property Hidden As Object
             Set(value As Object)
                 For Each row In ws.Rows(r1, r2)
                     If CBool(value) Then row.Hide() Else row.Unhide()

@@ -60,7 +60,6 @@ Namespace iText.Kernel.Colors
 
     Public NotInheritable Class ColorConstants
         Public Shared ReadOnly BLACK As Color = New DeviceRgb(0, 0, 0)
-        Public Shared ReadOnly WHITE As Color = New DeviceRgb(255, 255, 255)
     End Class
 End Namespace
 
@@ -91,7 +90,6 @@ Namespace iText.Layout.Properties
         LEFT
         CENTER
         RIGHT
-        JUSTIFIED
     End Enum
 
     Public Enum HorizontalAlignment
@@ -105,7 +103,7 @@ Namespace iText.Layout.Properties
         Public Shared Function CreatePercentValue(value As Single) As UnitValue
             Return New UnitValue With {.IsPercent = True, .Value = value}
         End Function
-        Public Shared Function CreatePointValue(value As Single) As UnitValue
+        Friend Shared Function CreatePointValue(value As Single) As UnitValue
             Return New UnitValue With {.Value = value}
         End Function
         ''' <summary>Relative column widths turned into percentages of the table width.</summary>
@@ -310,7 +308,6 @@ Namespace iText
             Select Case a
                 Case Layout.Properties.TextAlignment.CENTER : Return MD.ParagraphAlignment.Center
                 Case Layout.Properties.TextAlignment.RIGHT : Return MD.ParagraphAlignment.Right
-                Case Layout.Properties.TextAlignment.JUSTIFIED : Return MD.ParagraphAlignment.Justify
             End Select
             Return MD.ParagraphAlignment.Left
         End Function

@@ -20,12 +20,9 @@ Namespace OutlookStandIn
 
     Public Class MailItem
         Public Property [To] As String = ""
-        Public Property CC As String = ""
         Public Property Subject As String = ""
         Public Property HTMLBody As String = ""
         Public ReadOnly Property Attachments As New Attachments()
-        ''' <summary>Folder of the last draft written by Display.</summary>
-        Public Property DraftFolder As String
 
         Public Sub Display(Optional Modal As Object = Nothing)
             Dim root = ConfigurationManager.AppSettings("OutlookDraftsPath")
@@ -35,12 +32,11 @@ Namespace OutlookStandIn
             For Each ch In Path.GetInvalidFileNameChars().Concat({"\"c, "/"c, ":"c})
                 name = name.Replace(ch, "_"c)
             Next
-            DraftFolder = Path.Combine(root, If(name.Length > 100, name.Substring(0, 100), name))
+            Dim DraftFolder = Path.Combine(root, If(name.Length > 100, name.Substring(0, 100), name))
             Directory.CreateDirectory(DraftFolder)
             Dim h As New StringBuilder("<!DOCTYPE html><html><head><meta charset=""utf-8""><title>")
             h.Append(Net.WebUtility.HtmlEncode(Subject)).Append("</title></head><body><table>")
             h.Append("<tr><th align=left>Para:</th><td>").Append(Net.WebUtility.HtmlEncode([To])).Append("</td></tr>")
-            If CC <> "" Then h.Append("<tr><th align=left>CC:</th><td>").Append(Net.WebUtility.HtmlEncode(CC)).Append("</td></tr>")
             h.Append("<tr><th align=left>Asunto:</th><td>").Append(Net.WebUtility.HtmlEncode(Subject)).Append("</td></tr>")
             For Each a In Attachments.Paths
                 Dim fileName = Path.GetFileName(a.Replace("\"c, "/"c))
@@ -62,10 +58,5 @@ Namespace OutlookStandIn
             If Not File.Exists(p) Then Throw New FileNotFoundException("Cannot add the attachment: file not found.", p)
             Paths.Add(p) : Return p
         End Function
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Paths.Count
-            End Get
-        End Property
     End Class
 End Namespace
