@@ -143,6 +143,7 @@ Public Module Translator
                         Dim close = Match(L, i + 1), comma = FindAtDepth(L, i + 2, ",")
                         Dim type = L.GetRange(i + 2, comma - i - 2)
                         Dim expr = L.GetRange(comma + 1, close - comma - 1)
+                        type(0).Sp = True : expr(0).Sp = False
                         L.RemoveRange(i + 2, close - i - 2)
                         L.InsertRange(i + 2, expr.Concat(Toks("AS")).Concat(type))
                         t.Text = "CAST"
@@ -167,6 +168,8 @@ Public Module Translator
                 If e < 0 Then e = FindEnd(L, i)
                 L.InsertRange(e, {New Tok("LIMIT", "W"c), n})
                 Continue While
+            ElseIf t.Is("DELETE") AndAlso i + 1 < L.Count AndAlso L(i + 1).IsName AndAlso Not L(i + 1).Is("FROM") Then
+                L.Insert(i + 1, New Tok("FROM", "W"c)) ' DELETE t WHERE .. -> DELETE FROM t WHERE ..
             ElseIf t.Kind = "S"c AndAlso i > 0 AndAlso L(i - 1).Is("=") AndAlso (t.Text.Equals("true", StringComparison.OrdinalIgnoreCase) OrElse t.Text.Equals("false", StringComparison.OrdinalIgnoreCase)) Then
                 L(i) = New Tok(If(t.Text.Length = 4, "1", "0"), "N"c)
             End If
