@@ -36,6 +36,19 @@ load_db() {
 
 stop_mariadb() { [ -f "$run/mysql.pid" ] && kill "$(cat "$run/mysql.pid")" 2>/dev/null; rm -f "$run/mysql.pid"; }
 
+start_tds() {
+  if [ -f "$run/tds.pid" ] && kill -0 "$(cat "$run/tds.pid")" 2>/dev/null; then return 0; fi
+  dotnet build "$here/stubs/TdsServer/TdsServer.vbproj" -c Release -o "$run/tds-bin" >"$run/tds-build.log" 2>&1 || { tail -20 "$run/tds-build.log"; return 1; }
+  REQUIS_MYSQL_PORT=$MYPORT TDS_PORT=${REQUIS_TDS_PORT:-1433} nohup dotnet "$run/tds-bin/TdsServer.dll" >"$run/tds.log" 2>&1 &
+  echo $! >"$run/tds.pid"
+  for _ in $(seq 1 40); do
+    grep -q listening "$run/tds.log" 2>/dev/null && return 0; sleep 0.25
+  done
+  cat "$run/tds.log"; return 1
+}
+
+stop_tds() { [ -f "$run/tds.pid" ] && kill "$(cat "$run/tds.pid")" 2>/dev/null; rm -f "$run/tds.pid"; }
+
 cmd=${1:-start}; shift || true
 parts=${*:-mariadb}
 for p in $parts; do
@@ -43,6 +56,8 @@ for p in $parts; do
     start:mariadb) start_mariadb ;;
     stop:mariadb) stop_mariadb ;;
     reload:mariadb) start_mariadb && load_db ;;
+    start:tds) start_tds ;;
+    stop:tds) stop_tds ;;
     *) echo "services: unknown $cmd $p"; exit 2 ;;
   esac
 done
