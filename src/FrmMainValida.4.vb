@@ -17,8 +17,8 @@ Partial Public Class frmMainValida
     Friend WithEvents chkFechaEntrega As CheckBox
 
     Private lastFoundIndexOnSearch As Integer
-    Private checkboxStatesTabPage0 As Dictionary(Of String, Boolean)
-    Private checkboxStatesTabPage1 As Dictionary(Of String, Boolean)
+    Private checkboxStatesTabPage0 As New Dictionary(Of String, Boolean)
+    Private checkboxStatesTabPage1 As New Dictionary(Of String, Boolean)
 
     ''' <summary>
     ''' Builds the approval notice for the requisition in idRequi and queues one row per recipient
@@ -185,10 +185,9 @@ Partial Public Class frmMainValida
     ''' <summary>
     ''' SelectedIndex already holds the new tab when this runs. Case 0 therefore saves into the
     ''' dictionary of tab 1, the tab being left, and restores tab 0. Any index other than 0 or 1
-    ''' does nothing. Both dictionaries must exist before the first switch, or Save/Restore throw
-    ''' NullReferenceException.
+    ''' does nothing.
     ''' </summary>
-    Private Sub TabControl1_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub TabControl1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControl1.SelectedIndexChanged
         ' Guardar el estado del CheckBox antes de cambiar de pestaña
         Select Case TabControl1.SelectedIndex
             Case 0
@@ -219,7 +218,7 @@ Partial Public Class frmMainValida
     ''' enumDateType is a two-bit flag. chkEmision adds 1 and chkFechaEntrega adds 2, so both
     ''' checked gives 3. The reload only happens while tab 0 is selected.
     ''' </summary>
-    Private Sub CheckBox_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxPendientes.CheckedChanged, CheckBoxEnCotizacion.CheckedChanged, CheckBoxTransito.CheckedChanged, CheckBoxEnAlmacen.CheckedChanged, chkEntregadas.CheckedChanged
         If TabControl1.SelectedIndex = 0 Then
             Dim enumDateType As Int32
             If chkEmision.Checked Then
@@ -268,7 +267,7 @@ Partial Public Class frmMainValida
             e.Handled = True
         End If
     End Sub
-    Private Sub dgvListas_CellPainting1(sender As Object, e As DataGridViewCellPaintingEventArgs)
+    Private Sub dgvListas_CellPainting1(sender As Object, e As DataGridViewCellPaintingEventArgs) Handles dgvListas.CellPainting
         'Detectamos cuando procedemos a dibujar, si es en la cabecera, procdemos a modificar el dibujado.
         If e.RowIndex = -1 Then
             e.PaintBackground(e.CellBounds, False)
@@ -295,7 +294,7 @@ Partial Public Class frmMainValida
             dgvListas.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
         End If
     End Sub
-    Private Sub dgvAlmacen_CellPainting(sender As Object, e As DataGridViewCellPaintingEventArgs)
+    Private Sub dgvAlmacen_CellPainting(sender As Object, e As DataGridViewCellPaintingEventArgs) Handles dgvAlmacen.CellPainting
         'Detectamos cuando procedemos a dibujar, si es en la cabecera, procdemos a modificar el dibujado.
         If e.RowIndex = -1 Then
             e.PaintBackground(e.CellBounds, False)
@@ -324,24 +323,24 @@ Partial Public Class frmMainValida
     ''' ShowInTaskbar is turned off before minimizing, so the minimized window leaves no taskbar
     ''' button.
     ''' </summary>
-    Private Sub Button9_Click(sender As Object, e As EventArgs)
+    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
         'Minimize Windows
         Me.ShowInTaskbar = False
         Me.WindowState = FormWindowState.Minimized
     End Sub
 
-    Private Sub Button3_Click_1(sender As Object, e As EventArgs)
+    Private Sub Button3_Click_1(sender As Object, e As EventArgs) Handles Button3.Click
         Dim dlg As DialogResult = frmNuevaRequisicion.ShowDialog()
         If dlg = DialogResult.OK Then
 
         End If
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs)
+    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         frmRequisicionesA.Show()
     End Sub
 
-    Private Sub Button7_Click(sender As Object, e As EventArgs)
+    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         frmRequisicionesS.Show()
     End Sub
 
@@ -402,7 +401,7 @@ Partial Public Class frmMainValida
         lastFoundIndexOnSearch = -1
     End Sub
 
-    Private Sub txtBuscar_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub txtBuscar_KeyDown(sender As Object, e As KeyEventArgs) Handles txtBuscar.KeyDown
         ' Verificar si se presionó la tecla Enter
         If e.KeyCode = Keys.Enter Then
             ' Evitar el comportamiento predeterminado del Enter (generalmente un salto de línea)
@@ -451,10 +450,10 @@ Partial Public Class frmMainValida
         dvPartidas_Load(fechaInicio, fechaFin, enumDateType, txtBuscar.Text)
     End Sub
 
-    Private Sub Button4_Click_1(sender As Object, e As EventArgs)
+    Private Sub Button4_Click_1(sender As Object, e As EventArgs) Handles Button4.Click
         RefreshPage()
     End Sub
-    Private Sub btnDashbaord_Click(sender As Object, e As EventArgs)
+    Private Sub btnDashbaord_Click(sender As Object, e As EventArgs) Handles btnDashbaord.Click
         ' Only one dashboard is allowed at a time. The check is by exact type, as explained in
         ' IsFormOpen.
         If Not IsFormOpen(GetType(frmDashboard)) Then
@@ -477,7 +476,7 @@ Partial Public Class frmMainValida
         Next
         Return False ' The form is not open.
     End Function
-    Private Sub btnFilter_Click(sender As Object, e As EventArgs)
+    Private Sub btnFilter_Click(sender As Object, e As EventArgs) Handles btnFilter.Click
         Dim fechaInicio = DTFecha1.Value
         Dim fechaFin = DTFecha2.Value
         'Declaramos el valor del tipo de fecha en tabla
@@ -491,7 +490,7 @@ Partial Public Class frmMainValida
 
         dvPartidas_Load(fechaInicio, fechaFin, enumDateType, txtBuscar.Text)
     End Sub
-    Private Sub chkEmision_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkEmision_CheckedChanged(sender As Object, e As EventArgs) Handles chkEmision.CheckedChanged
         ' The filter button is enabled while any of the four filter checkboxes is checked.
         btnFilter.Enabled = chkEmision.Checked Or chkFechaEntrega.Checked Or chkUrgentes.Checked Or chkRevision.Checked
         'MANDAMOS LOS ENUMS SIN FECHAS PARA SELECCIONAR TODO EL HISTORIAL
@@ -500,7 +499,7 @@ Partial Public Class frmMainValida
         End If
     End Sub
 
-    Private Sub chkFechaEntrega_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkFechaEntrega_CheckedChanged(sender As Object, e As EventArgs) Handles chkFechaEntrega.CheckedChanged
         btnFilter.Enabled = chkEmision.Checked Or chkFechaEntrega.Checked Or chkUrgentes.Checked Or chkRevision.Checked
         'MANDAMOS LOS ENUMS SIN FECHAS PARA SELECCIONAR TODO EL HISTORIAL
         If Not chkEmision.Checked And Not chkFechaEntrega.Checked Then
@@ -596,17 +595,17 @@ Partial Public Class frmMainValida
         End If
     End Sub
 
-    Private Sub Button10_Click(sender As Object, e As EventArgs)
+    Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
         frmBuscarProducto.Show()
     End Sub
-    Private Sub Button2_Click_1(sender As Object, e As EventArgs)
+    Private Sub Button2_Click_1(sender As Object, e As EventArgs) Handles Button2.Click
         frmProductos.Show()
     End Sub
 #Region "events validators"
     Private WithEvents editingTextBox As TextBox
 
     ' Evento EditingControlShowing para obtener el TextBox del DataGridView
-    Private Sub dgvPartidas_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs)
+    Private Sub dgvPartidas_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles dgvPartidas.EditingControlShowing
         ' DirectCast throws if the editing control of a column is not a TextBox. Each assignment
         ' rebinds the WithEvents handlers to the newest editing control.
         editingTextBox = DirectCast(e.Control, TextBox)
@@ -687,7 +686,7 @@ Partial Public Class frmMainValida
 
     'Method to apply time when the Key's is pressed.
 
-    Private Sub dgvPartidas_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub dgvPartidas_KeyDown(sender As Object, e As KeyEventArgs) Handles dgvPartidas.KeyDown
         ' Verificar si se presionó la tecla Enter
         If e.KeyCode = Keys.Enter Then
             ' Evitar el comportamiento predeterminado del Enter (generalmente un salto de línea)

@@ -24,7 +24,7 @@ Partial Public Class frmMainValida
     ''' Every query here runs on the shared conexion, and nothing in this method opens it, so it
     ''' must already be open when the form loads.
     ''' </summary>
-    Private Sub frmMainValida_Load(sender As Object, e As EventArgs)
+    Private Sub frmMainValida_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         lblProductoCompra.Text = ""
 
         TabControl1.SelectedIndex = 1
@@ -445,15 +445,15 @@ Partial Public Class frmMainValida
     End Sub
 
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs)
+    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         frmBuscarProveedor.Show()
     End Sub
 
-    Private Sub Button8_Click(sender As Object, e As EventArgs)
+    Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
         frmVerficarProductos.Show()
     End Sub
 
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs)
+    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles Button1.Click
         If frmDibujarFirma.ShowDialog() = DialogResult.OK Then
 
         End If

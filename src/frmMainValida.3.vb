@@ -361,7 +361,7 @@ Partial Public Class frmMainValida
     End Sub
 #End Region
 
-    Private Sub DGV_Partidas_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DGV_Partidas_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvPartidas.CellContentClick
         ' The date filters combine as bit values: emission is 1, delivery date is 2, and both are
         ' 3. The value 0 means no date filter, so reloads then call dvPartidas_Load with no
         ' arguments.

@@ -191,26 +191,25 @@ Partial Public Class frmMainValida
 
 
     ''' <summary>
-    ''' These four handlers have no Handles clause, so the counts refresh only if they are attached
-    ''' with AddHandler.
+    ''' These four grid events recount the statuses through ContarEstatus.
     ''' </summary>
-    Private Sub dgvPartidas_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgvPartidas_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgvPartidas.CellValueChanged
         ContarEstatus()
     End Sub
 
-    Private Sub dgvPartidas_RowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs)
+    Private Sub dgvPartidas_RowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs) Handles dgvPartidas.RowsAdded
         ContarEstatus()
     End Sub
 
-    Private Sub dgvPartidas_RowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs)
+    Private Sub dgvPartidas_RowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs) Handles dgvPartidas.RowsRemoved
         ContarEstatus()
     End Sub
 
-    Private Sub dgvPartidas_DataSourceChanged(sender As Object, e As EventArgs)
+    Private Sub dgvPartidas_DataSourceChanged(sender As Object, e As EventArgs) Handles dgvPartidas.DataSourceChanged
         ContarEstatus()
     End Sub
 
-    Private Sub btnExportarExce_Click(sender As Object, e As EventArgs)
+    Private Sub btnExportarExce_Click(sender As Object, e As EventArgs) Handles btnExportarExce.Click
         Try
             ' Crear una nueva instancia de Excel
             Dim excelApp As New Microsoft.Office.Interop.Excel.Application
@@ -304,7 +303,7 @@ Partial Public Class frmMainValida
     ''' tipo is a bit set: 1 means issue date, 2 means delivery date, and 3 means both. With 0, no
     ''' dates are passed and the load is unfiltered.
     ''' </summary>
-    Private Sub chkMichoacan_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkMichoacan_CheckedChanged(sender As Object, e As EventArgs) Handles chkMichoacan.CheckedChanged
         Dim tipo As Integer
         If chkEmision.Checked Then
             tipo += 1
@@ -324,7 +323,7 @@ Partial Public Class frmMainValida
         End If
     End Sub
 
-    Private Sub chkJalisco_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkJalisco_CheckedChanged(sender As Object, e As EventArgs) Handles chkJalisco.CheckedChanged
         Dim tipo As Integer
         If chkEmision.Checked Then
             tipo += 1
@@ -345,7 +344,7 @@ Partial Public Class frmMainValida
     ''' A right click first selects only the row under the pointer, so the context menu acts on that
     ''' row. Clicks on headers or empty area (RowIndex -1) show no menu.
     ''' </summary>
-    Private Sub dgvPartidas_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub dgvPartidas_MouseDown(sender As Object, e As MouseEventArgs) Handles dgvPartidas.MouseDown
         ' Verificar si se hizo clic en el botón derecho
         If e.Button = MouseButtons.Right Then
             Dim ht As DataGridView.HitTestInfo = dgvPartidas.HitTest(e.X, e.Y)
@@ -358,7 +357,7 @@ Partial Public Class frmMainValida
         End If
     End Sub
 
-    Private Sub dgvMainArchivosPartida_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgvMainArchivosPartida_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvMainArchivosPartida.CellDoubleClick
         If e.RowIndex >= 0 Then
             ' Obtener la ruta del archivo de la columna oculta
             Dim rutaArchivo As Object = dgvMainArchivosPartida.Rows(e.RowIndex).Cells("ruta_archivo").Value
@@ -373,7 +372,7 @@ Partial Public Class frmMainValida
         End If
     End Sub
 
-    Private Sub dgvMainArchivosPartida_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgvMainArchivosPartida_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvMainArchivosPartida.CellClick
         If e.RowIndex >= 0 Then
             Dim rutaArchivo As Object = dgvMainArchivosPartida.Rows(e.RowIndex).Cells("ruta_archivo").Value
 
@@ -429,7 +428,7 @@ Partial Public Class frmMainValida
     ''' <summary>
     ''' Header clicks (index -1) are ignored, so DataGridClick only runs for real cells.
     ''' </summary>
-    Private Sub dgvPartidas_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgvPartidas_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvPartidas.CellClick
         ' Asegúrate de que el índice de la fila es válido
         If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
             ' Llama al método DataGridClick

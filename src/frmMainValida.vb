@@ -497,7 +497,7 @@ Partial Public Class frmMainValida
         frmRequisicionesV.Show()
     End Sub
 
-    Private Sub frmMainValida_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmMainValida_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim opt As MsgBoxResult
         opt = MsgBox("¿Está seguro de salir del programa?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo)
         ' End stops the whole program at once, not just this form, and runs no further Visual

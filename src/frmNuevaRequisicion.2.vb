@@ -9,7 +9,6 @@ Partial Public Class frmNuevaRequisicion
     Friend WithEvents GroupBox1 As GroupBox
     Friend WithEvents Label16 As Label
 
-    Dim isNotMaterialEmpaque
     Dim IDDEPARTAMENTOSELECION As Integer
     Private Sub guardar_requisicion()
         ' Emission and revision share this one timestamp. It is sent as day-first text, not as a
@@ -112,7 +111,7 @@ Partial Public Class frmNuevaRequisicion
     ''' <summary>
     ''' Closing the form removes the reserved folio and resets both packaging flags to 0.
     ''' </summary>
-    Private Sub frmRequisicion_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub frmRequisicion_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         Eliminar_folioRequi()
 
@@ -429,7 +428,7 @@ Partial Public Class frmNuevaRequisicion
         End With
     End Sub
 
-    Private Sub Form2_Load(sender As Object, e As EventArgs)
+    Private Sub Form2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim size = Screen.PrimaryScreen.Bounds.Size
 
         ' GroupBox1 is kept only when width exceeds 1360 and height exceeds 768. A 1920x768 screen
@@ -537,7 +536,7 @@ Partial Public Class frmNuevaRequisicion
         Return comboBoxDataSource
     End Function
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         ' Checks run in order: packaging mix first, then row validation, then the single-segment
         ' rule.
         If checar_Productos() = False Then

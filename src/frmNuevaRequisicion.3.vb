@@ -46,7 +46,7 @@ Partial Public Class frmNuevaRequisicion
 
     End Function
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs)
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         If dgv_Detalle.RowCount > 0 Then
 
             Dim observaciones = txtObservaciones.Text
@@ -409,7 +409,7 @@ Partial Public Class frmNuevaRequisicion
         formato_DgvArchivo()
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs)
+    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
 
         If dgv_Detalle.Rows.Count > 0 Then
 
@@ -474,10 +474,10 @@ Partial Public Class frmNuevaRequisicion
     End Sub
 
 
-    Private Sub TextBox1_GotFocus(sender As Object, e As EventArgs)
+    Private Sub TextBox1_GotFocus(sender As Object, e As EventArgs) Handles txtCantidad.GotFocus
     End Sub
 
-    Private Sub TextBox1_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TextBox1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtCantidad.KeyPress
         ' Digits, control keys and any punctuation are accepted.
         If Not Char.IsDigit(e.KeyChar) And Not Char.IsControl(e.KeyChar) And Not Char.IsPunctuation(e.KeyChar) Then
             e.Handled = True
@@ -601,12 +601,12 @@ Partial Public Class frmNuevaRequisicion
         formato_DgvArchivo()
     End Sub
 
-    Private Sub ComboBox1_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub ComboBox1_KeyDown(sender As Object, e As KeyEventArgs) Handles cmbDescripcionProducto.KeyDown
         ' Closes the drop-down on key input so typing goes to the autocomplete suggestions.
         cmbDescripcionProducto.DroppedDown = False
     End Sub
 
-    Private Sub Button7_Click_3(sender As Object, e As EventArgs)
+    Private Sub Button7_Click_3(sender As Object, e As EventArgs) Handles Button7.Click
         If frmBuscarProducto.ShowDialog = DialogResult.OK Then
 
             ' ISNULL drops only the model segment when prod_modelo is null. A null
@@ -650,7 +650,7 @@ Partial Public Class frmNuevaRequisicion
     End Sub
 
 
-    Private Sub ComboBox1_LostFocus(sender As Object, e As EventArgs)
+    Private Sub ComboBox1_LostFocus(sender As Object, e As EventArgs) Handles cmbDescripcionProducto.LostFocus
         ' The label starts at "0 disponibles" and stays that way on any error.
         txtStockDisponible.Text = "0 disponibles"
         Dim dato As Integer = 0
@@ -687,7 +687,7 @@ Partial Public Class frmNuevaRequisicion
     End Sub
 
 
-    Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbDescripcionProducto.SelectedIndexChanged
         txtStockDisponible.Text = "0 disponibles"
         Dim dato As Integer = 0
         Dim cant As Integer = 0

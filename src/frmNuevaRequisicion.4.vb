@@ -5,16 +5,11 @@ Imports System.IO
 Partial Public Class frmNuevaRequisicion
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Compared with 1 in ValidateRow to decide whether motivo is required.
-    ''' </summary>
-    Private isMaterialEmpaque As Object
-
     Friend WithEvents PictureBox6 As PictureBox
     Friend WithEvents dgvMainArchivosPartida As DataGridView
     Friend WithEvents pbPartidaImagen As PictureBox
 
-    Private Sub ComboBox1_SelectionChangeCommitted(sender As Object, e As EventArgs)
+    Private Sub ComboBox1_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cmbDescripcionProducto.SelectionChangeCommitted
         Try
             Dim IDRPODUCTO As Integer = 0
 
@@ -113,7 +108,7 @@ Partial Public Class frmNuevaRequisicion
 
     End Sub
 
-    Private Sub dgv_Detalle_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgv_Detalle_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Detalle.CellClick
         If dgv_Detalle.RowCount > 0 Then
             Dim photoPath As String = dgv_Detalle.Rows(Me.dgv_Detalle.CurrentRow.Index).Cells(4).Value ' Assuming the photo path is stored in the fifth cell (index 4)
             ' Cell 0 holds the line id used to load that line's attachments.
@@ -149,14 +144,14 @@ Partial Public Class frmNuevaRequisicion
 
     End Sub
 
-    Private Sub dgv_Detalle_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgv_Detalle_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Detalle.CellContentClick
 
     End Sub
 
     Private Sub Button3_Click_4(sender As Object, e As EventArgs)
     End Sub
 
-    Private Sub cbUnidadNegocio_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cbUnidadNegocio_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbUnidadNegocio.SelectedIndexChanged
         ' The selected item must expose an id_unidadNegocio field, as a bound DataRowView does.
         Dim unidadSelect = cbUnidadNegocio.SelectedItem("id_unidadNegocio")
         Dim UserDepartamento
@@ -331,7 +326,7 @@ Partial Public Class frmNuevaRequisicion
     End Function
 
 
-    Private Sub dgvMainArchivosPartida_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgvMainArchivosPartida_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvMainArchivosPartida.CellDoubleClick
 
         ' Check if the double-clicked cell is a valid file cell (not a header cell or a blank area)
         If e.RowIndex >= 0 Then
@@ -374,7 +369,7 @@ Partial Public Class frmNuevaRequisicion
         Return fullPath
     End Function
 
-    Private Sub dgvMainArchivosPartida_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgvMainArchivosPartida_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvMainArchivosPartida.CellClick
 
         ' Check if the clicked cell is a valid file cell (not a header cell or a blank area)
         If e.RowIndex >= 0 Then
@@ -391,11 +386,11 @@ Partial Public Class frmNuevaRequisicion
 
     End Sub
 
-    Private Sub cbSegmentoNegocio_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cbSegmentoNegocio_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbSegmentoNegocio.SelectedIndexChanged
 
     End Sub
 
-    Private Sub dgvFilesPartida_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgvFilesPartida_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvFilesPartida.CellDoubleClick
         If e.RowIndex < 0 Then Return
 
         ' Rows are bound to FileData items. Header clicks (row -1) are ignored above.
@@ -436,7 +431,7 @@ Partial Public Class frmNuevaRequisicion
     End Sub
 
     ' Handler for the button click event for "Archivos de Imagenes"
-    Private Async Sub btnArchivosPartida_Click(sender As Object, e As EventArgs)
+    Private Async Sub btnArchivosPartida_Click(sender As Object, e As EventArgs) Handles btnArchivosPartida.Click
         Dim fileDialog As New OpenFileDialog With {
             .Multiselect = True,
             .Title = "Select Files",

@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports System.Data.SqlDbType
 Imports System.IO
 Imports System.Configuration
 Imports System.Net.Mail
@@ -9,7 +8,6 @@ Partial Public Class frmNuevaRequisicion
     Inherits System.Windows.Forms.Form
 
     Private idSegmentoNegocioSelected As Integer
-    Private selectedFiles As List(Of FileData)
 
     Friend WithEvents dgv_Detalle As DataGridView
     Friend WithEvents txtCantidad As TextBox
