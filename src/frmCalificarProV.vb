@@ -34,7 +34,6 @@ Public Class frmCalificarProV
             Dim cmd As New SqlCommand(If(Solicitante, "UPDATE requisicion SET status_requi = 8, calificada_solicita = 1 WHERE id_requi = @id_requi", "UPDATE requisicion SET status_requi = 8, calificada_valida = 1 WHERE id_requi = @id_requi"), conexion)
             cmd.Parameters.AddWithValue("@id_requi", idRequi)
             cmd.ExecuteNonQuery()
-            MsgBox("Pedido concretado", MsgBoxStyle.Information)
             Me.DialogResult = DialogResult.OK
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)

@@ -44,7 +44,6 @@ Public Class frmProveedores
             db.UpdateProvider(_idProveedor, txtNombre.Text.Trim(), txtRFC.Text.Trim(), txtDomicilio.Text.Trim(), txtCiudad.Text.Trim(), txtContacto.Text.Trim(), nudRespuesta.Value, nudPrecio.Value, nudCalidad.Value, usuarioID)
         End If
         If Equals(db._result, True) Then
-            MsgBox("Proveedor guardado", MsgBoxStyle.Information)
             Me.Close()
         Else
             MsgBox("Error al guardar. " & db._message, MsgBoxStyle.Critical)
