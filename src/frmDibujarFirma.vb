@@ -54,7 +54,6 @@ Public Class frmDibujarFirma
             cmd.Parameters.AddWithValue("@id_usuario", usuarioID)
             cmd.ExecuteNonQuery()
             SrutaFirma = ruta
-            MsgBox("Firma guardada correctamente", MsgBoxStyle.Information)
             Me.DialogResult = DialogResult.OK
         Catch ex As Exception
             MsgBox("Error al guardar la firma: " & ex.Message, MsgBoxStyle.Critical)
