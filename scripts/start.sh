@@ -3,7 +3,7 @@
 # (under Xvfb where no display is set).
 set -u
 here=$(cd "$(dirname "$0")/.." && pwd); cd "$here"
-bash scripts/services.sh start mariadb tds ftp smtp || exit 1
+mkdir -p .run && bash scripts/services.sh start mariadb tds ftp smtp || exit 1
 dotnet build -nologo -v q src/REQUISICIONES.vbproj -o .run/app >.run/app-build.log 2>&1 || { grep -E "error" .run/app-build.log | sort -u; exit 1; }
 . scripts/env.sh
 cd "$run/cwd" && exec mono "$here/.run/app/REQUISICIONES.exe"
