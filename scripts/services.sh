@@ -41,6 +41,8 @@ MAILHOSTS="mail.empresa.example mail.zalriro.example mail.company.example smtp.c
 
 start_ftp() {
   mkdir -p "$FILES/Requisiciones/FOTOS PRODUCTOS" "$FILES/Facturas" "$FILES/REQUISICIONES/assets"
+  cp -n "$here/src/Plantillas/OrdenCompra.xlsx" "$FILES/REQUISICIONES/assets/PlantillaOrdenCompra.xlsx"
+  cp -n "$here/src/Plantillas/logo requisiciones.png" "$FILES/REQUISICIONES/assets/"
   pgrep -f "pyftpdlib -i 127.0.0.1" >/dev/null && return 0
   /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 2121 -w -d "$FILES" -u requis -P requis -r 30000-30009 >"$run/ftp.log" 2>&1 &
 }
@@ -64,6 +66,19 @@ start_smtp() {
 
 stop_proc() { pkill -f "$1" 2>/dev/null; true; }
 
+start_tds() {
+  if [ -f "$run/tds.pid" ] && kill -0 "$(cat "$run/tds.pid")" 2>/dev/null; then return 0; fi
+  dotnet build "$here/stubs/TdsServer/TdsServer.vbproj" -c Release -o "$run/tds-bin" >"$run/tds-build.log" 2>&1 || { tail -20 "$run/tds-build.log"; return 1; }
+  REQUIS_MYSQL_PORT=$MYPORT TDS_PORT=${REQUIS_TDS_PORT:-1433} nohup dotnet "$run/tds-bin/TdsServer.dll" >"$run/tds.log" 2>&1 &
+  echo $! >"$run/tds.pid"
+  for _ in $(seq 1 40); do
+    grep -q listening "$run/tds.log" 2>/dev/null && return 0; sleep 0.25
+  done
+  cat "$run/tds.log"; return 1
+}
+
+stop_tds() { [ -f "$run/tds.pid" ] && kill "$(cat "$run/tds.pid")" 2>/dev/null; rm -f "$run/tds.pid"; }
+
 cmd=${1:-start}; shift || true
 parts=${*:-mariadb}
 for p in $parts; do
@@ -75,6 +90,8 @@ for p in $parts; do
     stop:ftp) stop_proc "pyftpdlib -i 127.0.0.1" ;;
     start:smtp) start_smtp ;;
     stop:smtp) stop_proc "MailServer.dll" ;;
+    start:tds) start_tds ;;
+    stop:tds) stop_tds ;;
     *) echo "services: unknown $cmd $p"; exit 2 ;;
   esac
 done
