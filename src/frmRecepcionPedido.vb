@@ -41,6 +41,7 @@ Partial Public Class frmRecepcionPedido
     ''' reordering columns breaks them.
     ''' </summary>
     Private Sub formato_DgvListaCompra()
+        dgvListaCompra.CurrentCell = Nothing ' leave the clicked cell before its column goes (Mono's grid fails otherwise)
         dgvListaCompra.Columns.Clear()
         dgvListaCompra.Columns.Add("0", "No.")
         dgvListaCompra.Columns.Add("1", "ID LISTA")
@@ -110,6 +111,7 @@ Partial Public Class frmRecepcionPedido
     ''' leaves the grid with headers and no rows.
     ''' </summary>
     Private Sub formato_DgvDetalle()
+        DgvDetalle.CurrentCell = Nothing ' leave the clicked cell before its column goes (Mono's grid fails otherwise)
         DgvDetalle.Columns.Clear()
         Dim chk As New DataGridViewCheckBoxColumn
         chk.HeaderText = "ChkPartida"
