@@ -420,9 +420,10 @@ BEGIN
   END IF;
 END //
 
--- New purchase list for the missing quantity of the selected lines (TVP partidas: Id = id_detalle). Each line with
--- something missing is closed at its received quantity, and a copy with the missing quantity goes into a new list
--- (status_lista 4, line status 4: to be quoted). Returns the new lists.
+-- New purchase list for the missing quantity of the selected lines (TVP partidas: Id = id_detalle), one per
+-- requisition (status_lista 4; its lines at status 4, to be quoted). A line with nothing received moves into it whole;
+-- a partly received line is closed at its received quantity and a copy with the missing quantity goes into it.
+-- The old lists' percentages are recomputed. Returns the new lists.
 DROP PROCEDURE IF EXISTS SHOP_OrderWithMissingMaterial //
 CREATE PROCEDURE SHOP_OrderWithMissingMaterial(IN partidas LONGTEXT)
 BEGIN
@@ -442,17 +443,21 @@ BEGIN
     IF done THEN LEAVE l; END IF;
     INSERT INTO ListaCompra (id_requisicion, monto_total, fecha, status_lista) VALUES (v_req, 0, NOW(), 4);
     SET v_new = LAST_INSERT_ID();
+    CREATE OR REPLACE TEMPORARY TABLE tmp_old AS
+      SELECT DISTINCT d.id_ListaCompra FROM requisicion_detalle d
+       WHERE d.id_requi = v_req AND d.cantidad_recibida < d.cantidad
+         AND d.id_detalle IN (SELECT j.id FROM JSON_TABLE(COALESCE(partidas, '[]'), '$[*]' COLUMNS (id INT PATH '$[0]')) j);
+    UPDATE requisicion_detalle d SET d.id_ListaCompra = v_new, d.status_partida = 4, d.precio_unitario = 0, d.importe = 0,
+           d.importemx = NULL, d.id_proveedor = NULL, d.FechaEntrega = NULL, d.porcentaje = 0, d.Xml_Id = NULL, d.fecha_modificacion = NOW()
+     WHERE d.id_requi = v_req AND d.cantidad_recibida = 0 AND d.cantidad > 0
+       AND d.id_detalle IN (SELECT j.id FROM JSON_TABLE(COALESCE(partidas, '[]'), '$[*]' COLUMNS (id INT PATH '$[0]')) j);
     INSERT INTO requisicion_detalle (id_requi, producto, cantidad, CantidadOriginal, precio_unitario, importe, motivo, Descripcion,
            terminado_detalle, id_ListaCompra, id_segmentoNegocio, status_partida, id_prioridad, FechaEntregaSolicitada, IdEco, idOrdenServicio)
     SELECT d.id_requi, d.producto, d.cantidad - d.cantidad_recibida, d.cantidad - d.cantidad_recibida, 0, 0, d.motivo, d.Descripcion,
            1, v_new, d.id_segmentoNegocio, 4, d.id_prioridad, d.FechaEntregaSolicitada, d.IdEco, d.idOrdenServicio
       FROM requisicion_detalle d
-     WHERE d.id_requi = v_req AND d.cantidad_recibida < d.cantidad
+     WHERE d.id_requi = v_req AND d.id_ListaCompra <> v_new AND d.cantidad_recibida < d.cantidad
        AND d.id_detalle IN (SELECT j.id FROM JSON_TABLE(COALESCE(partidas, '[]'), '$[*]' COLUMNS (id INT PATH '$[0]')) j);
-    CREATE OR REPLACE TEMPORARY TABLE tmp_old AS
-      SELECT DISTINCT d.id_ListaCompra FROM requisicion_detalle d
-       WHERE d.id_requi = v_req AND d.id_ListaCompra <> v_new AND d.cantidad_recibida < d.cantidad
-         AND d.id_detalle IN (SELECT j.id FROM JSON_TABLE(COALESCE(partidas, '[]'), '$[*]' COLUMNS (id INT PATH '$[0]')) j);
     UPDATE requisicion_detalle d SET d.cantidad = d.cantidad_recibida, d.importe = d.cantidad_recibida * COALESCE(d.precio_unitario, 0),
            d.fecha_recepcion = NOW(), d.fecha_modificacion = NOW()
      WHERE d.id_requi = v_req AND d.id_ListaCompra <> v_new AND d.cantidad_recibida < d.cantidad
@@ -466,6 +471,8 @@ BEGIN
       l2: LOOP
         FETCH cur2 INTO v_old;
         IF done2 THEN LEAVE l2; END IF;
+        UPDATE ListaCompra l SET l.monto_total = COALESCE((SELECT SUM(x.importe) FROM requisicion_detalle x WHERE x.id_ListaCompra = v_old), 0)
+         WHERE l.id_ListaCompra = v_old;
         CALL SHOP_CalculatePercentageListaCompra(v_old, v_req);
       END LOOP;
       CLOSE cur2;

@@ -44,7 +44,7 @@ INSERT INTO status_requisicion (id_status, nombre_status, tipo_almacen, tipo_aut
  (1, 'SOLICITADA', 0, 1, 1, 0),
  (2, 'EN REVISION', 0, 1, 1, 0),
  (3, 'AUTORIZADA', 0, 1, 1, 1),
- (4, 'EN COTIZACION', 1, 0, 0, 1),
+ (4, 'VALIDADA', 1, 0, 0, 1),
  (5, 'EN TRANSITO', 1, 0, 0, 1),
  (6, 'EN ALMACEN', 1, 0, 0, 1),
  (7, 'ENTREGADA', 1, 0, 0, 1),
