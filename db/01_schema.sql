@@ -141,7 +141,9 @@ CREATE TABLE productos (
   "TimeSpan" DATETIME NULL DEFAULT CURRENT_TIMESTAMP
 );
 
--- Requisition header. status_requi: 1 solicitada, 2 en revision (rechazada), 3 autorizada, 4 validada,
+-- Requisition header (its dates other than fecha_solicita live in fechas_requisicion: the live forms select
+-- fecha_revision/fecha_autorizacion/fecha_validacion unqualified from requisicion JOIN fechas_requisicion).
+-- status_requi: 1 solicitada, 2 en revision (rechazada), 3 autorizada, 4 validada,
 -- 5 en transito, 6 en almacen, 7 entregada, 8 concretada.
 CREATE TABLE requisicion (
   id_requi INT AUTO_INCREMENT PRIMARY KEY,
@@ -167,9 +169,6 @@ CREATE TABLE requisicion (
   enviado INT NOT NULL DEFAULT 0,
   flag_autorizado INT NOT NULL DEFAULT 0,
   llena_full INT NOT NULL DEFAULT 0,
-  fecha_revision DATETIME NULL,
-  fecha_autorizacion DATETIME NULL,
-  fecha_validacion DATETIME NULL,
   id_almacen INT NULL,
   id_origen VARCHAR(50) NULL,
   id_prioridad INT NULL,
