@@ -9,7 +9,6 @@ Imports MySqlConnector
 Public Class Handler
     Implements IDisposable
     Private ReadOnly conn As MySqlConnection
-    Private Shared ReadOnly ProcParams As New Dictionary(Of String, List(Of String))(StringComparer.OrdinalIgnoreCase)
 
     Public Sub New(database As String)
         conn = New MySqlConnection(MyConnBase & "Database=" & database)
@@ -67,20 +66,13 @@ Public Class Handler
         Dim parts = name.Replace("[", "").Replace("]", "").Split("."c)
         Dim proc = parts(parts.Length - 1)
         Dim db = If(parts.Length >= 3, parts(0), conn.Database)
-        Dim key = db & "." & proc
-        Dim names As List(Of String) = Nothing
-        SyncLock ProcParams
-            If Not ProcParams.TryGetValue(key, names) Then
-                names = New List(Of String)
-                Using c As New MySqlCommand("SELECT PARAMETER_NAME FROM information_schema.PARAMETERS WHERE SPECIFIC_SCHEMA=@db AND SPECIFIC_NAME=@p AND ROUTINE_TYPE='PROCEDURE' AND ORDINAL_POSITION>0 ORDER BY ORDINAL_POSITION", conn)
-                    c.Parameters.AddWithValue("@db", db) : c.Parameters.AddWithValue("@p", proc)
-                    Using rd = c.ExecuteReader()
-                        While rd.Read() : names.Add(rd.GetString(0)) : End While
-                    End Using
-                End Using
-                ProcParams(key) = names
-            End If
-        End SyncLock
+        Dim names As New List(Of String)
+        Using c As New MySqlCommand("SELECT PARAMETER_NAME FROM information_schema.PARAMETERS WHERE SPECIFIC_SCHEMA=@db AND SPECIFIC_NAME=@p AND ROUTINE_TYPE='PROCEDURE' AND ORDINAL_POSITION>0 ORDER BY ORDINAL_POSITION", conn)
+            c.Parameters.AddWithValue("@db", db) : c.Parameters.AddWithValue("@p", proc)
+            Using rd = c.ExecuteReader()
+                While rd.Read() : names.Add(rd.GetString(0)) : End While
+            End Using
+        End Using
         Dim args = names.Select(Function(n) Translator.Literal(If(ps.ContainsKey(n), ps(n), Nothing), True))
         Run(t, $"CALL `{db}`.`{proc}`({String.Join(", ", args)})", True)
     End Sub
