@@ -1,7 +1,7 @@
 ' Stand-in for SQL Server (TDS to SqlClient, work handed to MariaDB): reads SQL batches and RPC
 ' requests (sp_executesql, stored procedures by name, table-valued parameters), runs them on
 ' MariaDB through MySqlConnector and encodes every result set it returns.
-Imports System.Globalization
+Imports System.Data
 Imports System.IO
 Imports System.Text
 Imports MySqlConnector
@@ -46,8 +46,8 @@ Public Class Handler
                 t.Done(&HFD, 0, 0, 0)
                 Return t.ToArray()
             End If
-        Catch ex As Exception When TypeOf ex Is MySqlException OrElse TypeOf ex Is TranslateException
-            Console.WriteLine("  error: " & ex.Message)
+        Catch ex As Exception
+            Console.WriteLine("  error: " & If(TypeOf ex Is MySqlException OrElse TypeOf ex Is TranslateException, ex.Message, ex.ToString()))
             t.Error(If(TypeOf ex Is MySqlException, 50000 + CType(ex, MySqlException).Number, 50000), ex.Message, "")
             t.Done(If(isRpc, &HFE, &HFD), 2, 0, 0)
             Return t.ToArray()
@@ -79,6 +79,7 @@ Public Class Handler
 
     Private Sub Run(t As Tokens, sql As String, isRpc As Boolean)
         Console.WriteLine("  sql: " & sql)
+        If conn.State <> ConnectionState.Open Then conn.Close() : conn.Open()
         Using c As New MySqlCommand(sql, conn) With {.CommandTimeout = 0}
             Using rd = c.ExecuteReader()
                 Do

@@ -82,7 +82,7 @@ Public Class Tokens
         w.Write(CByte(&HD1))
         For i = 0 To cols.Count - 1
             Dim v = vals(i), c = cols(i)
-            If v Is Nothing OrElse TypeOf v Is DBNull Then
+            If v Is Nothing OrElse TypeOf v Is DBNull OrElse (c.Kind = "T"c AndAlso CDate(v).Year < 1753) Then
                 If c.Kind = "S"c Then
                     w.Write(CUShort(&HFFFF))
                 ElseIf c.Kind = "M"c Then
