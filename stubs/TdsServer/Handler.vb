@@ -148,15 +148,10 @@ Public Module Wire
             Case &H3C, &H3D, &H3E, &H7F : ti.Len = 8
             Case &H26, &H68, &H6D, &H6E, &H6F, &H24 : ti.Len = -1 : r.ReadByte()
             Case &H6A, &H6C : ti.Len = -1 : r.ReadByte() : r.ReadByte() : ti.Scale = r.ReadByte()
-            Case &H28 : ti.Len = -1
-            Case &H29, &H2A : ti.Len = -1 : ti.Scale = r.ReadByte()
             Case &HE7, &HEF, &HA7, &HAF, &HA5, &HAD
                 ti.Len = -2
                 ti.Plp = r.ReadUInt16() = &HFFFF
                 If ti.Type <> &HA5 AndAlso ti.Type <> &HAD Then r.ReadBytes(5)
-            Case &H63, &H23, &H22
-                ti.Len = -4 : r.ReadInt32()
-                If ti.Type <> &H22 Then r.ReadBytes(5)
             Case &HF3
                 For i = 1 To 3 : r.ReadBytes(r.ReadByte() * 2) : Next
                 ti.Cols = New List(Of TypeInfo)
@@ -203,10 +198,6 @@ Public Module Wire
             Dim n = r.ReadUInt16()
             If n = &HFFFF Then Return DBNull.Value
             b = r.ReadBytes(n)
-        ElseIf ti.Len = -4 Then
-            Dim n = r.ReadInt32()
-            If n = -1 Then Return DBNull.Value
-            b = r.ReadBytes(n)
         ElseIf ti.Len = -1 Then
             Dim n = r.ReadByte()
             If n = 0 Then Return DBNull.Value
@@ -215,9 +206,9 @@ Public Module Wire
             b = r.ReadBytes(ti.Len)
         End If
         Select Case ti.Type
-            Case &HE7, &HEF, &H63 : Return Encoding.Unicode.GetString(b)
-            Case &HA7, &HAF, &H23 : Return Encoding.Latin1.GetString(b)
-            Case &HA5, &HAD, &H22 : Return b
+            Case &HE7, &HEF : Return Encoding.Unicode.GetString(b)
+            Case &HA7, &HAF : Return Encoding.Latin1.GetString(b)
+            Case &HA5, &HAD : Return b
             Case &H24 : Return New Guid(b)
             Case &H32, &H68 : Return b(0) <> 0
             Case &H30, &H34, &H38, &H7F, &H26
@@ -238,13 +229,7 @@ Public Module Wire
                 Dim m(11) As Byte
                 Array.Copy(b, 1, m, 0, Math.Min(12, b.Length - 1))
                 Return New Decimal(BitConverter.ToInt32(m, 0), BitConverter.ToInt32(m, 4), BitConverter.ToInt32(m, 8), b(0) = 0, ti.Scale)
-            Case &H28 : Return New Date(0).AddDays(b(0) Or (b(1) << 8) Or (b(2) << 16))
-            Case Else ' 0x29 time, 0x2A datetime2: time in 10^-scale seconds, then (datetime2) 3 bytes of days
-                Dim tl = b.Length - If(ti.Type = &H2A, 3, 0), units As Long = 0
-                For i = tl - 1 To 0 Step -1 : units = units * 256 + b(i) : Next
-                Dim time = TimeSpan.FromTicks(units * CLng(Math.Pow(10, 7 - ti.Scale)))
-                If ti.Type = &H29 Then Return time
-                Return New Date(0).AddDays(b(tl) Or (b(tl + 1) << 8) Or (b(tl + 2) << 16)).Add(time)
+            Case Else : Throw New TranslateException($"parameter type 0x{ti.Type:X2} not supported")
         End Select
     End Function
 End Module
