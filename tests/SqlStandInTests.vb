@@ -61,6 +61,7 @@ Public Class SqlStandInTests
             Assert.Equal(18.5D, rd.GetDecimal(0))
             Assert.Equal(New Date(2024, 3, 5, 13, 14, 15), rd.GetDateTime(1))
         End Using
+        Assert.Equal(1, New SqlCommand("DELETE TipoCambio WHERE id_tipoCambio = " & id, Conn()).ExecuteNonQuery())
     End Sub
 
     <Fact>
