@@ -5,6 +5,10 @@
 -- Conventions of the managers (DbManager, RequisicionesManager, FacturasManager, ContpaqiManager):
 --   write procedures return one row Result (1/0), SqlMessage, InsertedId;
 --   read procedures return their rows, or on error one row Result = 0, SqlMessage.
+-- TVP column orders: SHOP_GetRequisDetalle StatusSelected (id_status), unidadNegocioSelected (Id);
+-- SHOP_OrderWithMissingMaterial partidas (Id); SHOP_InsertCtrlConceptoFactura ctrlConceptos (ConceptoXml_Id,
+-- id_producto, id_detalle); SHOP_AsociarFacturaOrdenServicio detallesRequi (producto, cantidad, precio_unitario,
+-- TotalMXN, TotalUSD); dashboard segmentosNegocio and status_requi (id). An empty or NULL TVP means "no filter".
 
 USE REQUISDb;
 DELIMITER //
@@ -37,8 +41,9 @@ BEGIN
 END //
 
 -- Recomputes every list of a requisition: line amounts (importe = cantidad * precio_unitario), list totals and
--- percentages. Called as (idRequi, IdUsuario) by RequisicionesManager and as (idListaCompraOriginal, idRequi) by
--- frmEditarPartida; the requisition decides, the list id is only a fallback for it.
+-- percentages. Two callers: frmEditarPartida names (idListaCompraOriginal, idRequi); frmRequisicionMaterialEmpaque
+-- goes through RequisicionesManager.RecalculatePercentage(idListCompra, idRequi), which sends the list id as idRequi
+-- and the requisition id as IdUsuario (0 as list when it has none), so that pair is read the other way round.
 DROP PROCEDURE IF EXISTS SHOP_FixPercentages //
 CREATE PROCEDURE SHOP_FixPercentages(IN idRequi INT, IN IdUsuario INT, IN idListaCompraOriginal INT)
 BEGIN
@@ -47,7 +52,14 @@ BEGIN
   DECLARE done INT DEFAULT 0;
   DECLARE cur CURSOR FOR SELECT id_ListaCompra FROM ListaCompra WHERE id_requisicion = v_req;
   DECLARE CONTINUE HANDLER FOR NOT FOUND SET done = 1;
-  SET v_req = COALESCE(idRequi, (SELECT id_requisicion FROM ListaCompra WHERE id_ListaCompra = COALESCE(idListaCompraOriginal, IdUsuario)));
+  IF idListaCompraOriginal IS NOT NULL THEN
+    SET v_req = COALESCE(idRequi, (SELECT id_requisicion FROM ListaCompra WHERE id_ListaCompra = idListaCompraOriginal));
+  ELSEIF EXISTS (SELECT 1 FROM ListaCompra WHERE id_ListaCompra = idRequi AND id_requisicion = IdUsuario)
+      OR NOT EXISTS (SELECT 1 FROM requisicion WHERE id_requi = idRequi) THEN
+    SET v_req = IdUsuario;
+  ELSE
+    SET v_req = idRequi;
+  END IF;
   IF v_req IS NULL OR NOT EXISTS (SELECT 1 FROM requisicion WHERE id_requi = v_req) THEN
     SELECT 0 AS Result, 'La requisicion no existe' AS SqlMessage, NULL AS InsertedId;
   ELSE
