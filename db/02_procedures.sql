@@ -41,25 +41,17 @@ BEGIN
 END //
 
 -- Recomputes every list of a requisition: line amounts (importe = cantidad * precio_unitario), list totals and
--- percentages. Two callers: frmEditarPartida names (idListaCompraOriginal, idRequi); frmRequisicionMaterialEmpaque
--- goes through RequisicionesManager.RecalculatePercentage(idListCompra, idRequi), which sends the list id as idRequi
--- and the requisition id as IdUsuario (0 as list when it has none), so that pair is read the other way round.
+-- percentages. Callers: frmEditarPartida (EXEC with idListaCompraOriginal, idRequi) and
+-- RequisicionesManager.RecalculatePercentage (idRequi, idListaCompraOriginal; 0 as list when it has none).
 DROP PROCEDURE IF EXISTS SHOP_FixPercentages //
-CREATE PROCEDURE SHOP_FixPercentages(IN idRequi INT, IN IdUsuario INT, IN idListaCompraOriginal INT)
+CREATE PROCEDURE SHOP_FixPercentages(IN idRequi INT, IN idListaCompraOriginal INT)
 BEGIN
   DECLARE v_req INT;
   DECLARE v_lista INT;
   DECLARE done INT DEFAULT 0;
   DECLARE cur CURSOR FOR SELECT id_ListaCompra FROM ListaCompra WHERE id_requisicion = v_req;
   DECLARE CONTINUE HANDLER FOR NOT FOUND SET done = 1;
-  IF idListaCompraOriginal IS NOT NULL THEN
-    SET v_req = COALESCE(idRequi, (SELECT id_requisicion FROM ListaCompra WHERE id_ListaCompra = idListaCompraOriginal));
-  ELSEIF EXISTS (SELECT 1 FROM ListaCompra WHERE id_ListaCompra = idRequi AND id_requisicion = IdUsuario)
-      OR NOT EXISTS (SELECT 1 FROM requisicion WHERE id_requi = idRequi) THEN
-    SET v_req = IdUsuario;
-  ELSE
-    SET v_req = idRequi;
-  END IF;
+  SET v_req = COALESCE(idRequi, (SELECT id_requisicion FROM ListaCompra WHERE id_ListaCompra = idListaCompraOriginal));
   IF v_req IS NULL OR NOT EXISTS (SELECT 1 FROM requisicion WHERE id_requi = v_req) THEN
     SELECT 0 AS Result, 'La requisicion no existe' AS SqlMessage, NULL AS InsertedId;
   ELSE

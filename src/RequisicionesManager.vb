@@ -511,7 +511,7 @@ Public Class RequisicionesManager
                     _sqlCommand.CommandType = CommandType.StoredProcedure
 
                     _sqlCommand.Parameters.AddWithValue("@idRequi", SqlDbType.Int).Value = idRequi
-                    _sqlCommand.Parameters.AddWithValue("@IdUsuario", SqlDbType.Int).Value = idListaCompra
+                    _sqlCommand.Parameters.AddWithValue("@idListaCompraOriginal", SqlDbType.Int).Value = idListaCompra
 
                     Try
                         ' Ejecutar el comando utilizando ExecuteReader

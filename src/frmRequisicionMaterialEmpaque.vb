@@ -502,7 +502,7 @@ Public Class frmRequisicionMaterialEmpaque
             End Using
         End Using
         Dim reqManager As New RequisicionesManager()
-        reqManager.RecalculatePercentage(idListCompra, _IdRequisicionInserted)
+        reqManager.RecalculatePercentage(_IdRequisicionInserted, idListCompra)
     End Sub
 
     ''' <summary>

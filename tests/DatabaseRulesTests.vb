@@ -134,9 +134,9 @@ Public Class DatabaseRulesTests
         Scalar("UPDATE requisicion_detalle SET cantidad_recibida = 10 WHERE id_detalle = @p0", paper)
         Scalar("UPDATE requisicion_detalle SET cantidad_recibida = 2 WHERE id_detalle = @p0", tool)
 
-        ' As frmRequisicionMaterialEmpaque.restorePorcentajes calls it: (list, requisition).
+        ' As frmRequisicionMaterialEmpaque.restorePorcentajes calls it: (requisition, list).
         Dim m As New RequisicionesManager()
-        m.RecalculatePercentage(lista, req)
+        m.RecalculatePercentage(req, lista)
         Assert.True(CBool(m._result), m._message)
         Assert.Equal(1540D, Convert.ToDecimal(Scalar("SELECT monto_total FROM ListaCompra WHERE id_ListaCompra = @p0", lista)))
         Assert.Equal(77D, Convert.ToDecimal(Scalar("SELECT porcentaje FROM ListaCompra WHERE id_ListaCompra = @p0", lista))) ' 12 of 14 * 90
