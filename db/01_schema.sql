@@ -191,7 +191,7 @@ CREATE TABLE requisicion_detalle (
   importe DECIMAL(18,2) NULL DEFAULT 0,
   importemx DECIMAL(18,2) NULL,
   motivo VARCHAR(500) NULL,
-  Descripcion VARCHAR(500) NULL,
+  Descripcion VARCHAR(500) NULL DEFAULT '',
   terminado_detalle INT NOT NULL DEFAULT 0,
   recibido INT NOT NULL DEFAULT 0,
   id_ListaCompra INT NOT NULL DEFAULT 0,
