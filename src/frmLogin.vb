@@ -54,6 +54,7 @@ Public Class frmLogin
 
     Private Sub frmLogin_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         abrirConexion()
+        ReSendFailedEmails()
         txtContraseña.UseSystemPasswordChar = True
         Dim tempFile As String = Path.Combine(Path.GetTempPath(), "params.txt")
         If File.Exists(tempFile) Then
