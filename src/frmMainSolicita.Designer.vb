@@ -20,7 +20,6 @@ Partial Class frmMainSolicita
         Me.lblUsuario = New System.Windows.Forms.Label()
         Me.btnNuevaRequisicion = New System.Windows.Forms.Button()
         Me.btnMisRequisiciones = New System.Windows.Forms.Button()
-        Me.btnEntregadas = New System.Windows.Forms.Button()
         Me.btnFirma = New System.Windows.Forms.Button()
         Me.btnSalir = New System.Windows.Forms.Button()
         Me.SuspendLayout()
@@ -50,17 +49,9 @@ Partial Class frmMainSolicita
         Me.btnMisRequisiciones.TabIndex = 2
         Me.btnMisRequisiciones.Text = "TUS REQUISICIONES"
         '
-        'btnEntregadas
-        '
-        Me.btnEntregadas.Location = New System.Drawing.Point(20, 155)
-        Me.btnEntregadas.Name = "btnEntregadas"
-        Me.btnEntregadas.Size = New System.Drawing.Size(360, 40)
-        Me.btnEntregadas.TabIndex = 3
-        Me.btnEntregadas.Text = "REQUISICIONES EN ALMACÉN / ENTREGADAS"
-        '
         'btnFirma
         '
-        Me.btnFirma.Location = New System.Drawing.Point(20, 205)
+        Me.btnFirma.Location = New System.Drawing.Point(20, 155)
         Me.btnFirma.Name = "btnFirma"
         Me.btnFirma.Size = New System.Drawing.Size(360, 40)
         Me.btnFirma.TabIndex = 4
@@ -68,7 +59,7 @@ Partial Class frmMainSolicita
         '
         'btnSalir
         '
-        Me.btnSalir.Location = New System.Drawing.Point(20, 255)
+        Me.btnSalir.Location = New System.Drawing.Point(20, 205)
         Me.btnSalir.Name = "btnSalir"
         Me.btnSalir.Size = New System.Drawing.Size(360, 40)
         Me.btnSalir.TabIndex = 5
@@ -78,11 +69,10 @@ Partial Class frmMainSolicita
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(400, 320)
+        Me.ClientSize = New System.Drawing.Size(400, 270)
         Me.Controls.Add(Me.lblUsuario)
         Me.Controls.Add(Me.btnNuevaRequisicion)
         Me.Controls.Add(Me.btnMisRequisiciones)
-        Me.Controls.Add(Me.btnEntregadas)
         Me.Controls.Add(Me.btnFirma)
         Me.Controls.Add(Me.btnSalir)
         Me.Name = "frmMainSolicita"
@@ -96,7 +86,6 @@ Partial Class frmMainSolicita
     Friend WithEvents lblUsuario As Label
     Friend WithEvents btnNuevaRequisicion As Button
     Friend WithEvents btnMisRequisiciones As Button
-    Friend WithEvents btnEntregadas As Button
     Friend WithEvents btnFirma As Button
     Friend WithEvents btnSalir As Button
 End Class

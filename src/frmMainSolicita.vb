@@ -23,11 +23,6 @@ Public Class frmMainSolicita
         Abrir(frmRequisicionesS)
     End Sub
 
-    Private Sub btnEntregadas_Click(sender As Object, e As EventArgs) Handles btnEntregadas.Click
-        opcSeleccionada = 7
-        Abrir(New frmRequisicionesV With {.Solicitante = True})
-    End Sub
-
     Private Sub btnFirma_Click(sender As Object, e As EventArgs) Handles btnFirma.Click
         Abrir(frmDibujarFirma)
     End Sub

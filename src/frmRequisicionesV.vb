@@ -2,12 +2,9 @@ Imports System.Data.SqlClient
 
 ''' <summary>
 ''' Requisitions of the status chosen in cmbFiltro (preselected from opcSeleccionada). Double-click
-''' sets idRequi and opens the form of that status: the V forms, or with Solicitante the user's
-''' own requisitions and the S forms.
+''' sets idRequi and opens the V form of that status.
 ''' </summary>
 Public Class frmRequisicionesV
-    Public Solicitante As Boolean = False
-
     Private Sub frmRequisicionesV_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim dt As New DataTable
         Dim da As New SqlDataAdapter("SELECT id_status, nombre_status FROM status_requisicion", conexion)
@@ -21,9 +18,8 @@ Public Class frmRequisicionesV
 
     Private Sub cargar_dgvRequisiciones()
         Dim dt As New DataTable
-        Dim da As New SqlDataAdapter("SELECT R.id_requi AS Folio, F.fecha_emision AS Emision, U.nombre_completo AS Solicitante, R.monto_aprobado AS Monto FROM requisicion R INNER JOIN fechas_requisicion F ON R.id_requi = F.id_requi INNER JOIN Usuarios U ON U.id_usuario = R.IdUserCreated WHERE R.status_requi = @status AND R.terminado = 1 AND (@usuario = 0 OR R.IdUserCreated = @usuario) ORDER BY R.id_requi DESC", conexion)
+        Dim da As New SqlDataAdapter("SELECT R.id_requi AS Folio, F.fecha_emision AS Emision, U.nombre_completo AS Solicitante, R.monto_aprobado AS Monto FROM requisicion R INNER JOIN fechas_requisicion F ON R.id_requi = F.id_requi INNER JOIN Usuarios U ON U.id_usuario = R.IdUserCreated WHERE R.status_requi = @status AND R.terminado = 1 ORDER BY R.id_requi DESC", conexion)
         da.SelectCommand.Parameters.AddWithValue("@status", If(cmbFiltro.SelectedValue, 0))
-        da.SelectCommand.Parameters.AddWithValue("@usuario", If(Solicitante, usuarioID, 0))
         da.Fill(dt)
         dgvRequisiciones.DataSource = dt
     End Sub
@@ -36,7 +32,7 @@ Public Class frmRequisicionesV
         If e.RowIndex < 0 Then Exit Sub
         idRequi = dgvRequisiciones.Rows(e.RowIndex).Cells("Folio").Value
         Dim frm As Form = Nothing
-        Select Case CInt(cmbFiltro.SelectedValue) + If(Solicitante, 100, 0)
+        Select Case CInt(cmbFiltro.SelectedValue)
             Case 1 : frm = frmRequiSolicitadaV
             Case 2 : frm = frmRequiRevisionV
             Case 3 : frm = FrmRequiAutorizadaV
@@ -44,9 +40,6 @@ Public Class frmRequisicionesV
             Case 6 : frm = frmRequiAlmacenV
             Case 7 : frm = frmRequiEntregadaV
             Case 8 : frm = frmRequiConcretadaV
-            Case 106 : frm = frmRequiAlmacenS
-            Case 107 : frm = frmRequiEntregadaS
-            Case 108 : frm = frmRequiConcretadas
             Case Else : Exit Sub
         End Select
         frm.ShowDialog()
