@@ -43,6 +43,8 @@ start_ftp() {
   mkdir -p "$FILES/Requisiciones/FOTOS PRODUCTOS" "$FILES/Facturas" "$FILES/REQUISICIONES/assets"
   cp -n "$here/src/Plantillas/OrdenCompra.xlsx" "$FILES/REQUISICIONES/assets/PlantillaOrdenCompra.xlsx"
   cp -n "$here/src/Plantillas/logo requisiciones.png" "$FILES/REQUISICIONES/assets/"
+  mkdir -p "$FILES/firmas"   # blank signatures of the sample users (db/03_data.sql)
+  for u in solicita autoriza compras almacen admin; do cp -n "$here/src/Plantillas/logo requisiciones.png" "$FILES/firmas/$u.png"; done
   pgrep -f "pyftpdlib -i 127.0.0.1" >/dev/null && return 0
   /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 2121 -w -d "$FILES" -u requis -P requis -r 30000-30009 >"$run/ftp.log" 2>&1 &
 }
