@@ -11,7 +11,9 @@ MYPORT=${REQUIS_MYSQL_PORT:-3307}
 sock="$run/mysql.sock"
 
 start_mariadb() {
-  if [ -S "$sock" ] && mariadb --socket="$sock" -uroot -e 'select 1' >/dev/null 2>&1; then return 0; fi
+  if [ -S "$sock" ] && mariadb --socket="$sock" -uroot -e 'select 1' >/dev/null 2>&1; then
+    [ "${REQUIS_RELOAD_DB:-0}" = 1 ] && load_db; return
+  fi
   if [ ! -d "$run/mysql/mysql" ]; then
     mariadb-install-db --no-defaults --user=root --datadir="$run/mysql" --auth-root-authentication-method=normal >"$run/mysql-install.log" 2>&1 || { cat "$run/mysql-install.log"; return 1; }
     fresh=1
