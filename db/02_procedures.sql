@@ -16,7 +16,7 @@ DELIMITER //
 -- ---------------------------------------------------------------- percentages of purchase lists
 -- Received share of a list: ROUND(SUM(cantidad_recibida) * 90 / SUM(cantidad)) plus 10 once the invoice is
 -- received (FacturaRecibida = 1); a line likewise. Lines reaching 100 go to status 6 (en almacen), or 7 when the
--- requester already took all of it. estatus = 1 marks a complete list. The requisition takes the average of its lists.
+-- requester already took all of it (closing a complete list, estatus = 1, is frmRecepcionPedido's). The requisition takes the average of its lists.
 -- Called after a pending quantity is cancelled (cantidad = cantidad_recibida); returns no rows.
 DROP PROCEDURE IF EXISTS SHOP_CalculatePercentageListaCompra //
 CREATE PROCEDURE SHOP_CalculatePercentageListaCompra(IN idListaCompraOriginal INT, IN idRequi INT)
@@ -34,7 +34,6 @@ BEGIN
      SET l.porcentaje = COALESCE((SELECT ROUND(SUM(d.cantidad_recibida) * 90 / NULLIF(SUM(d.cantidad), 0))
                                     FROM requisicion_detalle d WHERE d.id_ListaCompra = l.id_ListaCompra), 0) + 10 * l.FacturaRecibida
    WHERE l.id_ListaCompra = idListaCompraOriginal;
-  UPDATE ListaCompra SET estatus = IF(porcentaje >= 100, 1, 0) WHERE id_ListaCompra = idListaCompraOriginal;
   UPDATE requisicion r
      SET r.porcentaje = COALESCE((SELECT AVG(l.porcentaje) FROM ListaCompra l WHERE l.id_requisicion = r.id_requi), 0)
    WHERE r.id_requi = v_req;

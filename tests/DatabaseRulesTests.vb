@@ -163,7 +163,6 @@ Public Class DatabaseRulesTests
             cmd.ExecuteNonQuery()
         End Using
         Assert.Equal(100D, Convert.ToDecimal(Scalar("SELECT porcentaje FROM ListaCompra WHERE id_ListaCompra = @p0", lista)))
-        Assert.Equal(1, Convert.ToInt32(Scalar("SELECT estatus FROM ListaCompra WHERE id_ListaCompra = @p0", lista)))
         Assert.Equal(6, Convert.ToInt32(Scalar("SELECT status_partida FROM requisicion_detalle WHERE id_detalle = @p0", paper)))
         Assert.Equal(6, Convert.ToInt32(Scalar("SELECT status_partida FROM requisicion_detalle WHERE id_detalle = @p0", tool)))
         Assert.Equal(100D, Convert.ToDecimal(Scalar("SELECT porcentaje FROM requisicion WHERE id_requi = @p0", req)))
