@@ -59,8 +59,8 @@ start_smtp() {
     san=$(for h in $MAILHOSTS; do printf 'DNS:%s,' "$h"; done)
     openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=mail.empresa.example" \
       -addext "subjectAltName=${san%,}" -keyout "$run/smtp.key" -out "$run/smtp.pem" >/dev/null 2>&1
-    cert-sync --user "$run/smtp.pem" >/dev/null 2>&1 || cert-sync "$run/smtp.pem" >/dev/null 2>&1
   fi
+  cert-sync --user "$run/smtp.pem" >/dev/null 2>&1
   printf 'openssl_conf = c\n[c]\nssl_conf = s\n[s]\nsystem_default = d\n[d]\nCipherString = DEFAULT@SECLEVEL=0\nMinProtocol = TLSv1\n' > "$run/openssl.cnf"
   mkdir -p "$run/mail"
   pgrep -f "MailServer.dll" >/dev/null && return 0

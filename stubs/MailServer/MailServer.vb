@@ -21,8 +21,8 @@ Module MailServer
         Dim pem = X509Certificate2.CreateFromPemFile(args(1), args(2))
         Dim cert = X509CertificateLoader.LoadPkcs12(pem.Export(X509ContentType.Pfx), Nothing)
         Dim options = New SmtpServerOptionsBuilder().ServerName("mail.empresa.example").
-            Endpoint(Sub(b) b.Port(25).AllowUnsecureAuthentication(True).SupportedSslProtocols(Security.Authentication.SslProtocols.Tls Or Security.Authentication.SslProtocols.Tls12).Certificate(cert)).
-            Endpoint(Sub(b) b.Port(587).AllowUnsecureAuthentication(True).SupportedSslProtocols(Security.Authentication.SslProtocols.Tls Or Security.Authentication.SslProtocols.Tls12).Certificate(cert)).Build()
+            Endpoint(Sub(b) b.Endpoint(New System.Net.IPEndPoint(System.Net.IPAddress.Loopback, 25)).AllowUnsecureAuthentication(True).SupportedSslProtocols(Security.Authentication.SslProtocols.Tls Or Security.Authentication.SslProtocols.Tls12).Certificate(cert)).
+            Endpoint(Sub(b) b.Endpoint(New System.Net.IPEndPoint(System.Net.IPAddress.Loopback, 587)).AllowUnsecureAuthentication(True).SupportedSslProtocols(Security.Authentication.SslProtocols.Tls Or Security.Authentication.SslProtocols.Tls12).Certificate(cert)).Build()
         Dim services As New ComponentModel.ServiceProvider()
         services.Add(New EmlStore())
         services.Add(New AnyUser())
