@@ -722,7 +722,8 @@ Partial Public Class frmMainValida
     Private Sub TimePressedKey_Tick(sender As Object, e As EventArgs) Handles TimePressedKey.Tick
         ' The timer stops first, so each burst of key presses triggers DataGridClick only once.
         TimePressedKey.Stop()
-        DataGridClick()
+        ' An arrow key on an empty grid leaves no current row to show.
+        If dgvPartidas.CurrentRow IsNot Nothing Then DataGridClick()
     End Sub
 
     Private Sub Button11_Click(sender As Object, e As EventArgs)
