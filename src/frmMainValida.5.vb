@@ -145,10 +145,11 @@ Partial Public Class frmMainValida
         ' Recorrer las filas del DataGridView
         For Each row As DataGridViewRow In dgvPartidas.Rows
             ' Verificar que la fila no sea la fila nueva
-            If Not row.IsNewRow Then
-                ' Both cells must hold a value, because ToString on Nothing throws. IsRevision
-                ' text must convert to Boolean ("True"/"False" or a number), or the conversion
-                ' throws.
+            ' Under Mono, RowsAdded and CellValueChanged come while Rows.Add is still filling the
+            ' row, so a row counts once its last cell, IsRevision, holds a value.
+            If Not row.IsNewRow AndAlso row.Cells("IsRevision").Value IsNot Nothing Then
+                ' IsRevision text must convert to Boolean ("True"/"False" or a number), or the
+                ' conversion throws.
                 Dim estatus As String = row.Cells("Estatus").Value.ToString()
                 Dim isRevision As Boolean = row.Cells("IsRevision").Value.ToString()
 
