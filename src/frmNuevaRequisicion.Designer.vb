@@ -84,14 +84,14 @@ Partial Class frmNuevaRequisicion
         Me.Panel1.Controls.Add(Me.Label21)
         Me.Panel1.Location = New System.Drawing.Point(0, 0)
         Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(1340, 50)
+        Me.Panel1.Size = New System.Drawing.Size(1152, 50)
         Me.Panel1.TabIndex = 0
         '
         'PictureBox1
         '
-        Me.PictureBox1.Location = New System.Drawing.Point(12, 3)
+        Me.PictureBox1.Location = New System.Drawing.Point(10, 3)
         Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(113, 44)
+        Me.PictureBox1.Size = New System.Drawing.Size(97, 44)
         Me.PictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.PictureBox1.TabIndex = 0
         Me.PictureBox1.TabStop = False
@@ -101,9 +101,9 @@ Partial Class frmNuevaRequisicion
         Me.Label7.AutoSize = True
         Me.Label7.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label7.ForeColor = System.Drawing.Color.White
-        Me.Label7.Location = New System.Drawing.Point(150, 12)
+        Me.Label7.Location = New System.Drawing.Point(129, 12)
         Me.Label7.Name = "Label7"
-        Me.Label7.Size = New System.Drawing.Size(73, 24)
+        Me.Label7.Size = New System.Drawing.Size(63, 24)
         Me.Label7.TabIndex = 1
         Me.Label7.Text = "FOLIO:"
         '
@@ -112,7 +112,7 @@ Partial Class frmNuevaRequisicion
         Me.lblFolio.AutoSize = True
         Me.lblFolio.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblFolio.ForeColor = System.Drawing.Color.SaddleBrown
-        Me.lblFolio.Location = New System.Drawing.Point(230, 12)
+        Me.lblFolio.Location = New System.Drawing.Point(198, 12)
         Me.lblFolio.Name = "lblFolio"
         Me.lblFolio.Size = New System.Drawing.Size(54, 24)
         Me.lblFolio.TabIndex = 2
@@ -123,15 +123,15 @@ Partial Class frmNuevaRequisicion
         Me.Label12.AutoSize = True
         Me.Label12.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label12.ForeColor = System.Drawing.Color.White
-        Me.Label12.Location = New System.Drawing.Point(420, 15)
+        Me.Label12.Location = New System.Drawing.Point(361, 15)
         Me.Label12.Name = "Label12"
-        Me.Label12.Size = New System.Drawing.Size(111, 18)
+        Me.Label12.Size = New System.Drawing.Size(95, 18)
         Me.Label12.TabIndex = 3
         Me.Label12.Text = "Departamento"
         '
         'PictureBox5
         '
-        Me.PictureBox5.Location = New System.Drawing.Point(1090, 13)
+        Me.PictureBox5.Location = New System.Drawing.Point(890, 13)
         Me.PictureBox5.Name = "PictureBox5"
         Me.PictureBox5.Size = New System.Drawing.Size(42, 24)
         Me.PictureBox5.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
@@ -143,9 +143,9 @@ Partial Class frmNuevaRequisicion
         Me.Label21.AutoSize = True
         Me.Label21.Font = New System.Drawing.Font("Calibri", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label21.ForeColor = System.Drawing.Color.FromArgb(CType(CType(238, Byte), Integer), CType(CType(238, Byte), Integer), CType(CType(238, Byte), Integer))
-        Me.Label21.Location = New System.Drawing.Point(1140, 13)
+        Me.Label21.Location = New System.Drawing.Point(935, 13)
         Me.Label21.Name = "Label21"
-        Me.Label21.Size = New System.Drawing.Size(175, 23)
+        Me.Label21.Size = New System.Drawing.Size(150, 23)
         Me.Label21.TabIndex = 5
         Me.Label21.Text = "REQUISICION NUEVA"
         '
@@ -154,16 +154,16 @@ Partial Class frmNuevaRequisicion
         Me.Panel4.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(66, Byte), Integer), CType(CType(87, Byte), Integer))
         Me.Panel4.Location = New System.Drawing.Point(0, 50)
         Me.Panel4.Name = "Panel4"
-        Me.Panel4.Size = New System.Drawing.Size(1340, 12)
+        Me.Panel4.Size = New System.Drawing.Size(1152, 12)
         Me.Panel4.TabIndex = 1
         '
         'Label6
         '
         Me.Label6.AutoSize = True
         Me.Label6.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label6.Location = New System.Drawing.Point(12, 72)
+        Me.Label6.Location = New System.Drawing.Point(10, 72)
         Me.Label6.Name = "Label6"
-        Me.Label6.Size = New System.Drawing.Size(136, 13)
+        Me.Label6.Size = New System.Drawing.Size(117, 13)
         Me.Label6.TabIndex = 2
         Me.Label6.Text = "UNIDAD DE NEGOCIO"
         '
@@ -171,18 +171,18 @@ Partial Class frmNuevaRequisicion
         '
         Me.cbUnidadNegocio.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cbUnidadNegocio.FormattingEnabled = True
-        Me.cbUnidadNegocio.Location = New System.Drawing.Point(12, 88)
+        Me.cbUnidadNegocio.Location = New System.Drawing.Point(10, 88)
         Me.cbUnidadNegocio.Name = "cbUnidadNegocio"
-        Me.cbUnidadNegocio.Size = New System.Drawing.Size(300, 21)
+        Me.cbUnidadNegocio.Size = New System.Drawing.Size(258, 21)
         Me.cbUnidadNegocio.TabIndex = 3
         '
         'Label5
         '
         Me.Label5.AutoSize = True
         Me.Label5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label5.Location = New System.Drawing.Point(325, 72)
+        Me.Label5.Location = New System.Drawing.Point(280, 72)
         Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(76, 13)
+        Me.Label5.Size = New System.Drawing.Size(65, 13)
         Me.Label5.TabIndex = 4
         Me.Label5.Text = "PRIORIDAD"
         '
@@ -190,18 +190,18 @@ Partial Class frmNuevaRequisicion
         '
         Me.cbPrioridad.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cbPrioridad.FormattingEnabled = True
-        Me.cbPrioridad.Location = New System.Drawing.Point(325, 88)
+        Me.cbPrioridad.Location = New System.Drawing.Point(280, 88)
         Me.cbPrioridad.Name = "cbPrioridad"
-        Me.cbPrioridad.Size = New System.Drawing.Size(200, 21)
+        Me.cbPrioridad.Size = New System.Drawing.Size(172, 21)
         Me.cbPrioridad.TabIndex = 5
         '
         'Label8
         '
         Me.Label8.AutoSize = True
         Me.Label8.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label8.Location = New System.Drawing.Point(540, 72)
+        Me.Label8.Location = New System.Drawing.Point(464, 72)
         Me.Label8.Name = "Label8"
-        Me.Label8.Size = New System.Drawing.Size(151, 13)
+        Me.Label8.Size = New System.Drawing.Size(130, 13)
         Me.Label8.TabIndex = 6
         Me.Label8.Text = "SEGMENTO DE NEGOCIO"
         '
@@ -209,67 +209,67 @@ Partial Class frmNuevaRequisicion
         '
         Me.cbSegmentoNegocio.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cbSegmentoNegocio.FormattingEnabled = True
-        Me.cbSegmentoNegocio.Location = New System.Drawing.Point(540, 88)
+        Me.cbSegmentoNegocio.Location = New System.Drawing.Point(464, 88)
         Me.cbSegmentoNegocio.Name = "cbSegmentoNegocio"
-        Me.cbSegmentoNegocio.Size = New System.Drawing.Size(420, 21)
+        Me.cbSegmentoNegocio.Size = New System.Drawing.Size(361, 21)
         Me.cbSegmentoNegocio.TabIndex = 7
         '
         'Label16
         '
         Me.Label16.AutoSize = True
         Me.Label16.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label16.Location = New System.Drawing.Point(975, 72)
+        Me.Label16.Location = New System.Drawing.Point(838, 72)
         Me.Label16.Name = "Label16"
-        Me.Label16.Size = New System.Drawing.Size(170, 13)
+        Me.Label16.Size = New System.Drawing.Size(146, 13)
         Me.Label16.TabIndex = 8
         Me.Label16.Text = "FECHA DE ENTREGA ESTIMADA"
         '
         'dtpEntregaEstimada
         '
         Me.dtpEntregaEstimada.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
-        Me.dtpEntregaEstimada.Location = New System.Drawing.Point(975, 88)
+        Me.dtpEntregaEstimada.Location = New System.Drawing.Point(838, 88)
         Me.dtpEntregaEstimada.Name = "dtpEntregaEstimada"
-        Me.dtpEntregaEstimada.Size = New System.Drawing.Size(200, 20)
+        Me.dtpEntregaEstimada.Size = New System.Drawing.Size(172, 20)
         Me.dtpEntregaEstimada.TabIndex = 9
         '
         'Label2
         '
         Me.Label2.AutoSize = True
         Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label2.Location = New System.Drawing.Point(12, 120)
+        Me.Label2.Location = New System.Drawing.Point(10, 120)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(69, 13)
+        Me.Label2.Size = New System.Drawing.Size(59, 13)
         Me.Label2.TabIndex = 10
         Me.Label2.Text = "CANTIDAD"
         '
         'txtCantidad
         '
-        Me.txtCantidad.Location = New System.Drawing.Point(12, 136)
+        Me.txtCantidad.Location = New System.Drawing.Point(10, 136)
         Me.txtCantidad.Name = "txtCantidad"
-        Me.txtCantidad.Size = New System.Drawing.Size(70, 20)
+        Me.txtCantidad.Size = New System.Drawing.Size(60, 20)
         Me.txtCantidad.TabIndex = 11
         '
         'Label3
         '
         Me.Label3.AutoSize = True
         Me.Label3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label3.Location = New System.Drawing.Point(95, 120)
+        Me.Label3.Location = New System.Drawing.Point(82, 120)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(87, 13)
+        Me.Label3.Size = New System.Drawing.Size(75, 13)
         Me.Label3.TabIndex = 12
         Me.Label3.Text = "DESCRIPCIÓN"
         '
         'cmbDescripcionProducto
         '
         Me.cmbDescripcionProducto.FormattingEnabled = True
-        Me.cmbDescripcionProducto.Location = New System.Drawing.Point(95, 136)
+        Me.cmbDescripcionProducto.Location = New System.Drawing.Point(82, 136)
         Me.cmbDescripcionProducto.Name = "cmbDescripcionProducto"
-        Me.cmbDescripcionProducto.Size = New System.Drawing.Size(700, 21)
+        Me.cmbDescripcionProducto.Size = New System.Drawing.Size(602, 21)
         Me.cmbDescripcionProducto.TabIndex = 13
         '
         'Button7
         '
-        Me.Button7.Location = New System.Drawing.Point(800, 134)
+        Me.Button7.Location = New System.Drawing.Point(688, 134)
         Me.Button7.Name = "Button7"
         Me.Button7.Size = New System.Drawing.Size(32, 24)
         Me.Button7.TabIndex = 14
@@ -279,18 +279,18 @@ Partial Class frmNuevaRequisicion
         'Label14
         '
         Me.Label14.AutoSize = True
-        Me.Label14.Location = New System.Drawing.Point(95, 162)
+        Me.Label14.Location = New System.Drawing.Point(82, 162)
         Me.Label14.Name = "Label14"
-        Me.Label14.Size = New System.Drawing.Size(88, 13)
+        Me.Label14.Size = New System.Drawing.Size(76, 13)
         Me.Label14.TabIndex = 15
         Me.Label14.Text = "Stock disponible:"
         '
         'txtStockDisponible
         '
         Me.txtStockDisponible.AutoSize = True
-        Me.txtStockDisponible.Location = New System.Drawing.Point(190, 162)
+        Me.txtStockDisponible.Location = New System.Drawing.Point(180, 162)
         Me.txtStockDisponible.Name = "txtStockDisponible"
-        Me.txtStockDisponible.Size = New System.Drawing.Size(70, 13)
+        Me.txtStockDisponible.Size = New System.Drawing.Size(60, 13)
         Me.txtStockDisponible.TabIndex = 16
         Me.txtStockDisponible.Text = "0 disponibles"
         '
@@ -298,17 +298,17 @@ Partial Class frmNuevaRequisicion
         '
         Me.Label4.AutoSize = True
         Me.Label4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label4.Location = New System.Drawing.Point(12, 182)
+        Me.Label4.Location = New System.Drawing.Point(10, 182)
         Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(97, 13)
+        Me.Label4.Size = New System.Drawing.Size(83, 13)
         Me.Label4.TabIndex = 17
         Me.Label4.Text = "PARA / MOTIVO"
         '
         'txtMotivo
         '
-        Me.txtMotivo.Location = New System.Drawing.Point(12, 198)
+        Me.txtMotivo.Location = New System.Drawing.Point(10, 198)
         Me.txtMotivo.Name = "txtMotivo"
-        Me.txtMotivo.Size = New System.Drawing.Size(820, 40)
+        Me.txtMotivo.Size = New System.Drawing.Size(705, 40)
         Me.txtMotivo.TabIndex = 18
         Me.txtMotivo.Text = ""
         '
@@ -316,17 +316,17 @@ Partial Class frmNuevaRequisicion
         '
         Me.Label15.AutoSize = True
         Me.Label15.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label15.Location = New System.Drawing.Point(850, 124)
+        Me.Label15.Location = New System.Drawing.Point(731, 124)
         Me.Label15.Name = "Label15"
-        Me.Label15.Size = New System.Drawing.Size(125, 13)
+        Me.Label15.Size = New System.Drawing.Size(108, 13)
         Me.Label15.TabIndex = 19
         Me.Label15.Text = "AGREGAR ARCHIVOS"
         '
         'btnArchivosPartida
         '
-        Me.btnArchivosPartida.Location = New System.Drawing.Point(1180, 118)
+        Me.btnArchivosPartida.Location = New System.Drawing.Point(1015, 118)
         Me.btnArchivosPartida.Name = "btnArchivosPartida"
-        Me.btnArchivosPartida.Size = New System.Drawing.Size(150, 24)
+        Me.btnArchivosPartida.Size = New System.Drawing.Size(129, 24)
         Me.btnArchivosPartida.TabIndex = 20
         Me.btnArchivosPartida.Text = "Subir archivos..."
         Me.btnArchivosPartida.UseVisualStyleBackColor = True
@@ -337,20 +337,20 @@ Partial Class frmNuevaRequisicion
         Me.dgvFilesPartida.AllowUserToDeleteRows = False
         Me.dgvFilesPartida.BackgroundColor = System.Drawing.Color.White
         Me.dgvFilesPartida.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.dgvFilesPartida.Location = New System.Drawing.Point(850, 146)
+        Me.dgvFilesPartida.Location = New System.Drawing.Point(731, 146)
         Me.dgvFilesPartida.Name = "dgvFilesPartida"
         Me.dgvFilesPartida.ReadOnly = True
         Me.dgvFilesPartida.RowHeadersVisible = False
-        Me.dgvFilesPartida.Size = New System.Drawing.Size(480, 92)
+        Me.dgvFilesPartida.Size = New System.Drawing.Size(413, 92)
         Me.dgvFilesPartida.TabIndex = 21
         '
         'Button1
         '
         Me.Button1.BackColor = System.Drawing.Color.SeaGreen
         Me.Button1.ForeColor = System.Drawing.Color.White
-        Me.Button1.Location = New System.Drawing.Point(12, 246)
+        Me.Button1.Location = New System.Drawing.Point(10, 246)
         Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(400, 34)
+        Me.Button1.Size = New System.Drawing.Size(344, 34)
         Me.Button1.TabIndex = 22
         Me.Button1.Text = "AGREGAR"
         Me.Button1.UseVisualStyleBackColor = False
@@ -359,9 +359,9 @@ Partial Class frmNuevaRequisicion
         '
         Me.Button6.BackColor = System.Drawing.Color.IndianRed
         Me.Button6.ForeColor = System.Drawing.Color.White
-        Me.Button6.Location = New System.Drawing.Point(432, 246)
+        Me.Button6.Location = New System.Drawing.Point(372, 246)
         Me.Button6.Name = "Button6"
-        Me.Button6.Size = New System.Drawing.Size(400, 34)
+        Me.Button6.Size = New System.Drawing.Size(344, 34)
         Me.Button6.TabIndex = 23
         Me.Button6.Text = "QUITAR"
         Me.Button6.UseVisualStyleBackColor = False
@@ -373,21 +373,21 @@ Partial Class frmNuevaRequisicion
         Me.dgv_Detalle.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
         Me.dgv_Detalle.BackgroundColor = System.Drawing.Color.White
         Me.dgv_Detalle.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.dgv_Detalle.Location = New System.Drawing.Point(12, 288)
+        Me.dgv_Detalle.Location = New System.Drawing.Point(10, 288)
         Me.dgv_Detalle.MultiSelect = False
         Me.dgv_Detalle.Name = "dgv_Detalle"
         Me.dgv_Detalle.ReadOnly = True
         Me.dgv_Detalle.RowHeadersVisible = False
         Me.dgv_Detalle.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
-        Me.dgv_Detalle.Size = New System.Drawing.Size(1000, 220)
+        Me.dgv_Detalle.Size = New System.Drawing.Size(860, 220)
         Me.dgv_Detalle.TabIndex = 24
         '
         'PictureBox6
         '
         Me.PictureBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.PictureBox6.Location = New System.Drawing.Point(1020, 288)
+        Me.PictureBox6.Location = New System.Drawing.Point(877, 288)
         Me.PictureBox6.Name = "PictureBox6"
-        Me.PictureBox6.Size = New System.Drawing.Size(310, 220)
+        Me.PictureBox6.Size = New System.Drawing.Size(267, 220)
         Me.PictureBox6.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.PictureBox6.TabIndex = 25
         Me.PictureBox6.TabStop = False
@@ -396,28 +396,28 @@ Partial Class frmNuevaRequisicion
         '
         Me.Label13.AutoSize = True
         Me.Label13.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label13.Location = New System.Drawing.Point(12, 516)
+        Me.Label13.Location = New System.Drawing.Point(10, 516)
         Me.Label13.Name = "Label13"
-        Me.Label13.Size = New System.Drawing.Size(109, 13)
+        Me.Label13.Size = New System.Drawing.Size(94, 13)
         Me.Label13.TabIndex = 26
         Me.Label13.Text = "OBSERVACIONES"
         '
         'txtObservaciones
         '
-        Me.txtObservaciones.Location = New System.Drawing.Point(12, 532)
+        Me.txtObservaciones.Location = New System.Drawing.Point(10, 532)
         Me.txtObservaciones.Multiline = True
         Me.txtObservaciones.Name = "txtObservaciones"
         Me.txtObservaciones.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.txtObservaciones.Size = New System.Drawing.Size(640, 66)
+        Me.txtObservaciones.Size = New System.Drawing.Size(550, 66)
         Me.txtObservaciones.TabIndex = 27
         '
         'lblMessage
         '
         Me.lblMessage.AutoSize = True
         Me.lblMessage.ForeColor = System.Drawing.Color.DimGray
-        Me.lblMessage.Location = New System.Drawing.Point(12, 602)
+        Me.lblMessage.Location = New System.Drawing.Point(10, 602)
         Me.lblMessage.Name = "lblMessage"
-        Me.lblMessage.Size = New System.Drawing.Size(292, 13)
+        Me.lblMessage.Size = New System.Drawing.Size(251, 13)
         Me.lblMessage.TabIndex = 28
         Me.lblMessage.Text = "Las observaciones deben tener entre 10 y 255 caracteres."
         '
@@ -425,9 +425,9 @@ Partial Class frmNuevaRequisicion
         '
         Me.Label1.AutoSize = True
         Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label1.Location = New System.Drawing.Point(665, 516)
+        Me.Label1.Location = New System.Drawing.Point(572, 516)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(131, 13)
+        Me.Label1.Size = New System.Drawing.Size(113, 13)
         Me.Label1.TabIndex = 29
         Me.Label1.Text = "ARCHIVOS ADJUNTOS"
         '
@@ -437,19 +437,19 @@ Partial Class frmNuevaRequisicion
         Me.dgvMainArchivosPartida.AllowUserToDeleteRows = False
         Me.dgvMainArchivosPartida.BackgroundColor = System.Drawing.SystemColors.ButtonHighlight
         Me.dgvMainArchivosPartida.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.dgvMainArchivosPartida.Location = New System.Drawing.Point(665, 532)
+        Me.dgvMainArchivosPartida.Location = New System.Drawing.Point(572, 532)
         Me.dgvMainArchivosPartida.Name = "dgvMainArchivosPartida"
         Me.dgvMainArchivosPartida.ReadOnly = True
         Me.dgvMainArchivosPartida.RowHeadersVisible = False
-        Me.dgvMainArchivosPartida.Size = New System.Drawing.Size(347, 83)
+        Me.dgvMainArchivosPartida.Size = New System.Drawing.Size(298, 83)
         Me.dgvMainArchivosPartida.TabIndex = 30
         '
         'pbPartidaImagen
         '
         Me.pbPartidaImagen.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.pbPartidaImagen.Location = New System.Drawing.Point(1020, 516)
+        Me.pbPartidaImagen.Location = New System.Drawing.Point(877, 516)
         Me.pbPartidaImagen.Name = "pbPartidaImagen"
-        Me.pbPartidaImagen.Size = New System.Drawing.Size(310, 99)
+        Me.pbPartidaImagen.Size = New System.Drawing.Size(267, 99)
         Me.pbPartidaImagen.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.pbPartidaImagen.TabIndex = 31
         Me.pbPartidaImagen.TabStop = False
@@ -465,18 +465,18 @@ Partial Class frmNuevaRequisicion
         Me.GroupBox1.Controls.Add(Me.pctFirmaCompra)
         Me.GroupBox1.Controls.Add(Me.PictureBox4)
         Me.GroupBox1.Controls.Add(Me.Label11)
-        Me.GroupBox1.Location = New System.Drawing.Point(12, 622)
+        Me.GroupBox1.Location = New System.Drawing.Point(10, 622)
         Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.Size = New System.Drawing.Size(900, 74)
+        Me.GroupBox1.Size = New System.Drawing.Size(774, 74)
         Me.GroupBox1.TabIndex = 32
         Me.GroupBox1.TabStop = False
         Me.GroupBox1.Text = "Firmas"
         '
         'pctFirmaSolic
         '
-        Me.pctFirmaSolic.Location = New System.Drawing.Point(60, 14)
+        Me.pctFirmaSolic.Location = New System.Drawing.Point(52, 14)
         Me.pctFirmaSolic.Name = "pctFirmaSolic"
-        Me.pctFirmaSolic.Size = New System.Drawing.Size(185, 36)
+        Me.pctFirmaSolic.Size = New System.Drawing.Size(159, 36)
         Me.pctFirmaSolic.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.pctFirmaSolic.TabIndex = 0
         Me.pctFirmaSolic.TabStop = False
@@ -484,16 +484,16 @@ Partial Class frmNuevaRequisicion
         'PictureBox2
         '
         Me.PictureBox2.BackColor = System.Drawing.Color.Black
-        Me.PictureBox2.Location = New System.Drawing.Point(77, 52)
+        Me.PictureBox2.Location = New System.Drawing.Point(66, 52)
         Me.PictureBox2.Name = "PictureBox2"
-        Me.PictureBox2.Size = New System.Drawing.Size(151, 1)
+        Me.PictureBox2.Size = New System.Drawing.Size(130, 1)
         Me.PictureBox2.TabIndex = 1
         Me.PictureBox2.TabStop = False
         '
         'Label9
         '
         Me.Label9.AutoSize = True
-        Me.Label9.Location = New System.Drawing.Point(131, 55)
+        Me.Label9.Location = New System.Drawing.Point(113, 55)
         Me.Label9.Name = "Label9"
         Me.Label9.Size = New System.Drawing.Size(43, 13)
         Me.Label9.TabIndex = 2
@@ -501,9 +501,9 @@ Partial Class frmNuevaRequisicion
         '
         'pctFirmaAutori
         '
-        Me.pctFirmaAutori.Location = New System.Drawing.Point(357, 14)
+        Me.pctFirmaAutori.Location = New System.Drawing.Point(307, 14)
         Me.pctFirmaAutori.Name = "pctFirmaAutori"
-        Me.pctFirmaAutori.Size = New System.Drawing.Size(185, 36)
+        Me.pctFirmaAutori.Size = New System.Drawing.Size(159, 36)
         Me.pctFirmaAutori.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.pctFirmaAutori.TabIndex = 3
         Me.pctFirmaAutori.TabStop = False
@@ -511,16 +511,16 @@ Partial Class frmNuevaRequisicion
         'PictureBox3
         '
         Me.PictureBox3.BackColor = System.Drawing.Color.Black
-        Me.PictureBox3.Location = New System.Drawing.Point(374, 52)
+        Me.PictureBox3.Location = New System.Drawing.Point(322, 52)
         Me.PictureBox3.Name = "PictureBox3"
-        Me.PictureBox3.Size = New System.Drawing.Size(151, 1)
+        Me.PictureBox3.Size = New System.Drawing.Size(130, 1)
         Me.PictureBox3.TabIndex = 4
         Me.PictureBox3.TabStop = False
         '
         'Label10
         '
         Me.Label10.AutoSize = True
-        Me.Label10.Location = New System.Drawing.Point(427, 55)
+        Me.Label10.Location = New System.Drawing.Point(367, 55)
         Me.Label10.Name = "Label10"
         Me.Label10.Size = New System.Drawing.Size(45, 13)
         Me.Label10.TabIndex = 5
@@ -528,9 +528,9 @@ Partial Class frmNuevaRequisicion
         '
         'pctFirmaCompra
         '
-        Me.pctFirmaCompra.Location = New System.Drawing.Point(654, 14)
+        Me.pctFirmaCompra.Location = New System.Drawing.Point(562, 14)
         Me.pctFirmaCompra.Name = "pctFirmaCompra"
-        Me.pctFirmaCompra.Size = New System.Drawing.Size(185, 36)
+        Me.pctFirmaCompra.Size = New System.Drawing.Size(159, 36)
         Me.pctFirmaCompra.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.pctFirmaCompra.TabIndex = 6
         Me.pctFirmaCompra.TabStop = False
@@ -538,16 +538,16 @@ Partial Class frmNuevaRequisicion
         'PictureBox4
         '
         Me.PictureBox4.BackColor = System.Drawing.Color.Black
-        Me.PictureBox4.Location = New System.Drawing.Point(671, 52)
+        Me.PictureBox4.Location = New System.Drawing.Point(577, 52)
         Me.PictureBox4.Name = "PictureBox4"
-        Me.PictureBox4.Size = New System.Drawing.Size(151, 1)
+        Me.PictureBox4.Size = New System.Drawing.Size(130, 1)
         Me.PictureBox4.TabIndex = 7
         Me.PictureBox4.TabStop = False
         '
         'Label11
         '
         Me.Label11.AutoSize = True
-        Me.Label11.Location = New System.Drawing.Point(724, 55)
+        Me.Label11.Location = New System.Drawing.Point(623, 55)
         Me.Label11.Name = "Label11"
         Me.Label11.Size = New System.Drawing.Size(48, 13)
         Me.Label11.TabIndex = 8
@@ -558,9 +558,9 @@ Partial Class frmNuevaRequisicion
         Me.Button2.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(66, Byte), Integer), CType(CType(87, Byte), Integer))
         Me.Button2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button2.ForeColor = System.Drawing.Color.White
-        Me.Button2.Location = New System.Drawing.Point(930, 630)
+        Me.Button2.Location = New System.Drawing.Point(800, 630)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(400, 60)
+        Me.Button2.Size = New System.Drawing.Size(344, 60)
         Me.Button2.TabIndex = 33
         Me.Button2.Text = "GUARDAR REQUISICION"
         Me.Button2.UseVisualStyleBackColor = False
@@ -574,7 +574,7 @@ Partial Class frmNuevaRequisicion
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
-        Me.ClientSize = New System.Drawing.Size(1340, 700)
+        Me.ClientSize = New System.Drawing.Size(1152, 700)
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.pbPartidaImagen)
