@@ -11,7 +11,9 @@ MYPORT=${REQUIS_MYSQL_PORT:-3307}
 sock="$run/mysql.sock"
 
 start_mariadb() {
-  if [ -S "$sock" ] && mariadb --socket="$sock" -uroot -e 'select 1' >/dev/null 2>&1; then return 0; fi
+  if [ -S "$sock" ] && mariadb --socket="$sock" -uroot -e 'select 1' >/dev/null 2>&1; then
+    [ "${REQUIS_RELOAD_DB:-0}" = 1 ] && load_db; return
+  fi
   if [ ! -d "$run/mysql/mysql" ]; then
     mariadb-install-db --no-defaults --user=root --datadir="$run/mysql" --auth-root-authentication-method=normal >"$run/mysql-install.log" 2>&1 || { cat "$run/mysql-install.log"; return 1; }
     fresh=1
@@ -43,6 +45,8 @@ start_ftp() {
   mkdir -p "$FILES/Requisiciones/FOTOS PRODUCTOS" "$FILES/Facturas" "$FILES/REQUISICIONES/assets"
   cp -n "$here/src/Plantillas/OrdenCompra.xlsx" "$FILES/REQUISICIONES/assets/PlantillaOrdenCompra.xlsx"
   cp -n "$here/src/Plantillas/logo requisiciones.png" "$FILES/REQUISICIONES/assets/"
+  mkdir -p "$FILES/firmas"   # blank signatures of the sample users (db/03_data.sql)
+  for u in solicita autoriza compras almacen admin; do cp -n "$here/src/Plantillas/logo requisiciones.png" "$FILES/firmas/$u.png"; done
   pgrep -f "pyftpdlib -i 127.0.0.1" >/dev/null && return 0
   /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 2121 -w -d "$FILES" -u requis -P requis -r 30000-30009 >"$run/ftp.log" 2>&1 &
 }
