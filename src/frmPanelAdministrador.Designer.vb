@@ -18,7 +18,7 @@ Partial Class frmPanelAdministrador
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.lblUsuario = New System.Windows.Forms.Label()
-        Me.btnRequisiciones = New System.Windows.Forms.Button()
+        Me.btnSynContpaq = New System.Windows.Forms.Button()
         Me.btnProductos = New System.Windows.Forms.Button()
         Me.btnVerificarProductos = New System.Windows.Forms.Button()
         Me.btnCategorias = New System.Windows.Forms.Button()
@@ -37,13 +37,13 @@ Partial Class frmPanelAdministrador
         Me.lblUsuario.Text = "-"
         Me.lblUsuario.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Bold)
         '
-        'btnRequisiciones
+        'btnSynContpaq
         '
-        Me.btnRequisiciones.Location = New System.Drawing.Point(20, 55)
-        Me.btnRequisiciones.Name = "btnRequisiciones"
-        Me.btnRequisiciones.Size = New System.Drawing.Size(360, 40)
-        Me.btnRequisiciones.TabIndex = 1
-        Me.btnRequisiciones.Text = "REQUISICIONES"
+        Me.btnSynContpaq.Location = New System.Drawing.Point(20, 55)
+        Me.btnSynContpaq.Name = "btnSynContpaq"
+        Me.btnSynContpaq.Size = New System.Drawing.Size(360, 40)
+        Me.btnSynContpaq.TabIndex = 1
+        Me.btnSynContpaq.Text = "SINCRONIZAR COMPRAS CONTPAQi"
         '
         'btnProductos
         '
@@ -107,7 +107,7 @@ Partial Class frmPanelAdministrador
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(400, 470)
         Me.Controls.Add(Me.lblUsuario)
-        Me.Controls.Add(Me.btnRequisiciones)
+        Me.Controls.Add(Me.btnSynContpaq)
         Me.Controls.Add(Me.btnProductos)
         Me.Controls.Add(Me.btnVerificarProductos)
         Me.Controls.Add(Me.btnCategorias)
@@ -124,7 +124,7 @@ Partial Class frmPanelAdministrador
     End Sub
 
     Friend WithEvents lblUsuario As Label
-    Friend WithEvents btnRequisiciones As Button
+    Friend WithEvents btnSynContpaq As Button
     Friend WithEvents btnProductos As Button
     Friend WithEvents btnVerificarProductos As Button
     Friend WithEvents btnCategorias As Button

@@ -15,9 +15,9 @@ Public Class frmPanelAdministrador
         End Try
     End Sub
 
-    Private Sub btnRequisiciones_Click(sender As Object, e As EventArgs) Handles btnRequisiciones.Click
-        opcSeleccionada = 1
-        Abrir(frmRequisicionesV)
+    Private Sub btnSynContpaq_Click(sender As Object, e As EventArgs) Handles btnSynContpaq.Click
+        IISingleLista = False
+        Abrir(frmSynContpaq)
     End Sub
 
     Private Sub btnProductos_Click(sender As Object, e As EventArgs) Handles btnProductos.Click
