@@ -118,7 +118,7 @@ CREATE TABLE productos (
   id_producto INT AUTO_INCREMENT PRIMARY KEY,
   prod_codigo VARCHAR(50) NULL,
   prod_nombre VARCHAR(255) NOT NULL,
-  prod_foto VARCHAR(255) NULL,
+  prod_foto VARCHAR(255) NULL DEFAULT '',
   prod_preciocompra DECIMAL(18,4) NULL,
   prod_stock INT NULL,
   prod_stockminimo VARCHAR(20) NULL,
@@ -214,7 +214,7 @@ CREATE TABLE requisicion_detalle (
   IdEco INT NULL,
   idOrdenServicio INT NULL,
   IsRevision TINYINT(1) NOT NULL DEFAULT 0,
-  RevisionCommentary VARCHAR(500) NULL,
+  RevisionCommentary VARCHAR(500) NULL DEFAULT '',
   RevisionTime DATETIME NULL,
   IdUserRevision INT NULL
 );

@@ -80,13 +80,13 @@ INSERT INTO Producto_SubCategorias (id_ProductoSubCategoria, Nombre, Descripcion
 INSERT INTO productos (id_producto, prod_codigo, prod_nombre, prod_foto, prod_preciocompra, prod_stock, prod_stockminimo,
   prod_stockmaximo, prod_marca, id_unidad, id_proveedor, prod_modelo, prod_descripcion, prod_nuevo, id_categoriaProducto,
   id_SubCategoria, IdUsuarioCreo, idTipoGiroNegocio, tipoArticulo, clasificacion, CCODIGOPRODUCTO) VALUES
- (1, 'PAP-HOJ-001', 'HOJAS BLANCAS CARTA', NULL, 120, 10, '5', '50', 0, 6, 1, 'CARTA', 'PAQUETE 500 HOJAS', NULL, 1, 1, 5, 1, 'ARTICULO', 'GENERAL', 'PAP001'),
- (2, 'HER-MAN-001', 'DESARMADOR PLANO', NULL, 85, 4, '2', '10', 0, 1, 2, '1/4', 'DESARMADOR PLANO 1/4', NULL, 2, 2, 5, 1, 'ARTICULO', 'GENERAL', 'HER001'),
- (3, 'LIM-QUI-001', 'CLORO', NULL, 30, 20, '5', '40', 0, 4, 1, NULL, 'CLORO GALON', NULL, 4, 4, 5, 1, 'ARTICULO', 'GENERAL', 'LIM001'),
- (4, 'EMP-CAJ-001', 'CAJA DE CARTON AGUACATE', NULL, 12.5, 0, '100', '5000', 0, 1, 3, '10 KG', 'CAJA DE CARTON PARA 10 KG', NULL, 28, 5, 5, 1, 'ARTICULO', 'EMPAQUE', 'EMP001'),
- (5, 'PAP-HOJ-002', 'HOJAS BLANCAS OFICIO', NULL, 140, 0, '5', '50', 0, 6, 1, 'OFICIO', 'PAQUETE 500 HOJAS', NULL, 1, 1, 5, 2, 'ARTICULO', 'GENERAL', 'PAP002'),
- (6, 'REF-MOT-001', 'FILTRO DE ACEITE', NULL, 350, 2, '1', '6', 0, 1, 2, 'FA-100', 'FILTRO DE ACEITE MOTOR DIESEL', NULL, 3, 3, 5, 3, 'REFACCION', 'GENERAL', 'REF001'),
- (7, 'LIM-QUI-002', 'DETERGENTE', NULL, 45, 8, '2', '20', 0, 3, 1, NULL, 'DETERGENTE EN POLVO', NULL, 4, 4, 5, 4, 'ARTICULO', 'GENERAL', 'LIM002');
+ (1, 'PAP-HOJ-001', 'HOJAS BLANCAS CARTA', '', 120, 10, '5', '50', 0, 6, 1, 'CARTA', 'PAQUETE 500 HOJAS', NULL, 1, 1, 5, 1, 'ARTICULO', 'GENERAL', 'PAP001'),
+ (2, 'HER-MAN-001', 'DESARMADOR PLANO', '', 85, 4, '2', '10', 0, 1, 2, '1/4', 'DESARMADOR PLANO 1/4', NULL, 2, 2, 5, 1, 'ARTICULO', 'GENERAL', 'HER001'),
+ (3, 'LIM-QUI-001', 'CLORO', '', 30, 20, '5', '40', 0, 4, 1, NULL, 'CLORO GALON', NULL, 4, 4, 5, 1, 'ARTICULO', 'GENERAL', 'LIM001'),
+ (4, 'EMP-CAJ-001', 'CAJA DE CARTON AGUACATE', '', 12.5, 0, '100', '5000', 0, 1, 3, '10 KG', 'CAJA DE CARTON PARA 10 KG', NULL, 28, 5, 5, 1, 'ARTICULO', 'EMPAQUE', 'EMP001'),
+ (5, 'PAP-HOJ-002', 'HOJAS BLANCAS OFICIO', '', 140, 0, '5', '50', 0, 6, 1, 'OFICIO', 'PAQUETE 500 HOJAS', NULL, 1, 1, 5, 2, 'ARTICULO', 'GENERAL', 'PAP002'),
+ (6, 'REF-MOT-001', 'FILTRO DE ACEITE', '', 350, 2, '1', '6', 0, 1, 2, 'FA-100', 'FILTRO DE ACEITE MOTOR DIESEL', NULL, 3, 3, 5, 3, 'REFACCION', 'GENERAL', 'REF001'),
+ (7, 'LIM-QUI-002', 'DETERGENTE', '', 45, 8, '2', '20', 0, 3, 1, NULL, 'DETERGENTE EN POLVO', NULL, 4, 4, 5, 4, 'ARTICULO', 'GENERAL', 'LIM002');
 
 USE BD_RenveMex;
 
