@@ -21,6 +21,8 @@ Module Modulo
     Public Sub abrirConexion()
         conexion = New SqlClient.SqlConnection(ConfigurationManager.ConnectionStrings("REQUISDb").ConnectionString) 'Aquí se asigna la conexión con el servidor y el nombre de la base de datos
         conexion.Open() 'Se abre la conexión
+        conexion1 = New SqlClient.SqlConnection(ConfigurationManager.ConnectionStrings("REQUISDb").ConnectionString)
+        conexion1.Open()
 
     End Sub
     'FUNCION PARA VALIDAR QUE EL USUARIO EXISTA

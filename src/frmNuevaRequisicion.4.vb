@@ -110,12 +110,12 @@ Partial Public Class frmNuevaRequisicion
 
     Private Sub dgv_Detalle_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Detalle.CellClick
         If dgv_Detalle.RowCount > 0 Then
-            Dim photoPath As String = dgv_Detalle.Rows(Me.dgv_Detalle.CurrentRow.Index).Cells(4).Value ' Assuming the photo path is stored in the fifth cell (index 4)
+            Dim photoPath As String = dgv_Detalle.Rows(Me.dgv_Detalle.CurrentRow.Index).Cells(5).Value ' The photo path is the sixth cell (index 5)
             ' Cell 0 holds the line id used to load that line's attachments.
             Dim idPartidaSeleccionada As Integer = dgv_Detalle.Rows(Me.dgv_Detalle.CurrentRow.Index).Cells(0).Value
 
             If Not String.IsNullOrEmpty(photoPath) Then
-                ' The photo path is stored in the fifth cell (index 4)
+                ' The photo path (cell 5) points at the product picture
                 PictureBox6.ImageLocation = photoPath
             Else
                 ' If there is no photo path, you can clear the PictureBox image or set it to null
