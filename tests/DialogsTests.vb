@@ -8,6 +8,20 @@ Public Class DialogsTests
         Return f.Controls.Find(nombre, True)(0)
     End Function
 
+    ' Clicks a button; a message box it opens is closed after 5 s, so a failing job cannot hang the run.
+    Private Shared Sub Clic(f As Form, boton As String)
+        Dim t As New Timer With {.Interval = 5000}
+        AddHandler t.Tick, Sub()
+                               t.Stop()
+                               For Each o In Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot f).ToList()
+                                   o.Close()
+                               Next
+                           End Sub
+        t.Start()
+        C(f, boton).PerformClick()
+        t.Dispose()
+    End Sub
+
     Private Shared Function Sql(texto As String) As Object
         Return New SqlCommand(texto, conexion).ExecuteScalar()
     End Function
@@ -25,7 +39,7 @@ Public Class DialogsTests
         Using f As New frmInsertarCantidad
             f.Show()
             C(f, "nudCantidad").Value = 4
-            C(f, "btnAceptar").PerformClick()
+            Clic(f, "btnAceptar")
             Assert.Equal(DialogResult.OK, f.DialogResult)
         End Using
         Assert.Equal(4D, CDec(Sql("SELECT cantidad_recibida FROM requisicion_detalle WHERE id_detalle = " & IIdRequisicionDetalle)))
@@ -39,7 +53,7 @@ Public Class DialogsTests
             f.Show()
             C(f, "txtNombre").Text = "PROVEEDOR PRUEBA DIALOGOS"
             C(f, "txtCiudad").Text = "URUAPAN"
-            C(f, "btnGuardar").PerformClick()
+            Clic(f, "btnGuardar")
         End Using
         Assert.Equal("URUAPAN", Sql("SELECT City FROM [BD_RenveMex].[dbo].[UTIL_Provider] WHERE ProviderName = 'PROVEEDOR PRUEBA DIALOGOS'"))
     End Sub
@@ -51,7 +65,7 @@ Public Class DialogsTests
         Using f As New frmElegirUnidadMedida(7, "DETERGENTE")
             f.Show()
             C(f, "cmbUnidad").SelectedValue = 3
-            C(f, "btnAceptar").PerformClick()
+            Clic(f, "btnAceptar")
             Assert.Equal(DialogResult.OK, f.DialogResult)
         End Using
         Assert.Equal(3, CInt(Sql("SELECT id_unidad FROM productos WHERE id_producto = 7")))
@@ -64,7 +78,7 @@ Public Class DialogsTests
         Using f As New calificarProveedor
             f.Show()
             C(f, "nudCalidad").Value = 6
-            C(f, "btnAceptar").PerformClick()
+            Clic(f, "btnAceptar")
             Assert.Equal(DialogResult.OK, f.DialogResult)
         End Using
         Assert.Equal(6.0, CDbl(Sql("SELECT EvaluationQuality FROM [BD_RenveMex].[dbo].[UTIL_Provider] WHERE Provider_ID = 2")))
@@ -77,7 +91,7 @@ Public Class DialogsTests
         usuarioID = 5
         Using f As New frmDibujarFirma
             f.Show()
-            C(f, "btnGuardar").PerformClick()
+            Clic(f, "btnGuardar")
             Assert.Equal(DialogResult.OK, f.DialogResult)
         End Using
         Dim ruta = Sql("SELECT firma_usuario FROM Usuarios WHERE id_usuario = 5").ToString
