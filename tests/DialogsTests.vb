@@ -44,6 +44,7 @@ Public Class DialogsTests
         End Using
         Assert.Equal(4D, CDec(Sql("SELECT cantidad_recibida FROM requisicion_detalle WHERE id_detalle = " & IIdRequisicionDetalle)))
         Assert.Equal(4D, CDec(Sql("SELECT historial_Cantidad FROM HistorialEntrega WHERE id_DetalleRequsicion = " & IIdRequisicionDetalle)))
+        Assert.Equal(36D, CDec(Sql("SELECT porcentaje FROM ListaCompra WHERE id_ListaCompra = " & lista)))
     End Sub
 
     <Fact>
