@@ -60,7 +60,9 @@ start_smtp() {
     openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=mail.empresa.example" \
       -addext "subjectAltName=${san%,}" -keyout "$run/smtp.key" -out "$run/smtp.pem" >/dev/null 2>&1
   fi
-  cert-sync --user "$run/smtp.pem" >/dev/null 2>&1
+  # Mono's store files a certificate under its subject's hash: a pass that replaces an older certificate of the
+  # same name can delete the new one with the old, so a second pass puts it back.
+  for _ in 1 2; do cert-sync --user "$run/smtp.pem" >/dev/null 2>&1; done
   printf 'openssl_conf = c\n[c]\nssl_conf = s\n[s]\nsystem_default = d\n[d]\nCipherString = DEFAULT@SECLEVEL=0\nMinProtocol = TLSv1\n' > "$run/openssl.cnf"
   mkdir -p "$run/mail"
   pgrep -f "MailServer.dll" >/dev/null && return 0
