@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Builds the program and its tests, starts the servers with a freshly loaded database and runs the
-# tests (tests/) with the xunit console runner under mono. Its last line reads "N passed, N failed".
+# tests (tests/) with the xunit console runner under mono (arguments go to the runner, e.g. -class X). Its last line reads "N passed, N failed".
 set -u
 here=$(cd "$(dirname "$0")/.." && pwd); cd "$here"
 mkdir -p .run
@@ -10,7 +10,7 @@ if ! dotnet build -nologo -v q tests/REQUISICIONES.Tests.vbproj -o .run/tests >.
 fi
 . scripts/env.sh
 runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-cd "$run/cwd" && timeout 1800 mono "$runner" "$here/.run/tests/REQUISICIONES.Tests.dll" -parallel none -noshadow 2>&1 | tee "$run/test.log"
+cd "$run/cwd" && timeout 1800 mono "$runner" "$here/.run/tests/REQUISICIONES.Tests.dll" -parallel none -noshadow "$@" 2>&1 | tee "$run/test.log"
 sum=$(grep -E "Total: [0-9]+" "$run/test.log" | tail -1)
 tot=$(echo "$sum" | sed -E 's/.*Total: ([0-9]+).*/\1/'); fail=$(echo "$sum" | sed -E 's/.*Failed: ([0-9]+).*/\1/')
 err=$(echo "$sum" | sed -E 's/.*Errors: ([0-9]+).*/\1/'); skip=$(echo "$sum" | sed -E 's/.*Skipped: ([0-9]+).*/\1/')
