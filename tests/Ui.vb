@@ -50,6 +50,11 @@ Friend Module Ui
         t.Start()
         Try
             inicio()
+            ' Windows opened without ShowDialog get their steps while the loop runs here.
+            Do While pasos.Count > 0 AndAlso errores.Count = 0 AndAlso Date.Now < limite
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
             Bombear()
         Catch ex As Exception
             errores.Add(ex)
