@@ -28,13 +28,13 @@ Public Class dashCompras
     ''' <summary>
     ''' Each filter change reseeds and reloads, so charts update without pressing the button.
     ''' </summary>
-    Private Sub chkStatusRequi_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub chkStatusRequi_SelectionChanged(sender As Object, e As RoutedEventArgs)
         Dim vm As dashboardViewModel = DirectCast(Me.DataContext, dashboardViewModel)
         vm.SeedData(0)
         vm.PageLoad()
     End Sub
 
-    Private Sub chkSegmentNegocio_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub chkSegmentNegocio_SelectionChanged(sender As Object, e As RoutedEventArgs)
         Dim vm As dashboardViewModel = DirectCast(Me.DataContext, dashboardViewModel)
         vm.SeedData(0)
         vm.PageLoad()
