@@ -570,6 +570,7 @@ BEGIN
 END //
 
 -- ---------------------------------------------------------------- suppliers
+-- Stand-in for BD_RenveMex, another system's database: reads its suppliers (UTIL_Provider).
 DROP PROCEDURE IF EXISTS FIN_GetProviders_Requi //
 CREATE PROCEDURE FIN_GetProviders_Requi(IN idUnidadNegocio INT, IN Provider_ID INT, IN Search VARCHAR(255))
 BEGIN
@@ -580,6 +581,7 @@ BEGIN
    ORDER BY p.ProviderName;
 END //
 
+-- Stand-in for BD_RenveMex, another system's database: adds a supplier to UTIL_Provider.
 DROP PROCEDURE IF EXISTS FIN_InsertProvider_Requi //
 CREATE PROCEDURE FIN_InsertProvider_Requi(IN ProviderName VARCHAR(255), IN RFC VARCHAR(20), IN Address VARCHAR(255), IN City VARCHAR(100),
   IN ContactName VARCHAR(150), IN RespondTime DOUBLE, IN EvaluationPrice DOUBLE, IN EvaluationQuality DOUBLE, IN IdUserCreated INT)
@@ -593,6 +595,7 @@ BEGIN
   END IF;
 END //
 
+-- Stand-in for BD_RenveMex, another system's database: changes a supplier of UTIL_Provider.
 DROP PROCEDURE IF EXISTS FIN_UpdateProvider_Requi //
 CREATE PROCEDURE FIN_UpdateProvider_Requi(IN Provider_ID INT, IN ProviderName VARCHAR(255), IN RFC VARCHAR(20), IN Address VARCHAR(255),
   IN City VARCHAR(100), IN ContactName VARCHAR(150), IN RespondTime DOUBLE, IN EvaluationPrice DOUBLE, IN EvaluationQuality DOUBLE, IN IdUserModified INT)
@@ -608,6 +611,7 @@ BEGIN
   END IF;
 END //
 
+-- Stand-in for BD_RenveMex, another system's database: disables a supplier of UTIL_Provider.
 DROP PROCEDURE IF EXISTS FIN_DisableProvider_Requi //
 CREATE PROCEDURE FIN_DisableProvider_Requi(IN Provider_ID INT, IN IdUserModified INT)
 BEGIN
@@ -631,6 +635,7 @@ BEGIN
 END //
 
 -- ---------------------------------------------------------------- invoices
+-- Stand-in for BD_RenveMex, another system's database: reads its supplier invoices (FIN_XML).
 -- Supplier invoices (BD_RenveMex.FIN_XML) that can be linked to a purchase list (those not linked to it yet).
 DROP PROCEDURE IF EXISTS FIN_GetFacturas_Requi //
 CREATE PROCEDURE FIN_GetFacturas_Requi(IN Search VARCHAR(255), IN IdListaCompra INT)
@@ -646,6 +651,7 @@ BEGIN
    ORDER BY x.DateFactura DESC, x.Xml_Id DESC;
 END //
 
+-- Stand-in for BD_RenveMex, another system's database: reads its supplier invoices (FIN_XML).
 -- External / service invoices (unit 4): every invoice, same columns.
 DROP PROCEDURE IF EXISTS FIN_GetFacturasExterno //
 CREATE PROCEDURE FIN_GetFacturasExterno(IN Search VARCHAR(255))
@@ -653,6 +659,7 @@ BEGIN
   CALL FIN_GetFacturas_Requi(Search, NULL);
 END //
 
+-- Stand-in for BD_RenveMex, another system's database: checks the invoice in its FIN_XML (the link itself is REQUISDb's).
 -- Links an invoice to a purchase list.
 DROP PROCEDURE IF EXISTS FIN_MultipleFacturaRelate //
 CREATE PROCEDURE FIN_MultipleFacturaRelate(IN Xml_Id INT, IN id_ListaCompra INT, IN IdUserCreated INT)
@@ -687,6 +694,7 @@ BEGIN
   END IF;
 END //
 
+-- Stand-in for BD_RenveMex, another system's database: reads its stored files (UTIL_File).
 -- File of a stored document group (invoice PDF or XML).
 DROP PROCEDURE IF EXISTS UTIL_GetFiles_Requi //
 CREATE PROCEDURE UTIL_GetFiles_Requi(IN GroupFile_ID INT, IN Extension VARCHAR(10))
@@ -924,12 +932,14 @@ END //
 -- ---------------------------------------------------------------- CONTPAQi (Comercial) stand-ins
 -- No CONTPAQi company database here: currencies and warehouses are the fixed ones of the company, the supplier's
 -- code in CONTPAQi is its Provider_ID.
+-- Stand-in for CONTPAQi Comercial, the accounting program's company database: its currencies.
 DROP PROCEDURE IF EXISTS PAQ_GetMonedas //
 CREATE PROCEDURE PAQ_GetMonedas(IN IdUnidadNegocio INT)
 BEGIN
   SELECT id_moneda AS CIDMONEDA, nombre_moneda AS CNOMBREMONEDA FROM moneda ORDER BY id_moneda;
 END //
 
+-- Stand-in for CONTPAQi Comercial, the accounting program's company database: its warehouses.
 DROP PROCEDURE IF EXISTS PAQ_GetAlmacenes //
 CREATE PROCEDURE PAQ_GetAlmacenes(IN IdUnidadNegocio INT)
 BEGIN
@@ -937,6 +947,7 @@ BEGIN
   UNION ALL SELECT '2', 'ALMACEN MATERIAL EMPAQUE';
 END //
 
+-- Stand-in for CONTPAQi Comercial, the accounting program's company database: a supplier's code.
 DROP PROCEDURE IF EXISTS PAQ_GetCodigoProveedor //
 CREATE PROCEDURE PAQ_GetCodigoProveedor(IN IdProveedor INT, IN IdUnidadNegocio INT)
 BEGIN
@@ -944,6 +955,7 @@ BEGIN
     FROM BD_RenveMex.UTIL_Provider p WHERE p.Provider_ID = IdProveedor;
 END //
 
+-- Stand-in for CONTPAQi Comercial, the accounting program's company database: the series of its last purchase document.
 DROP PROCEDURE IF EXISTS PAQ_GetLastSerie //
 CREATE PROCEDURE PAQ_GetLastSerie(IN IdProveedor INT, IN IdUnidadNegocio INT)
 BEGIN
@@ -955,6 +967,7 @@ DELIMITER ;
 USE BD_TRM;
 DELIMITER //
 
+-- Stand-in for BD_TRM, the workshop system's database: its service orders.
 -- Workshop service orders. frmAsociarOrden hides the grid columns 1 to 17 by position, so the visible data
 -- (Taller, Eco, Servicio, ReporteFallas, TimeSpan) comes after 18 columns of identifiers and unused fields.
 DROP PROCEDURE IF EXISTS TRM_GetOrdenesServicio //
