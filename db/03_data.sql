@@ -53,7 +53,7 @@ INSERT INTO status_requisicion (id_status, nombre_status, tipo_almacen, tipo_aut
 
 INSERT INTO prioridad (id_prioridad, tipo_Prioridad) VALUES (1, 'NORMAL'), (2, 'URGENTE');
 
-INSERT INTO moneda (id_moneda, nombre_moneda, simbologia) VALUES (1, 'PESO MEXICANO', 'MXN'), (2, 'DOLAR AMERICANO', 'USD');
+INSERT INTO moneda (id_moneda, nombre_moneda, simbologia) VALUES (1, 'PESO MEXICANO - MXN', 'MXN'), (2, 'DOLAR AMERICANO - USD', 'USD');
 
 INSERT INTO TipoCambio (TasaCambio, fecha_tipoCambio) VALUES (17.5000, CURRENT_DATE);
 

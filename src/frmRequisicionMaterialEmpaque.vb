@@ -696,7 +696,7 @@ Public Class frmRequisicionMaterialEmpaque
         End If
 
         If cbTipoMoneda.SelectedItem IsNot Nothing Then
-            Dim moneda As String = cbTipoMoneda.SelectedItem.ToString()
+            Dim moneda As String = cbTipoMoneda.SelectedItem("nombre_moneda").ToString()
             If String.IsNullOrEmpty(txtTipoCambio.Text) And Not moneda.Equals("PESO MEXICANO - MXN") Then
                 errorMessage = "Tienes que especificar un tipo de cambio para monedas extranjeras."
                 isValid = False
@@ -1116,7 +1116,7 @@ Public Class frmRequisicionMaterialEmpaque
     Private Sub cbTipoMoneda_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbTipoMoneda.SelectedIndexChanged
         Try
             If cbTipoMoneda.SelectedItem IsNot Nothing Then
-                Dim moneda As String = cbTipoMoneda.SelectedItem.ToString()
+                Dim moneda As String = cbTipoMoneda.SelectedItem("nombre_moneda").ToString()
                 If moneda.Equals("PESO MEXICANO - MXN") Then
                     txtTipoCambio.Text = "1"
                     txtTipoCambio.Enabled = False

@@ -273,6 +273,7 @@ Public Class frmRequisicionesS
     ''' first lets the same button column instances be added again on every reload.
     ''' </summary>
     Private Sub Formato_dgvRequisiciones()
+        dgv_Requisiciones.CurrentCell = Nothing ' leave the clicked cell before its column goes (Mono's grid fails otherwise)
         dgv_Requisiciones.Columns.Clear()
         dgv_Requisiciones.Columns.Add("estado", "")
         dgv_Requisiciones.Columns.Add("ID", "ID")
@@ -1004,9 +1005,10 @@ Public Class frmRequisicionesS
     End Sub
 
     Private Sub dgv_Requisiciones_CurrentCellChanged(sender As Object, e As EventArgs) Handles dgv_Requisiciones.CurrentCellChanged
-        ' CurrentCell becomes Nothing while columns are cleared and rebuilt; the guard keeps the
+        ' CurrentCell becomes Nothing while columns are cleared and rebuilt, and under Mono a row
+        ' becomes current inside Rows.Add before its cells hold the folio; the guard keeps the
         ' detail load from reading a row that does not exist.
-        If Me.dgv_Requisiciones.CurrentCell Is Nothing Then Exit Sub
+        If Me.dgv_Requisiciones.CurrentCell Is Nothing OrElse Me.dgv_Requisiciones.CurrentRow.Cells(1).Value Is Nothing Then Exit Sub
         If dgv_Requisiciones.RowCount <> 0 Then
             formato_DgvDetalle()
             cargar_dgvDetalle()
