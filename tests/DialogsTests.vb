@@ -60,19 +60,6 @@ Public Class DialogsTests
     End Sub
 
     <Fact>
-    Public Sub ElegirUnidadMedidaSetsProductUnit()
-        abrirConexion()
-        Sql("UPDATE productos SET id_unidad = NULL WHERE id_producto = 7")
-        Using f As New frmElegirUnidadMedida(7, "DETERGENTE")
-            f.Show()
-            C(f, "cmbUnidad").SelectedValue = 3
-            Clic(f, "btnAceptar")
-            Assert.Equal(DialogResult.OK, f.DialogResult)
-        End Using
-        Assert.Equal(3, CInt(Sql("SELECT id_unidad FROM productos WHERE id_producto = 7")))
-    End Sub
-
-    <Fact>
     Public Sub CalificarProveedorRatesAndConcludes()
         idRequi = NuevaRequisicion()
         idProveedor = 2
@@ -84,18 +71,5 @@ Public Class DialogsTests
         End Using
         Assert.Equal(6.0, CDbl(Sql("SELECT EvaluationQuality FROM [BD_RenveMex].[dbo].[UTIL_Provider] WHERE Provider_ID = 2")))
         Assert.Equal(1, CInt(Sql("SELECT calificada_solicita FROM requisicion WHERE status_requi = 8 AND id_requi = " & idRequi)))
-    End Sub
-
-    <Fact>
-    Public Sub DibujarFirmaStoresSignatureFile()
-        abrirConexion()
-        usuarioID = 5
-        Using f As New frmDibujarFirma
-            f.Show()
-            Clic(f, "btnGuardar")
-            Assert.Equal(DialogResult.OK, f.DialogResult)
-        End Using
-        Dim ruta = Sql("SELECT firma_usuario FROM Usuarios WHERE id_usuario = 5").ToString
-        Assert.True(IO.File.Exists(ConfigurationManager.AppSettings("FilePath") & ruta), ruta)
     End Sub
 End Class

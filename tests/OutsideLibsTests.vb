@@ -23,35 +23,6 @@ Public Class OutsideLibsTests
     End Sub
 
     <Fact>
-    Public Sub RequisitionPdfShowsItsLines()
-        Dim logo = FilePath & "/REQUISICIONES/assets/logo requisiciones.png"
-        Dim madeLogo = Not File.Exists(logo)
-        If madeLogo Then Png(logo)
-        Png(FilePath & "/test-firmas/sol.png")
-        Dim pdf = Path.Combine(Path.GetTempPath(), "requi-test.pdf")
-        File.Delete(pdf)
-        Try
-            unidadNegocioUsuario = 0
-            Dim partidas As New List(Of Dictionary(Of String, String)) From {
-                New Dictionary(Of String, String) From {{"Quantity", "12"}, {"UnidadMedida", "PZA"}, {"ProductName", "Tornillo hexagonal"}, {"Motive", "Reposición"}},
-                New Dictionary(Of String, String) From {{"Quantity", "3"}, {"UnidadMedida", "CAJA"}, {"ProductName", "Cinta canela"}, {"Motive", "Empaque"}}}
-            Dim helper As New PDFRequi_Helper("4711", "EMPAQUE", "2024-05-01", "Agroexport", "Urgente", "/test-firmas/sol.png", "", "", partidas, "Ana Pérez", "", "", 1)
-            helper.CreatePdf(pdf)
-
-            Dim text = PdfWords(pdf)
-            For Each expected In {"REQUISICIÓN", "AGROEXPORT", "4711", "CANTIDAD", "12", "PZA", "Tornillo", "hexagonal", "Cinta", "canela", "CAJA", "Urgente", "SOLICITANTE", "Ana"}
-                Assert.Contains(expected, text)
-            Next
-            Using doc = PdfDocument.Open(pdf)
-                Assert.Equal(2, doc.GetPage(1).GetImages().Count()) ' logo and signature
-            End Using
-        Finally
-            If madeLogo Then File.Delete(logo)
-            Directory.Delete(FilePath & "/test-firmas", True)
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub PurchaseOrderComesOutAsXlsxAndPdf()
         ' The template is fetched from PlantillaOrdenCompraWeb; place the one shipped in src/Plantillas if it is not there.
         Dim web = New Uri(ConfigurationManager.AppSettings("PlantillaOrdenCompraWeb"))

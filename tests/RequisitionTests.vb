@@ -71,9 +71,9 @@ Public Class RequisitionTests
                                               Clic(f, "Button2")
                                           End Sub)
             Paso(Of frmElegirUnidadMedida)(Sub(f)
-                                                 Control(Of ComboBox)(f, "cmbUnidad").SelectedValue = 3
-                                                 Clic(f, "btnAceptar")
-                                             End Sub)
+                                               Control(Of ComboBox)(f, "cmbUnidad").SelectedValue = 3
+                                               Clic(f, "btnAceptar")
+                                           End Sub)
             Ejecutar(Sub() Clic(m, "btnNuevaRequisicion"))
         End Using
         Assert.Equal(3, CInt(Valor("SELECT id_unidad FROM productos WHERE id_producto = @p0", producto)))
@@ -115,9 +115,9 @@ Public Class RequisitionTests
                                                         Clic(f, "btnSave")
                                                     End Sub)
             Paso(Of frmEditarPartida)(Sub(f)
-                                            f.txtCantidad.Text = "15"
-                                            Clic(f, "btnSave")
-                                        End Sub)
+                                          f.txtCantidad.Text = "15"
+                                          Clic(f, "btnSave")
+                                      End Sub)
             Ejecutar(Sub()
                          Control(Of CheckBox)(m, "CheckBoxTransito").Checked = True
                          ClicDerechoCelda(m.dgvPartidas, Fila(m.dgvPartidas, "id_partida", partida), 2)
@@ -150,9 +150,9 @@ Public Class RequisitionTests
         Dim folios As New List(Of Integer)
         Using m = Principal(Of frmMainSolicita)("solicita")
             Paso(Of frmRequisicionesS)(Sub(f)
-                                             folios.AddRange(f.dgv_Requisiciones.Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells(1).Value)))
-                                             f.Close()
-                                         End Sub)
+                                           folios.AddRange(f.dgv_Requisiciones.Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells(1).Value)))
+                                           f.Close()
+                                       End Sub)
             Ejecutar(Sub() Clic(m, "btnMisRequisiciones"))
         End Using
         Assert.Contains(folio, folios)
@@ -223,12 +223,12 @@ Public Class RequisitionTests
     Public Sub SignatureIsDrawnAndStored()
         Using m = Principal(Of frmMainAlmacen)("almacen")
             Paso(Of frmDibujarFirma)(Sub(f)
-                                           Dim raton = Sub(metodo As String, x As Integer)
-                                                           GetType(Control).GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.pctFirma, New Object() {New MouseEventArgs(MouseButtons.Left, 1, x, 40, 0)})
-                                                       End Sub
-                                           raton("OnMouseDown", 10) : raton("OnMouseMove", 90) : raton("OnMouseUp", 90)
-                                           Clic(f, "btnGuardar")
-                                       End Sub)
+                                         Dim raton = Sub(metodo As String, x As Integer)
+                                                         GetType(Control).GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.pctFirma, New Object() {New MouseEventArgs(MouseButtons.Left, 1, x, 40, 0)})
+                                                     End Sub
+                                         raton("OnMouseDown", 10) : raton("OnMouseMove", 90) : raton("OnMouseUp", 90)
+                                         Clic(f, "btnGuardar")
+                                     End Sub)
             Ejecutar(Sub() Clic(m, "Button2"))
         End Using
         Dim ruta = CStr(Valor("SELECT firma_usuario FROM Usuarios WHERE id_usuario = 4"))
@@ -277,20 +277,15 @@ Public Class RequisitionTests
             Luego(Of frmRequisicionMaterialEmpaque)(Sub(f)
                                                         folio = CInt(f.lblFolio.Text)
                                                         f.cbTipoMoneda.SelectedValue = 2
-                                                        f.txtTipoCambio.Text = ""
-                                                        f.txtCantidad.Text = "10"
-                                                        f.cmbDescripcionProducto.SelectedValue = 4
-                                                        f.txtPrecioUnitario.Text = "12"
-                                                        f.txtMotivo.Text = "CAJAS PARA EMPAQUE"
-                                                        Clic(f, "btnInsertarPartida")
-                                                        lineas.Add(f.dgv_Detalle.Rows.Count)
-                                                        f.txtTipoCambio.Text = "17"
-                                                        f.txtCantidad.Text = "10"
-                                                        f.cmbDescripcionProducto.SelectedValue = 4
-                                                        f.txtPrecioUnitario.Text = "12"
-                                                        f.txtMotivo.Text = "CAJAS PARA EMPAQUE"
-                                                        Clic(f, "btnInsertarPartida")
-                                                        lineas.Add(f.dgv_Detalle.Rows.Count)
+                                                        For Each tipoCambio In {"", "17"}
+                                                            f.txtTipoCambio.Text = tipoCambio
+                                                            f.txtCantidad.Text = "10"
+                                                            f.cmbDescripcionProducto.SelectedValue = 4
+                                                            f.txtPrecioUnitario.Text = "12"
+                                                            f.txtMotivo.Text = "CAJAS PARA EMPAQUE"
+                                                            Clic(f, "btnInsertarPartida")
+                                                            lineas.Add(f.dgv_Detalle.Rows.Count)
+                                                        Next
                                                         Clic(f, "btnSave")
                                                     End Sub)
             Ejecutar(Sub() Clic(m, "btnMaterialEmpaque"))
