@@ -15,6 +15,7 @@ Friend Module Ui
 
     Private ReadOnly pasos As New List(Of Paso)
     Private ReadOnly vistos As New HashSet(Of Form)
+    Private ReadOnly abiertas As New HashSet(Of Form)
     Private ReadOnly errores As New List(Of Exception)
     ''' <summary>Texts of the message boxes shown during the last Ejecutar.</summary>
     Public ReadOnly Mensajes As New List(Of String)
@@ -39,11 +40,14 @@ Friend Module Ui
         AddHandler t.Tick, Sub()
                                If enPaso Then Return
                                enPaso = True
+                               Dim accion As Action
                                Try
-                                   Avanzar(antes, limite)
+                                   accion = Avanzar(antes, limite)
                                Finally
                                    enPaso = False
                                End Try
+                               ' A step may open further windows: their steps run in its modal loop.
+                               If accion IsNot Nothing Then accion()
                            End Sub
         Dim alError As Threading.ThreadExceptionEventHandler = Sub(s, e) errores.Add(e.Exception)
         AddHandler Application.ThreadException, alError
@@ -61,6 +65,11 @@ Friend Module Ui
         Finally
             t.Stop() : t.Dispose()
             RemoveHandler Application.ThreadException, alError
+            ' Windows the job closed without disposing would fail in Mono's finalizer at the end of the run.
+            For Each f In abiertas.Where(Function(x) Not x.Visible AndAlso Not x.IsDisposed)
+                f.Dispose()
+            Next
+            abiertas.Clear()
         End Try
         Dim pendientes = pasos.Select(Function(p) If(p.Tipo Is Nothing, "mensaje '" & p.Texto & "'", p.Tipo.Name)).ToList()
         pasos.Clear()
@@ -79,30 +88,27 @@ Friend Module Ui
         Next
     End Sub
 
-    Private Sub Avanzar(antes As HashSet(Of Form), limite As Date)
+    ' The step to run now, if a window it waits for is shown.
+    Private Function Avanzar(antes As HashSet(Of Form), ByRef limite As Date) As Action
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
             If antes.Contains(f) OrElse vistos.Contains(f) OrElse Not f.Visible OrElse f.IsDisposed Then Continue For
+            If Not EsMensaje(f) Then abiertas.Add(f)
+            Dim paso = If(EsMensaje(f), Nothing, pasos.FirstOrDefault(Function(x) x.Tipo IsNot Nothing AndAlso x.Tipo.IsInstanceOfType(f)))
             If EsMensaje(f) Then
                 Dim texto = TextoMensaje(f)
-                vistos.Add(f) : Mensajes.Add(texto)
-                Dim p = pasos.FirstOrDefault(Function(x) x.Tipo Is Nothing AndAlso texto.Contains(x.Texto))
-                If p Is Nothing Then
-                    Pulsar(f, If(Boton(f, "OK") IsNot Nothing, "OK", "No"))
-                Else
-                    pasos.Remove(p) : p.Accion(f)
-                End If
-                Return
+                Mensajes.Add(texto)
+                paso = If(pasos.FirstOrDefault(Function(x) x.Tipo Is Nothing AndAlso texto.Contains(x.Texto)),
+                          New Paso With {.Accion = Sub(m) Pulsar(m, If(Boton(m, "OK") IsNot Nothing, "OK", "No"))})
             End If
-            Dim paso = pasos.FirstOrDefault(Function(x) x.Tipo IsNot Nothing AndAlso x.Tipo.IsInstanceOfType(f))
-            If paso IsNot Nothing Then
-                vistos.Add(f) : pasos.Remove(paso)
-                Try
-                    paso.Accion(f)
-                Catch ex As Exception
-                    errores.Add(ex)
-                End Try
-                Return
-            End If
+            If paso Is Nothing Then Continue For
+            vistos.Add(f) : pasos.Remove(paso)
+            Return Sub()
+                       Try
+                           paso.Accion(f)
+                       Catch ex As Exception
+                           errores.Add(ex)
+                       End Try
+                   End Sub
         Next
         If Date.Now > limite Then
             ' Nothing more will happen: close the dialogs the job left open so the test ends.
@@ -112,7 +118,8 @@ Friend Module Ui
                 f.DialogResult = DialogResult.Cancel
             Next
         End If
-    End Sub
+        Return Nothing
+    End Function
 
     Private Function EsMensaje(f As Form) As Boolean
         Return f.GetType().Name = "MessageBoxForm"
