@@ -326,7 +326,8 @@ END //
 -- Finishes a packaging-material requisition typed by the warehouse: it is authorized and validated at once, its
 -- lines (status 1, list 0) go into a new purchase list in transit (status 5) with the supplier, priority and
 -- warehouse code, and the main quotation record (archivos type 1, principal) carries supplier, currency, exchange
--- rate and promised date.
+-- rate and promised date. Each line gets its dates row (id_requi and id_requiDetalle), where reception stamps
+-- fecha_concretada.
 DROP PROCEDURE IF EXISTS SHOP_RequiMaterialEmpaque //
 CREATE PROCEDURE SHOP_RequiMaterialEmpaque(IN idRequi INT, IN IdUsuario INT, IN moneda INT, IN tipoCambio DOUBLE,
   IN IdProveedor INT, IN IdPrioridad INT, IN CodigoAlmacen VARCHAR(30))
@@ -371,8 +372,8 @@ BEGIN
            r.observacion_solicita = COALESCE(NULLIF(r.observacion_solicita, ''), 'MATERIAL EMPAQUE')
      WHERE r.id_requi = idRequi;
     DELETE FROM fechas_requisicion WHERE id_requi = idRequi;
-    INSERT INTO fechas_requisicion (id_requi, fecha_emision, fecha_revision, fecha_autorizacion, fecha_validacion, fecha_compras, entrega_estimada)
-    VALUES (idRequi, NOW(), NOW(), NOW(), NOW(), NOW(), v_entrega);
+    INSERT INTO fechas_requisicion (id_requi, id_requiDetalle, fecha_emision, fecha_revision, fecha_autorizacion, fecha_validacion, fecha_compras, entrega_estimada)
+    SELECT idRequi, id_detalle, NOW(), NOW(), NOW(), NOW(), NOW(), v_entrega FROM requisicion_detalle WHERE id_requi = idRequi;
     COMMIT;
     SELECT 1 AS Result, 'Requisicion de material de empaque guardada' AS SqlMessage, v_lista AS InsertedId;
   END IF;

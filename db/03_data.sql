@@ -97,14 +97,15 @@ INSERT INTO UTIL_Provider (Provider_ID, ProviderName, RFC, Address, City, Contac
 
 INSERT INTO TCambio (Fecha, Moneda, TipoCambio) VALUES (CURRENT_DATE, 'USD', 17.5000);
 
--- Two supplier invoices (CFDI) waiting to be linked to a purchase list, with their PDF.
+-- Two supplier invoices (CFDI) waiting to be linked to a purchase list, with their PDF (FileName inside the
+-- FacturasPath folder, where scripts/services.sh puts blank ones). Folios are numeric: frmAsociarOrden takes one as Integer.
 INSERT INTO UTIL_File (GroupFile_ID, FileName, Extension, IsActual) VALUES
- (1, 'Facturas/FAC-A100.pdf', '.pdf', 1), (1, 'Facturas/FAC-A100.xml', '.xml', 1),
- (2, 'Facturas/FAC-B200.pdf', '.pdf', 1), (2, 'Facturas/FAC-B200.xml', '.xml', 1);
+ (1, 'FAC-100.pdf', '.pdf', 1), (1, 'FAC-100.xml', '.xml', 1),
+ (2, 'FAC-200.pdf', '.pdf', 1), (2, 'FAC-200.xml', '.xml', 1);
 
 INSERT INTO FIN_XML (Xml_Id, UUID, Folio, DateFactura, Provider_ID, ProviderName, ProviderRFC, Empresa, Moneda, TotalMXN, TotalUSD, GroupFile_ID) VALUES
- (1, '11111111-1111-1111-1111-111111111111', 'A100', CURRENT_DATE, 1, 'PAPELERIA DEL CENTRO SA DE CV', 'PCE010101AAA', 'RENVEMEX URUAPAN', 'MXN', 1392.00, 0, 1),
- (2, '22222222-2222-2222-2222-222222222222', 'B200', CURRENT_DATE, 3, 'EMPAQUES DE MICHOACAN SA DE CV', 'EMI030303CCC', 'RENVEMEX URUAPAN', 'MXN', 14500.00, 0, 2);
+ (1, '11111111-1111-1111-1111-111111111111', '100', CURRENT_DATE, 1, 'PAPELERIA DEL CENTRO SA DE CV', 'PCE010101AAA', 'RENVEMEX URUAPAN', 'MXN', 1392.00, 0, 1),
+ (2, '22222222-2222-2222-2222-222222222222', '200', CURRENT_DATE, 3, 'EMPAQUES DE MICHOACAN SA DE CV', 'EMI030303CCC', 'RENVEMEX URUAPAN', 'MXN', 14500.00, 0, 2);
 
 INSERT INTO FIN_ConceptosXml (Xml_Id, NombreProductoSat, Cantidad, ValorUnitario, TotalMXN, TotalUSD) VALUES
  (1, 'HOJAS BLANCAS CARTA', 10, 120, 1392.00, 0),

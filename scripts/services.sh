@@ -47,6 +47,11 @@ start_ftp() {
   cp -n "$here/src/Plantillas/logo requisiciones.png" "$FILES/REQUISICIONES/assets/"
   mkdir -p "$FILES/firmas"   # blank signatures of the sample users (db/03_data.sql)
   for u in solicita autoriza compras almacen admin; do cp -n "$here/src/Plantillas/logo requisiciones.png" "$FILES/firmas/$u.png"; done
+  for f in FAC-100 FAC-200; do   # blank PDFs of the sample invoices (UTIL_File in db/03_data.sql, read through FacturasPath)
+    [ -f "$FILES/Facturas/$f.pdf" ] || printf '%s\n' '%PDF-1.4' '1 0 obj<</Type/Catalog/Pages 2 0 R>>endobj' '2 0 obj<</Type/Pages/Kids[3 0 R]/Count 1>>endobj' \
+      '3 0 obj<</Type/Page/Parent 2 0 R/MediaBox[0 0 612 792]>>endobj' xref '0 4' '0000000000 65535 f ' '0000000009 00000 n ' \
+      '0000000052 00000 n ' '0000000101 00000 n ' 'trailer<</Size 4/Root 1 0 R>>' startxref 164 '%%EOF' >"$FILES/Facturas/$f.pdf"
+  done
   pgrep -f "pyftpdlib -i 127.0.0.1" >/dev/null && return 0
   /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 2121 -w -d "$FILES" -u requis -P requis -r 30000-30009 >"$run/ftp.log" 2>&1 &
 }

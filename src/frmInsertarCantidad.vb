@@ -3,8 +3,9 @@ Imports System.Data.SqlClient
 ''' <summary>
 ''' Records a received quantity of the line Modulo.IIdRequisicionDetalle (set by
 ''' frmRecepcionPedido / RecepcionOrdenesCompra): adds it to cantidad_recibida, logs it in
-''' HistorialEntrega (read by frmHistorialEntregas) and recalculates the list and requisition
-''' percentages. The callers reload and check completion after OK.
+''' HistorialEntrega (read by frmHistorialEntregas) and recalculates the line, list and
+''' requisition percentages with SHOP_CalculatePercentageListaCompra. The callers reload and check
+''' completion after OK.
 ''' </summary>
 Public Class frmInsertarCantidad
     Private idLista, idRequiPartida As Integer
@@ -44,21 +45,10 @@ Public Class frmInsertarCantidad
             cmd.Parameters.AddWithValue("@id_detalle", IIdRequisicionDetalle)
             cmd.Parameters.AddWithValue("@id_lista", idLista)
             cmd.ExecuteNonQuery()
-            ' Same split as RecepcionOrdenesCompra: received quantity up to 90, the invoice 10; the
-            ' requisition gets the average of its lists. ListaCompra.estatus is left to the caller's
-            ' validarEntregaCompleta.
-            cmd = New SqlCommand("SELECT SUM(D.cantidad), SUM(D.cantidad_recibida), MAX(L.FacturaRecibida) FROM requisicion_detalle D INNER JOIN ListaCompra L ON L.id_ListaCompra = D.id_ListaCompra WHERE D.id_ListaCompra = @id_lista", conexion)
-            cmd.Parameters.AddWithValue("@id_lista", idLista)
-            Dim porcentaje As Integer = 0
-            Using dr As SqlDataReader = cmd.ExecuteReader()
-                If dr.Read() AndAlso Not IsDBNull(dr(0)) AndAlso dr(0) > 0 Then porcentaje = CInt(dr(1) * 90 / dr(0)) + If(dr(2) = 1, 10, 0)
-            End Using
-            cmd = New SqlCommand("UPDATE ListaCompra SET porcentaje = @porcentaje WHERE id_ListaCompra = @id_lista", conexion)
-            cmd.Parameters.AddWithValue("@porcentaje", porcentaje)
-            cmd.Parameters.AddWithValue("@id_lista", idLista)
-            cmd.ExecuteNonQuery()
-            cmd = New SqlCommand("UPDATE requisicion SET porcentaje = (SELECT AVG(porcentaje) FROM ListaCompra WHERE id_requisicion = @id_requi) WHERE id_requi = @id_requi", conexion)
-            cmd.Parameters.AddWithValue("@id_requi", idRequiPartida)
+            cmd = New SqlCommand("SHOP_CalculatePercentageListaCompra", conexion)
+            cmd.CommandType = CommandType.StoredProcedure
+            cmd.Parameters.AddWithValue("@idListaCompraOriginal", idLista)
+            cmd.Parameters.AddWithValue("@idRequi", idRequiPartida)
             cmd.ExecuteNonQuery()
             Me.DialogResult = DialogResult.OK
         Catch ex As Exception

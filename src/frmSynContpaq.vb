@@ -198,7 +198,7 @@ Public Class frmSynContpaq
 
             dgv_PartidasMov.DataSource = dt1
             dgv_PartidasMov.Columns("id_detalle").Visible = False
-            dgv_PartidasMov.Columns("Xml_Id").Visible = False
+            dgv_PartidasMov.Columns("Xml_ID").Visible = False
 
             'Fin cargar movimientos.
 
@@ -702,7 +702,7 @@ Public Class frmSynContpaq
             If Not row.IsNewRow Then
 
                 Dim IdPartida = Convert.ToInt32(row.Cells("id_detalle").Value)
-                Dim IdXml = Convert.ToBoolean(row.Cells("Xml_Id").Value)
+                Dim IdXml = Convert.ToBoolean(row.Cells("Xml_ID").Value)
 
                 Using sql As New SqlCommand("UPDATE requisicion_detalle
                     SET [IsCompraSyncContpaq] = 1

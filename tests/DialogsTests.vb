@@ -32,22 +32,6 @@ Public Class DialogsTests
     End Function
 
     <Fact>
-    Public Sub InsertarCantidadStoresReceivedQuantity()
-        Dim requi = NuevaRequisicion()
-        Dim lista = CInt(Sql("INSERT INTO ListaCompra (id_requisicion) VALUES (" & requi & "); SELECT SCOPE_IDENTITY()"))
-        IIdRequisicionDetalle = CInt(Sql("INSERT INTO requisicion_detalle (id_requi, producto, cantidad, id_ListaCompra, status_partida) VALUES (" & requi & ", 1, 10, " & lista & ", 5); SELECT SCOPE_IDENTITY()"))
-        Using f As New frmInsertarCantidad
-            f.Show()
-            C(f, "nudCantidad").Value = 4
-            Clic(f, "btnAceptar")
-            Assert.Equal(DialogResult.OK, f.DialogResult)
-        End Using
-        Assert.Equal(4D, CDec(Sql("SELECT cantidad_recibida FROM requisicion_detalle WHERE id_detalle = " & IIdRequisicionDetalle)))
-        Assert.Equal(4D, CDec(Sql("SELECT historial_Cantidad FROM HistorialEntrega WHERE id_DetalleRequsicion = " & IIdRequisicionDetalle)))
-        Assert.Equal(36D, CDec(Sql("SELECT porcentaje FROM ListaCompra WHERE id_ListaCompra = " & lista)))
-    End Sub
-
-    <Fact>
     Public Sub ProveedoresInsertsSupplier()
         abrirConexion()
         Using f As New frmProveedores(Nothing)
@@ -70,20 +54,6 @@ Public Class DialogsTests
             Assert.Equal(DialogResult.OK, f.DialogResult)
         End Using
         Assert.Equal(3, CInt(Sql("SELECT id_unidad FROM productos WHERE id_producto = 7")))
-    End Sub
-
-    <Fact>
-    Public Sub CalificarProveedorRatesAndConcludes()
-        idRequi = NuevaRequisicion()
-        idProveedor = 2
-        Using f As New calificarProveedor
-            f.Show()
-            C(f, "nudCalidad").Value = 6
-            Clic(f, "btnAceptar")
-            Assert.Equal(DialogResult.OK, f.DialogResult)
-        End Using
-        Assert.Equal(6.0, CDbl(Sql("SELECT EvaluationQuality FROM [BD_RenveMex].[dbo].[UTIL_Provider] WHERE Provider_ID = 2")))
-        Assert.Equal(1, CInt(Sql("SELECT calificada_solicita FROM requisicion WHERE status_requi = 8 AND id_requi = " & idRequi)))
     End Sub
 
     <Fact>

@@ -1,7 +1,8 @@
 Imports System.Data.SqlClient
 Imports System.Reflection
 
-' Warehouse jobs (type-4 user, frmMainAlmacen) that run through frmRecepcionPedido and frmCapturaObservacion.
+' Warehouse jobs (type-4 user, frmMainAlmacen) that run through frmRecepcionPedido (J38-J40, from the grid's
+' "Recepcion" button) and frmCapturaObservacion, then the percentage rules reception rests on.
 Public Class WarehouseJobsTests
 
     Private Shared Function Scalar(sql As String, ParamArray args() As Object) As Object
@@ -39,41 +40,116 @@ Public Class WarehouseJobsTests
         End Try
     End Sub
 
-    Private Shared Sub ValidarEntregaCompleta(idLista As Integer)
-        IId_ListaCompra = idLista
-        Using frm As New frmRecepcionPedido()
-            Dim m = GetType(frmRecepcionPedido).GetMethod("validarEntregaCompleta", BindingFlags.NonPublic Or BindingFlags.Instance)
-            AnsweringMessages(Sub() m.Invoke(frm, New Object() {Nothing}))
+    ' What the user does in the next window of type T, run once the driver's step has returned, so that the
+    ' windows and message boxes it opens get their own steps.
+    Private Shared Sub Luego(Of T As Form)(accion As Action(Of T))
+        Cuando(Of T)(Sub(f) f.BeginInvoke(Sub() accion(f)))
+    End Sub
+
+    ' A packaging-material requisition of the warehouse user saved as frmRequisicionMaterialEmpaque saves it
+    ' (RequisicionesManager.SaveRequiMaterialEmpaque): one purchase list in transit from supplier 3, warehouse 2, with a line of
+    ' boxes (product 4, $12.50) per quantity. Returns the requisition's folio.
+    Friend Shared Function RequisicionDeEmpaque(ParamArray cantidades() As Integer) As Integer
+        Dim folio = CInt(Valor("INSERT INTO requisicion (id_usuario, status_requi, terminado) VALUES (4, 1, 1); SELECT SCOPE_IDENTITY()"))
+        For Each c In cantidades
+            Valor("INSERT INTO requisicion_detalle (id_requi, producto, cantidad, precio_unitario, motivo, status_partida) VALUES (@p0, 4, @p1, 12.5, 'EMPAQUE', 1)", folio, c)
+        Next
+        Call New RequisicionesManager().SaveRequiMaterialEmpaque(folio, 4, 1, "2", 1, 3, 1)
+        Return folio
+    End Function
+
+    Friend Shared Function Lista(folio As Integer) As Integer
+        Return CInt(Valor("SELECT id_ListaCompra FROM ListaCompra WHERE id_requisicion = @p0", folio))
+    End Function
+
+    Private Shared Function Linea(folio As Integer, n As Integer, campo As String) As Object
+        Return Valor("SELECT " & campo & " FROM requisicion_detalle WHERE id_requi = @p0 ORDER BY id_detalle LIMIT 1 OFFSET " & n, folio)
+    End Function
+
+    ' J38's start: frmMainAlmacen, lines "En transito", the folio searched, "Recepcion" on its first line; then
+    ' what the user does there.
+    Friend Shared Sub Recepcion(folio As Integer, accion As Action(Of frmRecepcionPedido))
+        Using m = Principal(Of frmMainAlmacen)("almacen")
+            Control(Of CheckBox)(m, "CheckBoxTransito").Checked = True
+            Control(Of TextBox)(m, "txtBuscar").Text = CStr(folio)
+            Tecla(Control(Of TextBox)(m, "txtBuscar"), Keys.Enter)
+            Dim grid = Control(Of DataGridView)(m, "dgvPartidas")
+            Luego(Of frmRecepcionPedido)(Sub(f)
+                                             accion(f)
+                                             f.Close()
+                                         End Sub)
+            Ejecutar(Sub() ClicCelda(grid, 0, grid.Columns("btnInsertar").Index))
         End Using
     End Sub
 
-    ' J39: a list that reaches 100 % is closed, its lines get the reception date and their dates row fecha_concretada.
-    <Fact>
-    Public Sub ListAtHundredPercentIsClosedAndStamped()
-        abrirConexion()
-        usuarioRegistrado("almacen")
-        Dim idDetalle As Integer
-        Dim idLista = NewListaCompra(100, idDetalle)
-
-        ValidarEntregaCompleta(idLista)
-
-        Assert.Equal(1, CInt(Scalar("SELECT estatus FROM ListaCompra WHERE id_ListaCompra = @p0", idLista)))
-        Assert.False(IsDBNull(Scalar("SELECT fecha_recepcion FROM requisicion_detalle WHERE id_detalle = @p0", idDetalle)))
-        Assert.False(IsDBNull(Scalar("SELECT fecha_concretada FROM fechas_requisicion WHERE id_requiDetalle = @p0", idDetalle)))
+    ' J39 from its start: "Insertar" on line n of the list, the quantity typed and accepted.
+    Private Shared Sub Recibir(folio As Integer, n As Integer, cantidad As Integer)
+        Luego(Of frmInsertarCantidad)(Sub(f)
+                                          f.nudCantidad.Value = cantidad
+                                          f.txtComentarios.Text = "RECIBIDO EN ANDEN"
+                                          Clic(f, "btnAceptar")
+                                      End Sub)
+        Recepcion(folio, Sub(f) ClicCelda(f.DgvDetalle, n, 7))
     End Sub
 
-    ' J39: below 100 % the list stays open and nothing is stamped.
+    ' J38 (almacen, "Recepcion"): the requisition's purchase list with its supplier and delivered %, its lines
+    ' as received/ordered, and the delivery evidence with its path under FilePath.
     <Fact>
-    Public Sub ListBelowHundredPercentStaysOpen()
-        abrirConexion()
-        usuarioRegistrado("almacen")
-        Dim idDetalle As Integer
-        Dim idLista = NewListaCompra(90, idDetalle)
+    Public Sub ReceptionShowsListLinesAndEvidence()
+        Dim folio = RequisicionDeEmpaque(10)
+        Valor("INSERT INTO HistorialRecibaSolicitante (id_DetalleRequsicion, id_Lista, Historial_Cantidad, Comentarios, Ruta_Archivo) VALUES (@p0, @p1, 0, 'FOTO ENTREGA', '/evidencias/foto.png')", Linea(folio, 0, "id_detalle"), Lista(folio))
+        Dim vistas As New List(Of String)
+        Recepcion(folio, Sub(f)
+                             vistas.Add(f.dgvListaCompra.Rows(0).Cells(2).Value & " " & f.dgvListaCompra.Rows(0).Cells("pct").Value)
+                             vistas.Add(f.DgvDetalle.Rows(0).Cells(2).Value & " " & f.DgvDetalle.Rows(0).Cells(3).Value)
+                             vistas.Add(f.dgv_Archivos.Rows(0).Cells("TIPO").Value & " " & f.dgv_Archivos.Rows(0).Cells("RUTA").Value)
+                         End Sub)
+        Assert.Equal({"EMPAQUES DE MICHOACAN SA DE CV 0.00", "0/10.00 CAJA DE CARTON AGUACATE",
+                      "EVIDENCIA " & Configuration.ConfigurationManager.AppSettings("FilePath") & "/evidencias/foto.png"}, vistas)
+    End Sub
 
-        ValidarEntregaCompleta(idLista)
+    ' J39 (Recepcion, line "Insertar"): the whole quantity of a line whose invoice is in puts the line in the
+    ' warehouse (status 6, 100 %), logs the delivery, closes the list at 100 % and stamps fecha_concretada on
+    ' the packaging requisition's line.
+    <Fact>
+    Public Sub ReceivingWholeLineStoresItAndClosesList()
+        Dim folio = RequisicionDeEmpaque(10)
+        Valor("UPDATE ListaCompra SET FacturaRecibida = 1 WHERE id_ListaCompra = @p0", Lista(folio))
+        Recibir(folio, 0, 10)
+        Dim detalle = Linea(folio, 0, "id_detalle")
+        Assert.Contains("LISTA DE COMPRAS ENTREGADA COMPLETA", Mensajes)
+        Assert.Equal("10.00 6 100.00", Linea(folio, 0, "CONCAT(cantidad_recibida, ' ', status_partida, ' ', porcentaje)"))
+        Assert.Equal("10.00 RECIBIDO EN ANDEN", Valor("SELECT CONCAT(historial_Cantidad, ' ', Comentarios) FROM HistorialEntrega WHERE id_DetalleRequsicion = @p0", detalle))
+        Assert.Equal("100.00 1", Valor("SELECT CONCAT(porcentaje, ' ', estatus) FROM ListaCompra WHERE id_requisicion = @p0", folio))
+        Assert.False(IsDBNull(Valor("SELECT fecha_concretada FROM fechas_requisicion WHERE id_requiDetalle = @p0", detalle)))
+    End Sub
 
-        Assert.Equal(0, CInt(Scalar("SELECT estatus FROM ListaCompra WHERE id_ListaCompra = @p0", idLista)))
-        Assert.True(IsDBNull(Scalar("SELECT fecha_recepcion FROM requisicion_detalle WHERE id_detalle = @p0", idDetalle)))
+    ' J39 rules: without the invoice a whole line weighs 90, so it stays in transit; a part of a line weighs its
+    ' share of 90; the list takes the share of all it received and stays open below 100.
+    <Fact>
+    Public Sub BelowHundredLinesStayInTransitAndListOpen()
+        Dim folio = RequisicionDeEmpaque(10, 10)
+        Recibir(folio, 0, 10)
+        Recibir(folio, 1, 4)
+        Assert.Equal("5 90.00", Linea(folio, 0, "CONCAT(status_partida, ' ', porcentaje)"))
+        Assert.Equal("5 36.00", Linea(folio, 1, "CONCAT(status_partida, ' ', porcentaje)"))
+        Assert.Equal("63.00 0", Valor("SELECT CONCAT(porcentaje, ' ', estatus) FROM ListaCompra WHERE id_requisicion = @p0", folio))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(fecha_concretada) FROM fechas_requisicion WHERE id_requi = @p0", folio)))
+    End Sub
+
+    ' J40 (Recepcion, list column "Historial Entrega"): the deliveries of the list with product, quantity and comment.
+    <Fact>
+    Public Sub DeliveryHistoryListsReceivedQuantities()
+        Dim folio = RequisicionDeEmpaque(10)
+        Valor("INSERT INTO HistorialEntrega (id_DetalleRequsicion, id_lista, historial_Cantidad, Comentarios) VALUES (@p0, @p1, 3, 'PRIMERA ENTREGA')", Linea(folio, 0, "id_detalle"), Lista(folio))
+        Dim fila As String = Nothing
+        Luego(Of frmHistorialEntregas)(Sub(f)
+                                           Dim r = f.dgv_historialEntrega.Rows(0)
+                                           fila = r.Cells(3).Value & " " & r.Cells(5).Value & " " & r.Cells(6).Value & " " & r.Cells(7).Value
+                                           Clic(f, "Button1")
+                                       End Sub)
+        Recepcion(folio, Sub(f) ClicCelda(f.dgvListaCompra, 0, 10))
+        Assert.Equal(folio & " CAJA DE CARTON AGUACATE 3.00 PRIMERA ENTREGA", fila)
     End Sub
 
     ' J18: rejecting a requisition stamps fecha_revision on that requisition only.
