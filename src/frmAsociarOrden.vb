@@ -203,7 +203,7 @@ Public Class frmAsociarOrden
             If resultCode = 1 Then
                 ' The form closes only when the procedure reports 1; any other code leaves it open
                 ' so the user can change the data and retry.
-                MyBase.Dispose()
+                MyBase.Close() ' not Dispose: Mono's modal loop never ends for a form disposed inside it
 
             End If
 

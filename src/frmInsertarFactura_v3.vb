@@ -330,10 +330,11 @@ Public Class frmInsertarFactura_v3
         Return selected
     End Function
 
-    Private Sub dgvPartidas_CurrentCellDirtyStateChanged(sender As Object, e As EventArgs) Handles dgvPartidas.CurrentCellDirtyStateChanged
-        If dgvPartidas.IsCurrentCellDirty Then
+    Private Sub dgvPartidas_CurrentCellDirtyStateChanged(sender As Object, e As EventArgs) Handles dgvPartidas.CurrentCellDirtyStateChanged, dgvPartidas.CellContentClick
+        If dgvPartidas.IsCurrentCellDirty OrElse dgvPartidas.IsCurrentCellInEditMode Then
             ' Commits the checkbox on the click itself. Otherwise CellValueChanged would fire only
-            ' when the cell loses focus.
+            ' when the cell loses focus. Mono's grid ticks a checkbox without raising the dirty
+            ' state, so its content click commits it.
             dgvPartidas.CommitEdit(DataGridViewDataErrorContexts.Commit)
         End If
     End Sub
