@@ -139,8 +139,7 @@ Public Class InvoiceTests
     <Fact>
     Public Sub InvoiceAssociatedWithServiceOrder()
         Dim orden = CInt(Valor("INSERT INTO [BD_TRM].[dbo].[TRM_OrdenServicio] (Taller, idEco, Servicio, ReporteFallas) VALUES ('Taller', 2, 'CAMBIO DE LLANTAS', 'LLANTA PONCHADA'); SELECT SCOPE_IDENTITY()"))
-        Dim folioFactura As String = Nothing
-        Dim xml = Factura(folioFactura)
+        Dim xml = 2   ' the sample invoice of folio 200 (db/03_data.sql)
         Luego(Of frmInsertarFactura_v2)(Sub(f)
                                             ClicCelda(f.dgv_Facturas, Fila(f.dgv_Facturas, "Xml_Id", xml), f.dgv_Facturas.Columns("btnAsociarOrden").Index)
                                             f.Close()
@@ -154,7 +153,7 @@ Public Class InvoiceTests
         End Using
         Dim requi = Valor("SELECT id_requi FROM requisicion_detalle WHERE idOrdenServicio = @p0", orden)
         Assert.Equal("7 4 60", Valor("SELECT CONCAT(status_requi, ' ', id_unidadNegocio, ' ', (SELECT id_segmentoNegocio FROM requisicion_detalle WHERE id_requi = @p0)) FROM requisicion WHERE id_requi = @p0", requi))
-        Assert.Equal("6 10.00 " & xml, Valor("SELECT CONCAT(producto, ' ', cantidad, ' ', Xml_Id) FROM requisicion_detalle WHERE id_requi = @p0", requi))
+        Assert.Equal("6 1000.00 " & xml, Valor("SELECT CONCAT(producto, ' ', cantidad, ' ', Xml_Id) FROM requisicion_detalle WHERE id_requi = @p0", requi))
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM SHOP_FacturasAndOrdenCompra WHERE Xml_Id = @p0", xml)))
     End Sub
 End Class

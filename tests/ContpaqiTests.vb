@@ -1,0 +1,58 @@
+Imports System.IO
+Imports REQUISICIONES.Tests.WarehouseJobsTests
+
+' The CONTPAQi jobs: J56 (frmMainAlmacen "Sync Prods Comer.") and J57 (the admin panel's "SINCRONIZAR COMPRAS
+' CONTPAQi", frmSynContpaq), whose SDK stand-in (stubs/OutsideLibs/SDKCommer.vb) journals what it is sent.
+Public Class ContpaqiTests
+
+    ' What the user does in the next window of type T, run once the driver's step has returned, so that the
+    ' windows and message boxes it opens get their own steps.
+    Private Shared Sub Luego(Of T As Form)(accion As Action(Of T))
+        Cuando(Of T)(Sub(f) f.BeginInvoke(Sub() accion(f)))
+    End Sub
+
+    ' J56 (almacen, "Sync Prods Comer.", Yes): products of the user's business line without a CONTPAQi code get
+    ' their own code as CCODIGOPRODUCTO.
+    <Fact>
+    Public Sub ProductSyncGivesContpaqiCodes()
+        Dim codigo = "PAP-CAR-" & Date.Now.Ticks Mod 100000
+        Valor("INSERT INTO productos (prod_codigo, prod_nombre, id_unidad, id_categoriaProducto, idTipoGiroNegocio, CCODIGOPRODUCTO) VALUES (@p0, 'CARPETAS', 1, 1, 1, NULL)", codigo)
+        Using m = Principal(Of frmMainAlmacen)("almacen")
+            Responder("Yes", "continuar")
+            Responder("OK", "Productos sincronizados correctamente.")
+            Ejecutar(Sub() Clic(m, "Button4"))
+            Dim hasta = Date.Now.AddSeconds(10)
+            Do While m.LabelEspere.Visible AndAlso Date.Now < hasta   ' the label's 4 s, so nothing runs on the closed window
+                Bombear()
+            Loop
+        End Using
+        Assert.Equal(codigo, Valor("SELECT CCODIGOPRODUCTO FROM productos WHERE prod_codigo = @p0", codigo))
+    End Sub
+
+    ' J57 (admin, "SINCRONIZAR COMPRAS CONTPAQi", a pending packaging order clicked, "SINCRONIZAR"): the purchase
+    ' document and its movement are posted to CONTPAQi and the lines and the list are flagged as synced.
+    <Fact>
+    Public Sub PurchaseSyncPostsPackagingOrder()
+        Dim folio = RequisicionDeEmpaque(7)
+        Dim lista = WarehouseJobsTests.Lista(folio)
+        Valor("UPDATE ListaCompra SET FacturaRecibida = 1, Xml_Id = 2 WHERE id_ListaCompra = @p0", lista)   ' as J42 leaves it
+        Valor("UPDATE requisicion_detalle SET Xml_Id = 2 WHERE id_ListaCompra = @p0", lista)
+        Dim journal = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "contpaqi", "journal.tsv")
+        Dim antes = If(File.Exists(journal), File.ReadAllLines(journal).Length, 0)
+        Luego(Of frmSynContpaq)(Sub(f)
+                                    Dim g = f.dgvOrdenMaterial
+                                    ClicCelda(g, g.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("id_ListaCompra").Value) = lista).Index, g.Columns("orden_compra").Index)
+                                    Clic(f, "btnSyncSingle")
+                                    f.Close()
+                                End Sub)
+        Using m = Principal(Of frmPanelAdministrador)("admin")
+            Ejecutar(Sub() Clic(m, "btnSynContpaq"))
+        End Using
+        Assert.Contains("Compra capturada correctamente.", Mensajes)
+        Dim nuevas = File.ReadAllLines(journal).Skip(antes).Where(Function(l) Not l.StartsWith("#")).Select(Function(l) String.Join(" ", l.Split(ControlChars.Tab).Skip(1))).ToList()
+        Assert.Equal(2, nuevas.Count)
+        Assert.Matches("^DOC \d+ 102 OC 0 \d\d/\d\d/\d{4} P00003 1 ", nuevas(0))
+        Assert.Matches("^MOV \d+ \d+ EMP001 7 2 12\.5$", nuevas(1))
+        Assert.Equal("1 1", Valor("SELECT CONCAT(l.IsCompraSyncContpaq, ' ', MIN(d.IsCompraSyncContpaq)) FROM ListaCompra l JOIN requisicion_detalle d ON d.id_ListaCompra = l.id_ListaCompra WHERE l.id_ListaCompra = @p0 GROUP BY l.IsCompraSyncContpaq", lista))
+    End Sub
+End Class
