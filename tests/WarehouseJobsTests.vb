@@ -121,7 +121,7 @@ Public Class WarehouseJobsTests
         Assert.Equal("10.00 6 100.00", Linea(folio, 0, "CONCAT(cantidad_recibida, ' ', status_partida, ' ', porcentaje)"))
         Assert.Equal("10.00 RECIBIDO EN ANDEN", Valor("SELECT CONCAT(historial_Cantidad, ' ', Comentarios) FROM HistorialEntrega WHERE id_DetalleRequsicion = @p0", detalle))
         Assert.Equal("100.00 1", Valor("SELECT CONCAT(porcentaje, ' ', estatus) FROM ListaCompra WHERE id_requisicion = @p0", folio))
-        Assert.False(IsDBNull(Valor("SELECT fecha_concretada FROM fechas_requisicion WHERE id_requiDetalle = @p0", detalle)))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(fecha_concretada) FROM fechas_requisicion WHERE id_requiDetalle = @p0", detalle)))
     End Sub
 
     ' J39 rules: without the invoice a whole line weighs 90, so it stays in transit; a part of a line weighs its
