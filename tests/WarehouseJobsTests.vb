@@ -47,8 +47,8 @@ Public Class WarehouseJobsTests
     End Sub
 
     ' A packaging-material requisition of the warehouse user saved as frmRequisicionMaterialEmpaque saves it
-    ' (RequisicionesManager.SaveRequiMaterialEmpaque): one purchase list in transit from supplier 3, warehouse 2, with a line of
-    ' boxes (product 4, $12.50) per quantity. Returns the requisition's folio.
+    ' (RequisicionesManager.SaveRequiMaterialEmpaque): one purchase list in transit from supplier 3, warehouse 2,
+    ' with a line of boxes (product 4, $12.50) per quantity. Returns the requisition's folio.
     Friend Shared Function RequisicionDeEmpaque(ParamArray cantidades() As Integer) As Integer
         Dim folio = CInt(Valor("INSERT INTO requisicion (id_usuario, status_requi, terminado) VALUES (4, 1, 1); SELECT SCOPE_IDENTITY()"))
         For Each c In cantidades
