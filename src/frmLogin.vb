@@ -108,6 +108,8 @@ Public Class frmLogin
                             frmMainValida.ShowDialog()
                         ElseIf ConsultarTipoUsuario(txtUsuario.Text) = 4 Then
                             frmMainAlmacen.ShowDialog()
+                        ElseIf ConsultarTipoUsuario(txtUsuario.Text) = 5 Then
+                            frmPanelAdministrador.ShowDialog()
                         End If
                     Else : MsgBox("Contraseña Invalida", MsgBoxStyle.Critical)
                     End If
@@ -151,6 +153,8 @@ Public Class frmLogin
                             frmMainValida.ShowDialog()
                         ElseIf ConsultarTipoUsuario(txtUsuario.Text) = 4 Then
                             frmMainAlmacen.ShowDialog()
+                        ElseIf ConsultarTipoUsuario(txtUsuario.Text) = 5 Then
+                            frmPanelAdministrador.ShowDialog()
 
                         End If
 
