@@ -21,6 +21,7 @@ Public Class frmMainAlmacen
     ''' Also clears the observation labels, so each newly selected line starts with empty details.
     ''' </summary>
     Private Sub Formato_dgvListas()
+        dgvListas.CurrentCell = Nothing ' leave the clicked cell before its column goes (Mono's grid fails otherwise)
         dgvListas.Columns.Clear()
         lblProductoCompra.Text = ""
 
@@ -55,6 +56,7 @@ Public Class frmMainAlmacen
         dgvListas.Columns("modificacion").Visible = False
     End Sub
     Private Sub Formato_dgvPartidas()
+        dgvPartidas.CurrentCell = Nothing ' leave the clicked cell before its column goes (Mono's grid fails otherwise)
         dgvPartidas.Columns.Clear()
 
         ' Crear la columna de botón
@@ -298,6 +300,7 @@ Public Class frmMainAlmacen
 
     End Sub
     Private Sub Formato_dgvAlmacen()
+        dgvAlmacen.CurrentCell = Nothing ' leave the clicked cell before its column goes (Mono's grid fails otherwise)
         dgvAlmacen.Columns.Clear()
 
         ' Lista de columnas con sus nombres y valores para mostrar
@@ -882,6 +885,8 @@ Public Class frmMainAlmacen
                 ' ORDER BY is carried inside statusQuery, so statusQuery has to stay the last
                 ' clause of query2.
                 statusQuery += " ORDER BY id_requi"
+            Else
+                statusQuery = "1=1" ' no status box ticked: the line whatever its status, as the grid lists it
             End If
 
             Dim query2 As String = $"SELECT id_detalle, id_requi, producto, id_proveedor, cantidad, motivo, id_ListaCompra, precio_unitario, importe, importemx, FechaEntrega, Descripcion, modificacion

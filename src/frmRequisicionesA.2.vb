@@ -9,6 +9,7 @@ Public Class frmRequisicionesA
     Private Sub Formato_dgvRequisiciones()
         ' Clearing the columns of this unbound grid also removes every row, so each reload starts
         ' from an empty grid.
+        Me.dgv_Requisiciones.CurrentCell = Nothing ' leave the clicked cell before its column goes (Mono's grid fails otherwise)
         Me.dgv_Requisiciones.Columns.Clear()
         Me.dgv_Requisiciones.Columns.Add("0", "ESTADO")
         Me.dgv_Requisiciones.Columns.Add("1", "ID") ' ESTE NO SE USA, SOLO PARA ID DE REQUISICION 
@@ -55,6 +56,7 @@ Public Class frmRequisicionesA
 
     End Sub
     Private Sub formato_DgvDetalle()
+        dgv_Detalle.CurrentCell = Nothing ' leave the clicked cell before its column goes (Mono's grid fails otherwise)
         dgv_Detalle.Columns.Clear()
         Me.dgv_Detalle.Columns.Add("ID", "ID")
         Me.dgv_Detalle.Columns.Add("cantidad", "CANTIDAD")
