@@ -1,35 +1,110 @@
-' J1 Log in: frmLogin opens the main window of the user's type; a wrong password is refused.
+Imports System.IO
+
+' Login and session (J1-J3) through frmLogin and the main windows, and the queued mail that frmLogin sends as it
+' opens (J59).
 Public Class LoginTests
+    Private Shared Sub Escribir(f As frmLogin, usuario As String, clave As String)
+        Control(Of TextBox)(f, "txtUsuario").Text = usuario
+        Control(Of TextBox)(f, "txtContraseña").Text = clave
+    End Sub
+
+    ' J1: "Iniciar" and Enter in the password box open the window of the user's type; a wrong password is refused.
     <Fact>
-    Public Sub IniciarOpensTheWindowOfTheUsersType()
-        Dim abierta As Form = Nothing
+    Public Sub LoginOpensTheWindowOfTheUsersType()
+        Dim abiertas As New List(Of Form)
+        Dim abierta = Sub(m As Form)
+                          abiertas.Add(m)
+                          m.Dispose()
+                      End Sub
         Using f As New frmLogin
-            Cuando(Of frmMainAlmacen)(Sub(m)
-                                          abierta = m
-                                          m.Dispose()
-                                      End Sub)
+            Cuando(Of frmPanelAdministrador)(abierta)
             Ejecutar(Sub()
                          f.Show()
-                         Control(Of TextBox)(f, "txtUsuario").Text = "almacen"
-                         Control(Of TextBox)(f, "txtContraseña").Text = "1234"
+                         Escribir(f, "admin", "1234")
                          Clic(f, "Button1")
                      End Sub)
         End Using
-        Assert.NotNull(abierta)
-        Assert.Equal(4, tipoUsuario)
-    End Sub
-
-    <Fact>
-    Public Sub WrongPasswordIsRefused()
+        Using f As New frmLogin
+            Cuando(Of frmPanelAdministrador)(abierta)
+            Ejecutar(Sub()
+                         f.Show()
+                         Escribir(f, "admin", "1234")
+                         Tecla(Control(Of TextBox)(f, "txtContraseña"), Keys.Enter)
+                     End Sub)
+        End Using
+        Assert.Equal(2, abiertas.Count)
+        Assert.Equal(5, tipoUsuario)
         Using f As New frmLogin
             Responder("OK", "Contraseña Invalida")
             Ejecutar(Sub()
                          f.Show()
-                         Control(Of TextBox)(f, "txtUsuario").Text = "compras"
-                         Control(Of TextBox)(f, "txtContraseña").Text = "12345"
-                         Tecla(Control(Of TextBox)(f, "txtContraseña"), Keys.Enter)
+                         Escribir(f, "compras", "12345")
+                         Tecla(Control(Of TextBox)(f, "txtUsuario"), Keys.Enter)
                      End Sub)
             Assert.True(f.Visible)
         End Using
+    End Sub
+
+    ' J2: with "Recordar contraseña" ticked the next login comes filled in; a params.txt among the temporary files
+    ' (user and password encrypted) logs in by itself.
+    <Fact>
+    Public Sub RemembersTheUserAndLogsInFromParams()
+        Using f As New frmLogin
+            Cuando(Of frmMainAutoriza)(Sub(m) m.Dispose())
+            Ejecutar(Sub()
+                         f.Show()
+                         Escribir(f, "autoriza", "1234")
+                         Control(Of CheckBox)(f, "CheckBox1").Checked = True
+                         Clic(f, "Button1")
+                     End Sub)
+        End Using
+        Using f As New frmLogin
+            f.Show()
+            Assert.Equal("autoriza", Control(Of TextBox)(f, "txtUsuario").Text)
+            Assert.Equal("1234", Control(Of TextBox)(f, "txtContraseña").Text)
+        End Using
+        Dim params = Path.Combine(Path.GetTempPath(), "params.txt")
+        File.WriteAllText(params, EncryptionHelper.Encrypt("solicita") & "|" & EncryptionHelper.Encrypt("1234"))
+        Try
+            Dim abierta As Form = Nothing
+            Using f As New frmLogin
+                Cuando(Of frmMainSolicita)(Sub(m)
+                                               abierta = m
+                                               m.Dispose()
+                                           End Sub)
+                Ejecutar(Sub() f.Show())
+            End Using
+            Assert.NotNull(abierta)
+        Finally
+            File.Delete(params)
+        End Try
+    End Sub
+
+    ' J3: leaving a main window asks "¿Esta seguro de salir del programa?"; No keeps it open (Yes ends the process).
+    <Fact>
+    Public Sub LeavingAsksAndNoKeepsTheWindow()
+        Using m = Principal(Of frmMainAlmacen)("almacen")
+            Responder("No", "salir del programa")
+            Ejecutar(Sub() Clic(m, "Button9"))
+            Assert.True(m.Visible)
+        End Using
+        Using m = Principal(Of frmMainAutoriza)("autoriza")
+            Responder("No", "salir del programa")
+            Ejecutar(Sub() Clic(m, "btnSalir"))
+            Assert.True(m.Visible)
+        End Using
+    End Sub
+
+    ' J59: mail a job queued (DbManager.InsertEmailFailed) goes out over SMTP when frmLogin opens and is marked sent.
+    <Fact>
+    Public Sub QueuedMailIsSentWhenTheLoginOpens()
+        abrirConexion()
+        Dim asunto = "PRUEBA COLA " & Guid.NewGuid().ToString("N")
+        Call New DbManager().InsertEmailFailed("compras@empresa.example", asunto, "<p>hola</p>", "Attempt")
+        Using f As New frmLogin
+            f.Show()
+        End Using
+        Assert.Equal(1, CInt(Valor("SELECT Status FROM FailedEmails WHERE Subject = @p0", asunto)))
+        Assert.Contains(Directory.GetFiles(Path.Combine("..", "mail"), "*.eml"), Function(p) File.ReadAllText(p).Contains(asunto))
     End Sub
 End Class

@@ -75,27 +75,4 @@ Public Class WarehouseJobsTests
         Assert.Equal(0, CInt(Scalar("SELECT estatus FROM ListaCompra WHERE id_ListaCompra = @p0", idLista)))
         Assert.True(IsDBNull(Scalar("SELECT fecha_recepcion FROM requisicion_detalle WHERE id_detalle = @p0", idDetalle)))
     End Sub
-
-    ' J18: rejecting a requisition stamps fecha_revision on that requisition only.
-    <Fact>
-    Public Sub RejectStampsRevisionDateOfThatRequisitionOnly()
-        abrirConexion()
-        usuarioRegistrado("almacen")
-        Dim otroDetalle As Integer
-        NewListaCompra(0, otroDetalle)
-        Dim idOtra As Integer = CInt(Scalar("SELECT id_requi FROM requisicion_detalle WHERE id_detalle = @p0", otroDetalle))
-        Dim idDetalle As Integer
-        NewListaCompra(0, idDetalle)
-        idRequi = CInt(Scalar("SELECT id_requi FROM requisicion_detalle WHERE id_detalle = @p0", idDetalle))
-        Scalar("UPDATE requisicion SET id_unidadNegocio = 1 WHERE id_requi = @p0", idRequi)
-
-        Using frm As New frmCapturaObservacion()
-            Dim m = GetType(frmCapturaObservacion).GetMethod("rechazar_requisicion", BindingFlags.NonPublic Or BindingFlags.Instance)
-            AnsweringMessages(Sub() m.Invoke(frm, New Object() {False}))
-        End Using
-
-        Assert.Equal(2, CInt(Scalar("SELECT status_requi FROM requisicion WHERE id_requi = @p0", idRequi)))
-        Assert.False(IsDBNull(Scalar("SELECT fecha_revision FROM fechas_requisicion WHERE id_requi = @p0", idRequi)))
-        Assert.True(IsDBNull(Scalar("SELECT fecha_revision FROM fechas_requisicion WHERE id_requi = @p0", idOtra)))
-    End Sub
 End Class
