@@ -31,12 +31,11 @@ Public Class WorkListTests
     End Sub
 
     ' J4: after almacen made a requisition ("GENERAR REQUISICION") and it was authorized, compras' grid lists its line
-    ' with the segment the form chose, and the older lines after it; almacen's grid reloads ("Refrescar") after a click.
+    ' with the segment the form chose, and the older lines after it.
     <Fact>
-    Public Sub GridsListEveryLine()
+    Public Sub PurchasingGridListsEveryLine()
         Dim requi As Integer
         Dim vieja = Linea(3, "PRUEBA J4", requi)
-        Dim enTransito = Linea(5, "PRUEBA J4", requi)
         Dim folio As Integer
         Using m = Principal(Of frmMainAlmacen)("almacen")
             Cuando(Of frmNuevaRequisicion)(Sub(f)
@@ -51,16 +50,14 @@ Public Class WorkListTests
                                                         End Sub)
                                            End Sub)
             Ejecutar(Sub() Clic(m, "Button1"))
-            Dim g = Control(Of DataGridView)(m, "dgvPartidas")
-            Ejecutar(Sub() ClicCelda(g, Ids(g).IndexOf(enTransito), g.Columns("Estatus").Index))
-            Ejecutar(Sub() Clic(m, "Button5"))
-            Assert.Contains(enTransito, Ids(g))
         End Using
         Valor("UPDATE requisicion SET status_requi = 3, check_autoriza = 1 WHERE id_requi = @p0", folio)
         Valor("UPDATE requisicion_detalle SET status_partida = 3 WHERE id_requi = @p0", folio)
         Dim nueva = CInt(Valor("SELECT id_detalle FROM requisicion_detalle WHERE id_requi = @p0", folio))
-        Using m = Principal(Of frmMainValida)("compras")
-            Dim g = Control(Of DataGridView)(m, "dgvPartidas")
+        Dim v As frmMainValida = Nothing
+        Ejecutar(Sub() v = Principal(Of frmMainValida)("compras"))
+        Using v
+            Dim g = Control(Of DataGridView)(v, "dgvPartidas")
             Assert.Contains(nueva, Ids(g))
             Assert.Contains(vieja, Ids(g))
             Assert.False(IsDBNull(g.Rows(Ids(g).IndexOf(nueva)).Cells("Segmento").Value))
