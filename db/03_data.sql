@@ -19,7 +19,7 @@ INSERT INTO Departamento (id_departamento, nombre_departamento, id_UnidadNegocio
  (17, 'PRODUCCION', 1, '117', 'PRO'),
  (23, 'COSECHA', 1, '123', 'COS'),
  (42, 'INOCUIDAD', 1, '142', 'INO'),
- (33, 'EMPAQUE', 2, '233', 'EMP'),
+ (33, 'EMPAQUE', 1, '133', 'EMP'),
  (46, 'CALIDAD', 2, '246', 'CAL'),
  (48, 'PRODUCCION', 2, '248', 'PRV'),
  (3, 'CAMPO', 3, '303', 'CAM'),
@@ -38,7 +38,7 @@ INSERT INTO Usuarios (id_usuario, nombre_usuario, "contraseña_usuario", nombre_
  (1, 'solicita', '1234', 'SOLICITA PRUEBA', 'solicita@empresa.example', '/firmas/solicita.png', 2, 3, 1, 17, 3, 0, 1, 0, 0),
  (2, 'autoriza', '1234', 'AUTORIZA PRUEBA', 'autoriza@empresa.example', '/firmas/autoriza.png', 5, NULL, 2, 17, 3, 100000, 1, 0, 0),
  (3, 'compras', '1234', 'COMPRAS PRUEBA', 'compras@empresa.example', '/firmas/compras.png', 5, NULL, 3, 8, 3, 500000, 1, 0, 0),
- (4, 'almacen', '1234', 'ALMACEN PRUEBA', 'almacen@empresa.example', '/firmas/almacen.png', 2, 3, 4, 5, 3, 0, 1, 0, 0),
+ (4, 'almacen', '1234', 'ALMACEN PRUEBA', 'almacen@empresa.example', '/firmas/almacen.png', 2, 3, 4, 33, 3, 0, 1, 0, 0),
  (5, 'admin', '1234', 'ADMINISTRADOR PRUEBA', 'admin@empresa.example', '/firmas/admin.png', NULL, NULL, 5, 1, 3, 1000000, 1, 0, 0);
 
 INSERT INTO status_requisicion (id_status, nombre_status, tipo_almacen, tipo_autorizante, tipo_solicitante, tipo_validante) VALUES

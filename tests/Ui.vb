@@ -16,6 +16,7 @@ Friend Module Ui
     Private ReadOnly pasos As New List(Of Paso)
     Private ReadOnly vistos As New HashSet(Of Form)
     Private ReadOnly abiertas As New HashSet(Of Form)
+    Private enCurso As Integer
     Private ReadOnly errores As New List(Of Exception)
     ''' <summary>Texts of the message boxes shown during the last Ejecutar.</summary>
     Public ReadOnly Mensajes As New List(Of String)
@@ -32,7 +33,7 @@ Friend Module Ui
 
     ''' <summary>Runs the start of a job and every queued step; fails when a step's window never opened or a handler threw.</summary>
     Public Sub Ejecutar(inicio As Action, Optional segundos As Integer = 60)
-        Mensajes.Clear() : errores.Clear() : vistos.Clear()
+        Mensajes.Clear() : errores.Clear() : vistos.Clear() : enCurso = 0
         Dim antes As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
         Dim limite = Date.Now.AddSeconds(segundos)
         Dim t As New Timer With {.Interval = 100}
@@ -40,14 +41,11 @@ Friend Module Ui
         AddHandler t.Tick, Sub()
                                If enPaso Then Return
                                enPaso = True
-                               Dim accion As Action
                                Try
-                                   accion = Avanzar(antes, limite)
+                                   Avanzar(antes, limite)
                                Finally
                                    enPaso = False
                                End Try
-                               ' A step may open further windows: their steps run in its modal loop.
-                               If accion IsNot Nothing Then accion()
                            End Sub
         Dim alError As Threading.ThreadExceptionEventHandler = Sub(s, e) errores.Add(e.Exception)
         AddHandler Application.ThreadException, alError
@@ -55,7 +53,7 @@ Friend Module Ui
         Try
             inicio()
             ' Windows opened without ShowDialog get their steps while the loop runs here.
-            Do While pasos.Count > 0 AndAlso errores.Count = 0 AndAlso Date.Now < limite
+            Do While (pasos.Count > 0 OrElse enCurso > 0) AndAlso errores.Count = 0 AndAlso Date.Now < limite
                 Application.DoEvents()
                 Threading.Thread.Sleep(20)
             Loop
@@ -88,11 +86,12 @@ Friend Module Ui
         Next
     End Sub
 
-    ' The step to run now, if a window it waits for is shown.
-    Private Function Avanzar(antes As HashSet(Of Form), ByRef limite As Date) As Action
+    ' Starts the step whose window is shown. The step runs from the window's message queue, not inside the timer
+    ' (Mono does not tick a timer again while its Tick runs): the windows a step opens get their own steps.
+    Private Sub Avanzar(antes As HashSet(Of Form), ByRef limite As Date)
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
             If antes.Contains(f) OrElse vistos.Contains(f) OrElse Not f.Visible OrElse f.IsDisposed Then Continue For
-            If Not EsMensaje(f) Then abiertas.Add(f)
+            abiertas.Add(f)
             Dim paso = If(EsMensaje(f), Nothing, pasos.FirstOrDefault(Function(x) x.Tipo IsNot Nothing AndAlso x.Tipo.IsInstanceOfType(f)))
             If EsMensaje(f) Then
                 Dim texto = TextoMensaje(f)
@@ -101,14 +100,17 @@ Friend Module Ui
                           New Paso With {.Accion = Sub(m) Pulsar(m, If(Boton(m, "OK") IsNot Nothing, "OK", "No"))})
             End If
             If paso Is Nothing Then Continue For
-            vistos.Add(f) : pasos.Remove(paso)
-            Return Sub()
-                       Try
-                           paso.Accion(f)
-                       Catch ex As Exception
-                           errores.Add(ex)
-                       End Try
-                   End Sub
+            vistos.Add(f) : pasos.Remove(paso) : enCurso += 1
+            f.BeginInvoke(Sub()
+                              Try
+                                  paso.Accion(f)
+                              Catch ex As Exception
+                                  errores.Add(ex)
+                              Finally
+                                  enCurso -= 1
+                              End Try
+                          End Sub)
+            Return
         Next
         If Date.Now > limite Then
             ' Nothing more will happen: close the dialogs the job left open so the test ends.
@@ -118,8 +120,7 @@ Friend Module Ui
                 f.DialogResult = DialogResult.Cancel
             Next
         End If
-        Return Nothing
-    End Function
+    End Sub
 
     Private Function EsMensaje(f As Form) As Boolean
         Return f.GetType().Name = "MessageBoxForm"

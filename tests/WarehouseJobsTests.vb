@@ -1,44 +1,6 @@
-Imports System.Data.SqlClient
-Imports System.Reflection
-
 ' Warehouse jobs (type-4 user, frmMainAlmacen) that run through frmRecepcionPedido (J38-J40, from the grid's
 ' "Recepcion" button) and frmCapturaObservacion, then the percentage rules reception rests on.
 Public Class WarehouseJobsTests
-
-    Private Shared Function Scalar(sql As String, ParamArray args() As Object) As Object
-        Using cmd As New SqlCommand(sql, conexion)
-            For i = 0 To args.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, args(i))
-            Next
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
-    ' A requisition with one purchase list at the given percentage and one line of it, with its dates row.
-    Private Shared Function NewListaCompra(porcentaje As Integer, ByRef idDetalle As Integer) As Integer
-        Dim idReq As Integer = CInt(Scalar("INSERT INTO requisicion (id_usuario, status_requi, terminado) VALUES (@p0, 4, 1); SELECT SCOPE_IDENTITY();", usuarioID))
-        Dim idLista As Integer = CInt(Scalar("INSERT INTO ListaCompra (id_requisicion, porcentaje, estatus) VALUES (@p0, @p1, 0); SELECT SCOPE_IDENTITY();", idReq, porcentaje))
-        idDetalle = CInt(Scalar("INSERT INTO requisicion_detalle (id_requi, producto, cantidad, motivo, id_ListaCompra, status_partida) VALUES (@p0, 1, 5, 'prueba', @p1, 5); SELECT SCOPE_IDENTITY();", idReq, idLista))
-        Scalar("INSERT INTO fechas_requisicion (id_requi, id_requiDetalle) VALUES (@p0, @p1)", idReq, idDetalle)
-        Return idLista
-    End Function
-
-    ' Runs a job that may show a message box, closing each box it opens.
-    Private Shared Sub AnsweringMessages(job As Action)
-        Dim t As New Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                   If f.Modal Then f.Close()
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            job()
-        Finally
-            t.Stop()
-            t.Dispose()
-        End Try
-    End Sub
 
     ' What the user does in the next window of type T, run once the driver's step has returned, so that the
     ' windows and message boxes it opens get their own steps.
@@ -52,7 +14,7 @@ Public Class WarehouseJobsTests
     Friend Shared Function RequisicionDeEmpaque(ParamArray cantidades() As Integer) As Integer
         Dim folio = CInt(Valor("INSERT INTO requisicion (id_usuario, status_requi, terminado) VALUES (4, 1, 1); SELECT SCOPE_IDENTITY()"))
         For Each c In cantidades
-            Valor("INSERT INTO requisicion_detalle (id_requi, producto, cantidad, precio_unitario, motivo, status_partida) VALUES (@p0, 4, @p1, 12.5, 'EMPAQUE', 1)", folio, c)
+            Valor("INSERT INTO requisicion_detalle (id_requi, producto, cantidad, precio_unitario, motivo, status_partida, id_segmentoNegocio) VALUES (@p0, 4, @p1, 12.5, 'EMPAQUE', 1, 17)", folio, c)
         Next
         Call New RequisicionesManager().SaveRequiMaterialEmpaque(folio, 4, 1, "2", 1, 3, 1)
         Return folio
