@@ -538,7 +538,7 @@ BEGIN
   DECLARE v_any INT DEFAULT COALESCE(materialEmpaqueAgro, 0) + COALESCE(articulosEmpaque, 0) + COALESCE(articulosAlimentos, 0) + COALESCE(articulosEmpacadora, 0);
   SELECT p.id_producto AS ID, p.prod_foto AS RUTA, p.prod_codigo AS CODIGO, p.CCODIGOPRODUCTO AS CODIGO_CONTPAQ,
          p.prod_nombre AS NOMBRE, p.prod_modelo AS MODELOPRESENTACION, p.prod_descripcion AS DESCRIPCIONDETALLADA,
-         c.Nombre AS CATEGORIA, u.unidad_tipo AS UNIDAD, t.Nombre AS GIRO, IF(p.prod_nuevo = 1, 'SI', 'NO') AS ProductoNuevo
+         c.Nombre AS CATEGORIA, u.unidad_tipo AS UNIDAD, t.Nombre AS GIRO, IF(p.prod_nuevo IS NOT NULL, 'SI', 'NO') AS ProductoNuevo
     FROM productos p
     LEFT JOIN Producto_Categorias c ON c.id_ProductoCategoria = p.id_categoriaProducto
     LEFT JOIN unidades u ON u.id_unidad = p.id_unidad

@@ -194,7 +194,7 @@ Public Class DbManager
                         Dim dataAdapter = New SqlDataAdapter(sqlCommand)
                         dataAdapter.Fill(_dataTable)
 
-                        If _dataTable.Rows.Count > 0 AndAlso Not _dataTable.Columns.Contains("Result") Then
+                        If Not _dataTable.Columns.Contains("Result") Then
                             _result = True
                         Else
                             _message = _dataTable.Rows(0)("SqlMessage").ToString

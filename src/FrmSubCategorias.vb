@@ -137,6 +137,7 @@ Public Class FrmSubCategorias
     End Sub
 
     Private Sub limpiarForm()
+        dgvSimilares.CurrentCell = Nothing ' leave the clicked cell before its column goes (Mono's grid fails otherwise)
         dgvSimilares.DataSource = Nothing
         txtNombre.Text = ""
         cboCategoria.SelectedValue = 0

@@ -169,11 +169,11 @@ Public Class frmBuscarProducto
                 If Not String.IsNullOrEmpty(stringPath) Then
 
                     ' Paths containing "http" are treated as URLs and their backslashes become
-                    ' slashes. Any other value is used as a file path unchanged.
+                    ' slashes. Any other value is a path under the FilePath setting.
                     If stringPath.Contains("http") Then
                         ImagenArticulo.ImageLocation = stringPath.Replace("\", "/")
                     Else
-                        ImagenArticulo.ImageLocation = stringPath
+                        ImagenArticulo.ImageLocation = ConfigurationManager.AppSettings("FilePath") & stringPath
                     End If
                 Else
                     ImagenArticulo.Image = Nothing

@@ -119,6 +119,7 @@ Public Class frmBuscarProveedor
         ' Clearing the columns first drops the button columns added by formato_dgvBuscarProveedor,
         ' so they don't pile up on each reload. Every call must be followed by
         ' formato_dgvBuscarProveedor to bring back the Spanish headers and the buttons.
+        Me.dgv_BuscarProveedor.CurrentCell = Nothing ' leave the clicked cell before its column goes (Mono's grid fails otherwise)
         Me.dgv_BuscarProveedor.Columns.Clear() ' Limpiar las columnas existentes
 
         Dim objDbManager As New DbManager()

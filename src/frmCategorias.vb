@@ -68,6 +68,7 @@ Public Class frmCategorias
     End Function
 
     Private Sub limpiarForm()
+        dgvSimilares.CurrentCell = Nothing ' leave the clicked cell before its column goes (Mono's grid fails otherwise)
         dgvSimilares.DataSource = Nothing
         txtNombre.Text = ""
         txtDescripcion.Text = ""

@@ -310,6 +310,6 @@ Public Class frmEditarProducto
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-
+        Me.Close()
     End Sub
 End Class

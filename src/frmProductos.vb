@@ -161,7 +161,7 @@ Public Class frmProductos
             End Using
 
             ' Prepares txtCodigo for another product in the same subcategory.
-            txtCodigo.Text = codigoVar.Replace("0000", itemsVar)
+            txtCodigo.Text = codigoVar.Replace("00000", itemsVar)
 
 
             If unidadNegocioUsuario <> 4 Then

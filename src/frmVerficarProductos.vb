@@ -308,7 +308,7 @@ Public Class frmVerficarProductos
             If String.IsNullOrEmpty(rutaImagen) Then
                 rutaImagen = "prod_foto"
             Else
-                fotoValor = String.Format("{0}{1}", ConfigurationManager.AppSettings("FilePath"), rutaImagen)
+                fotoValor = rutaImagen.Replace(ConfigurationManager.AppSettings("FilePath"), "")
                 rutaImagen = "@prod_foto"
             End If
 

@@ -1,0 +1,391 @@
+Imports System.Configuration
+Imports System.Drawing
+Imports System.IO
+Imports System.Reflection
+
+' Catalog jobs J47-J55 (products, categories, subcategories, product verification, suppliers), each from the
+' main window's button, then the rules they rest on.
+Public Class CatalogTests
+    Private Shared ReadOnly Raiz As String = ConfigurationManager.AppSettings("FilePath")
+    Private Shared ReadOnly fallos As New List(Of Exception)
+
+    ' The driver runs a window's step inside its timer, where a message box or dialog the step opens would never
+    ' be answered: what the user does in that window runs right after the step, from the window's message queue.
+    Private Shared Sub Al(Of T As Form)(accion As Action(Of T))
+        Cuando(Of T)(Sub(f) f.BeginInvoke(New Action(Sub()
+                                                         Try
+                                                             accion(f)
+                                                         Catch ex As Exception
+                                                             fallos.Add(ex)
+                                                         End Try
+                                                     End Sub)))
+    End Sub
+
+    ' Ejecutar, failing also when a step of Al failed. The windows the job showed and closed are disposed, message
+    ' boxes included: Mono disposes no dialog, and when it finalizes one whose owner is gone too the process dies.
+    ' Windows a failed job left open are disposed too.
+    Private Shared Sub Correr(inicio As Action)
+        fallos.Clear()
+        Dim antes = Application.OpenForms.Cast(Of Form).ToList()
+        Dim vistas As New List(Of Form)
+        Dim t As New Timer With {.Interval = 20}
+        AddHandler t.Tick, Sub() vistas.AddRange(Application.OpenForms.Cast(Of Form).Except(antes).Except(vistas).ToList())
+        t.Start()
+        Try
+            Ejecutar(inicio)
+            If fallos.Count > 0 Then Throw New Exception("Un paso falló: " & fallos(0).Message, fallos(0))
+        Catch
+            For Each f In Application.OpenForms.Cast(Of Form).Except(antes).ToList()
+                f.Dispose()
+            Next
+            Throw
+        Finally
+            t.Dispose()
+            For Each f In Enumerable.Reverse(vistas).Where(Function(x) Not x.Visible).ToList()
+                f.Dispose()
+            Next
+        End Try
+    End Sub
+
+    ' The file the user picks in the next file dialog (Mono's own dialog: file name box, then Open).
+    Private Shared Sub ElegirArchivo(ruta As String)
+        Cuando(Of Form)(Sub(d)
+                            d.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = ruta
+                            DirectCast(d.AcceptButton, Button).PerformClick()
+                        End Sub)
+    End Sub
+
+    ' What the user types in a box: each key goes through the box's KeyPress handlers before it lands.
+    Private Shared Sub Escribir(c As Control, texto As String)
+        For Each ch In texto
+            Dim e As New KeyPressEventArgs(ch)
+            GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {e})
+            If Not e.Handled AndAlso ch <> vbCr Then c.Text &= ch
+        Next
+        Bombear()
+    End Sub
+
+    Private Shared Function Columna(g As DataGridView, nombre As String) As Integer
+        Return g.Columns(nombre).Index
+    End Function
+
+    ' A small PNG at that path.
+    Private Shared Function Png(ruta As String) As String
+        Directory.CreateDirectory(Path.GetDirectoryName(ruta))
+        Using b As New Bitmap(3, 2)
+            b.Save(ruta, Imaging.ImageFormat.Png)
+        End Using
+        Return ruta
+    End Function
+
+    ' A RenveMex article (category and subcategory 1) created by almacen, pending verification or validated.
+    Private Shared Function Producto(nombre As String, foto As String, pendiente As Boolean) As Integer
+        Return CInt(Valor("INSERT INTO productos (prod_codigo, prod_nombre, prod_foto, prod_modelo, prod_descripcion, prod_stockminimo, prod_stockmaximo, id_unidad, prod_nuevo, id_categoriaProducto, id_SubCategoria, IdUsuarioCreo, idTipoGiroNegocio) " &
+                          "VALUES ('PAP-HOJ-00900', @p0, @p1, 'M', 'D', '1', '5', 1, @p2, 1, 1, 4, 1); SELECT SCOPE_IDENTITY()", nombre, foto, If(pendiente, CObj(0), DBNull.Value)))
+    End Function
+
+    Private Shared Function Proveedor(nombre As String) As Integer
+        Return CInt(Valor("INSERT INTO [BD_RenveMex].[dbo].[UTIL_Provider] (ProviderName, City) VALUES (@p0, 'URUAPAN'); SELECT SCOPE_IDENTITY()", nombre))
+    End Function
+
+    ' J47: the catalog of "CSTAR. PRODUCTOS" finds a pending product, marks it new, shows its photo; a search
+    ' without match empties the list.
+    <Fact>
+    Public Sub CatalogoMuestraFotoYVaciaSinCoincidencias()
+        Dim foto = "/Requisiciones/FOTOS PRODUCTOS/J47.png"
+        Png(Raiz & foto)
+        Producto("PRODUCTO J47 CATALOGO", foto, True)
+        Dim nuevo As Object = Nothing, ancho = 0, filas = -1
+        Using m = Principal(Of frmMainAlmacen)("almacen")
+            Al(Of frmBuscarProducto)(Sub(f)
+                                         Dim g = Control(Of DataGridView)(f, "dgv_Productos")
+                                         Escribir(Control(Of TextBox)(f, "txtBuscarProducto"), "J47 CATALOGO" & vbCr)
+                                         nuevo = g.Rows(0).Cells("ProductoNuevo").Value
+                                         ClicCelda(g, 0, Columna(g, "NOMBRE"))
+                                         Dim imagen = Control(Of PictureBox)(f, "ImagenArticulo").Image
+                                         ancho = If(imagen Is Nothing, 0, imagen.Width)
+                                         Escribir(Control(Of TextBox)(f, "txtBuscarProducto"), "X" & vbCr)
+                                         filas = g.Rows.Count
+                                         f.Close()
+                                     End Sub)
+            Correr(Sub() Clic(m, "Button10"))
+        End Using
+        Assert.Equal("SI", nuevo)
+        Assert.Equal(3, ancho)
+        Assert.Equal(0, filas)
+    End Sub
+
+    ' J48: "NUEVO PRODUCTO" saves two products in a row, each with its photo over FTP, with consecutive codes of
+    ' the subcategory's key.
+    <Fact>
+    Public Sub NuevoProductoGuardaDosConCodigosSeguidos()
+        Dim cat = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA J48', 'TJA'); SELECT SCOPE_IDENTITY()"))
+        Valor("INSERT INTO Producto_SubCategorias (Nombre, Descripcion, id_categoriaProducto, ClaveCompras) VALUES ('SUB J48', ' ', @p0, 'TJA-101-00000')", cat)
+        Dim archivo = Png(Path.Combine(Path.GetTempPath(), "j48.png"))
+        Using m = Principal(Of frmMainAlmacen)("almacen")
+            Al(Of frmProductos)(Sub(f)
+                                    Control(Of ComboBox)(f, "chkCategories").SelectedValue = cat
+                                    Clic(f, "Button2")
+                                    For Each nombre In {"PRODUCTO J48 UNO", "PRODUCTO J48 DOS"}
+                                        Control(Of TextBox)(f, "txtNombreProducto").Text = nombre
+                                        Clic(f, "Button1")
+                                    Next
+                                    f.Close()
+                                End Sub)
+            ElegirArchivo(archivo)
+            Correr(Sub() Clic(m, "Button6"))
+        End Using
+        Assert.Equal("TJA-101-00001", Valor("SELECT prod_codigo FROM productos WHERE prod_nombre = 'PRODUCTO J48 UNO'"))
+        Assert.Equal("TJA-101-00002", Valor("SELECT prod_codigo FROM productos WHERE prod_nombre = 'PRODUCTO J48 DOS'"))
+        Assert.Equal(0, CInt(Valor("SELECT prod_nuevo FROM productos WHERE prod_nombre = 'PRODUCTO J48 DOS'")))
+        Assert.True(File.Exists(Raiz & CStr(Valor("SELECT prod_foto FROM productos WHERE prod_nombre = 'PRODUCTO J48 DOS'"))))
+    End Sub
+
+    ' J49: purchasing (department 8) edits a product from the catalog ("Editar", GUARDAR), leaves a second edit with
+    ' CANCELAR, then disables it ("Eliminar").
+    <Fact>
+    Public Sub EditarProductoGuardaCancelaYElimina()
+        Dim foto = "/Requisiciones/FOTOS PRODUCTOS/J49.png"
+        Png(Raiz & foto)
+        Dim id = Producto("PRODUCTO J49 EDITAR", foto, False)
+        Using m = Principal(Of frmMainValida)("compras")
+            Al(Of frmBuscarProducto)(Sub(f)
+                                         Dim g = Control(Of DataGridView)(f, "dgv_Productos")
+                                         Escribir(Control(Of TextBox)(f, "txtBuscarProducto"), "J49 EDITAR" & vbCr)
+                                         ClicCelda(g, 0, Columna(g, "Editar"))
+                                         ClicCelda(g, 0, Columna(g, "Editar"))
+                                         ClicCelda(g, 0, Columna(g, "Eliminar"))
+                                         f.Close()
+                                     End Sub)
+            Al(Of frmEditarProducto)(Sub(e)
+                                         Control(Of TextBox)(e, "txtModelo").Text = "MODELO J49"
+                                         Clic(e, "Button1")
+                                     End Sub)
+            Al(Of frmEditarProducto)(Sub(e)
+                                         Control(Of TextBox)(e, "txtModelo").Text = "SIN GUARDAR"
+                                         Clic(e, "Button3")
+                                     End Sub)
+            Responder("Yes", "eliminar este artículo")
+            Correr(Sub() Clic(m, "Button10"))
+        End Using
+        Assert.Equal("MODELO J49", Valor("SELECT prod_modelo FROM productos WHERE id_producto = @p0", id))
+        Assert.Equal(foto, Valor("SELECT prod_foto FROM productos WHERE id_producto = @p0", id))
+        Assert.Equal(1, CInt(Valor("SELECT IsDisabled FROM productos WHERE id_producto = @p0", id)))
+    End Sub
+
+    ' J50: the admin adds a category, changes its code through "Editar" and deletes it; the list is rebuilt each time.
+    <Fact>
+    Public Sub CategoriaSeAgregaEditaYElimina()
+        Using m = Principal(Of frmPanelAdministrador)("admin")
+            Al(Of frmCategorias)(Sub(f)
+                                     Dim g = Control(Of DataGridView)(f, "dgvSimilares")
+                                     Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA J50")
+                                     Escribir(Control(Of TextBox)(f, "txtDescripcion"), "TJB")
+                                     Clic(f, "Button1")
+                                     Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA J50 ")
+                                     ClicCelda(g, 0, Columna(g, "Editar"))
+                                     Control(Of TextBox)(f, "txtDescripcion").Text = "TJC"
+                                     Clic(f, "Button1")
+                                     Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA J50 ")
+                                     ClicCelda(g, 0, Columna(g, "Eliminar"))
+                                     f.Close()
+                                 End Sub)
+            Responder("Yes", "eliminar esta categoría")
+            Correr(Sub() Clic(m, "btnCategorias"))
+        End Using
+        Assert.Equal("TJC", Valor("SELECT Descripcion FROM Producto_Categorias WHERE Nombre = 'CATEGORIA J50'"))
+        Assert.Equal(1, CInt(Valor("SELECT IsDisabled FROM Producto_Categorias WHERE Nombre = 'CATEGORIA J50'")))
+    End Sub
+
+    ' J51: the admin adds a subcategory (key TJD-101-00000) and moves it to another category through "Editar" (key
+    ' TJE-101-00000).
+    <Fact>
+    Public Sub SubcategoriaSeAgregaYCambiaDeCategoria()
+        Dim a = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA J51 A', 'TJD'); SELECT SCOPE_IDENTITY()"))
+        Dim b = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA J51 B', 'TJE'); SELECT SCOPE_IDENTITY()"))
+        Dim clave As Object = Nothing
+        Using m = Principal(Of frmPanelAdministrador)("admin")
+            Al(Of FrmSubCategorias)(Sub(f)
+                                        Dim g = Control(Of DataGridView)(f, "dgvSimilares")
+                                        Control(Of ComboBox)(f, "cboCategoria").SelectedValue = a
+                                        Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA J51")
+                                        Clic(f, "Button1")
+                                        clave = Valor("SELECT ClaveCompras FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA J51'")
+                                        Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA J51 ")
+                                        ClicCelda(g, 0, Columna(g, "Editar"))
+                                        Control(Of ComboBox)(f, "cboCategoria").SelectedValue = b
+                                        Clic(f, "Button1")
+                                        f.Close()
+                                    End Sub)
+            Correr(Sub() Clic(m, "btnSubCategorias"))
+        End Using
+        Assert.Equal("TJD-101-00000", clave)
+        Assert.Equal("TJE-101-00000", Valor("SELECT ClaveCompras FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA J51'"))
+        Assert.Equal(b, CInt(Valor("SELECT id_categoriaProducto FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA J51'")))
+    End Sub
+
+    ' J52: purchasing modifies a pending product ("PRODUCTOS NUEVOS"): it is validated and its photo still loads.
+    <Fact>
+    Public Sub VerificarModificaYValidaConservandoFoto()
+        Dim foto = "/Requisiciones/FOTOS PRODUCTOS/J52.png"
+        Png(Raiz & foto)
+        Dim id = Producto("PRODUCTO J52 VERIFICAR", foto, True)
+        Using m = Principal(Of frmMainValida)("compras")
+            Al(Of frmVerficarProductos)(Sub(f)
+                                            Dim g = Control(Of DataGridView)(f, "dgvDetalle1")
+                                            ClicCelda(g, g.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = id).Index, 3)
+                                            Clic(f, "Button5")
+                                            Control(Of TextBox)(f, "txtModelo").Text = "MODELO J52"
+                                            Clic(f, "Button5")
+                                            f.Close()
+                                        End Sub)
+            Responder("Yes", "deseas modificar")
+            Correr(Sub() Clic(m, "Button8"))
+        End Using
+        Assert.Equal("MODELO J52", Valor("SELECT prod_modelo FROM productos WHERE id_producto = @p0", id))
+        Assert.True(IsDBNull(Valor("SELECT prod_nuevo FROM productos WHERE id_producto = @p0", id)))
+        Assert.True(File.Exists(Raiz & CStr(Valor("SELECT prod_foto FROM productos WHERE id_producto = @p0", id))))
+    End Sub
+
+    ' J53: the supplier list of "Proveedores"; "Eliminar" disables the supplier and the rebuilt list lacks it.
+    <Fact>
+    Public Sub EliminarProveedorLoQuitaDeLaLista()
+        Dim id = Proveedor("PROVEEDOR J53 ELIMINAR")
+        Dim quedan = -1
+        Using m = Principal(Of frmMainAlmacen)("almacen")
+            Al(Of frmBuscarProveedor)(Sub(f)
+                                          Dim g = Control(Of DataGridView)(f, "dgv_BuscarProveedor")
+                                          Escribir(Control(Of TextBox)(f, "txtBuscar"), "J53 ELIMINAR" & vbCr)
+                                          ClicCelda(g, 0, Columna(g, "btnDelete"))
+                                          quedan = g.Rows.Cast(Of DataGridViewRow).Count(Function(r) CInt(r.Cells("Provider_ID").Value) = id)
+                                          f.Close()
+                                      End Sub)
+            Correr(Sub() Clic(m, "btnProveedor"))
+        End Using
+        Assert.Equal(0, quedan)
+        Assert.True(CBool(Valor("SELECT IsDisabled FROM [BD_RenveMex].[dbo].[UTIL_Provider] WHERE Provider_ID = @p0", id)))
+    End Sub
+
+    ' J54: "Nuevo" creates a supplier; "Editar" on its row changes its city. The list is rebuilt after each.
+    <Fact>
+    Public Sub ProveedorSeCreaYEdita()
+        Using m = Principal(Of frmMainAlmacen)("almacen")
+            Al(Of frmBuscarProveedor)(Sub(f) Clic(f, "Button5"))
+            Al(Of frmProveedores)(Sub(p)
+                                      Control(Of TextBox)(p, "txtNombre").Text = "PROVEEDOR J54"
+                                      Control(Of TextBox)(p, "txtCiudad").Text = "URUAPAN"
+                                      Clic(p, "btnGuardar")
+                                  End Sub)
+            Correr(Sub() Clic(m, "btnProveedor"))
+            Dim b = Application.OpenForms.OfType(Of frmBuscarProveedor).Single()
+            Dim g = Control(Of DataGridView)(b, "dgv_BuscarProveedor")
+            Al(Of frmProveedores)(Sub(p)
+                                      Control(Of TextBox)(p, "txtCiudad").Text = "ZAMORA"
+                                      Clic(p, "btnGuardar")
+                                  End Sub)
+            Correr(Sub()
+                       Escribir(Control(Of TextBox)(b, "txtBuscar"), "PROVEEDOR J54" & vbCr)
+                       ClicCelda(g, 0, Columna(g, "btnEdit"))
+                   End Sub)
+            b.Close()
+        End Using
+        Assert.Equal("ZAMORA", Valor("SELECT City FROM [BD_RenveMex].[dbo].[UTIL_Provider] WHERE ProviderName = 'PROVEEDOR J54'"))
+    End Sub
+
+    ' J55: a unit-4 warehouse user sees a supplier's movements ("Ver Movimientos").
+    <Fact>
+    Public Sub HistorialProveedorMuestraSusPartidas()
+        Valor("INSERT INTO Usuarios (nombre_usuario, contraseña_usuario, nombre_completo, correo, IdTipoUsuario, id_departamento, id_unidadNegocio) VALUES ('almacen4', '1234', 'ALMACEN UNIDAD 4', 'almacen4@empresa.example', 4, 33, 4)")
+        Dim prov = Proveedor("PROVEEDOR J55 HISTORIAL")
+        Dim detalle = CInt(Valor("INSERT INTO requisicion_detalle (id_requi, producto, cantidad, id_proveedor, status_partida) VALUES (1, 1, 3, @p0, 5); SELECT SCOPE_IDENTITY()", prov))
+        Dim partidas As New List(Of Integer)
+        Using m = Principal(Of frmMainAlmacen)("almacen4")
+            Al(Of frmBuscarProveedor)(Sub(f)
+                                          Dim g = Control(Of DataGridView)(f, "dgv_BuscarProveedor")
+                                          Escribir(Control(Of TextBox)(f, "txtBuscar"), "J55 HISTORIAL" & vbCr)
+                                          ClicCelda(g, 0, Columna(g, "btnHistory"))
+                                          f.Close()
+                                      End Sub)
+            Al(Of frmHistorialProveedor)(Sub(h)
+                                             partidas.AddRange(Control(Of DataGridView)(h, "dgvHistorial").Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("id_detalle").Value)))
+                                             Clic(h, "btnCerrar")
+                                         End Sub)
+            Correr(Sub() Clic(m, "btnProveedor"))
+        End Using
+        Assert.Equal({detalle}, partidas)
+    End Sub
+
+    ' Rules of J50/J51: a category with subcategories, or a subcategory with products, is not deleted.
+    <Fact>
+    Public Sub BorrarCategoriaOSubcategoriaEnUsoSeRechaza()
+        Dim cat = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA R1 EN USO', 'TRA'); SELECT SCOPE_IDENTITY()"))
+        Dim subcat = CInt(Valor("INSERT INTO Producto_SubCategorias (Nombre, Descripcion, id_categoriaProducto, ClaveCompras) VALUES ('SUBCATEGORIA R1 EN USO', ' ', @p0, 'TRA-101-00000'); SELECT SCOPE_IDENTITY()", cat))
+        Valor("INSERT INTO productos (prod_codigo, prod_nombre, id_categoriaProducto, id_SubCategoria) VALUES ('TRA-101-00001', 'PRODUCTO R1', @p0, @p1)", cat, subcat)
+        Dim avisos As New List(Of String)
+        Using m = Principal(Of frmPanelAdministrador)("admin")
+            For Each paso In {"btnCategorias", "btnSubCategorias"}
+                Dim eliminar = Sub(f As Form, nombre As String)
+                                   Dim g = Control(Of DataGridView)(f, "dgvSimilares")
+                                   Escribir(Control(Of TextBox)(f, "txtNombre"), nombre)
+                                   ClicCelda(g, 0, Columna(g, "Eliminar"))
+                                   f.Close()
+                               End Sub
+                If paso = "btnCategorias" Then
+                    Al(Of frmCategorias)(Sub(f) eliminar(f, "CATEGORIA R1 EN USO "))
+                    Responder("Yes", "eliminar esta categoría")
+                Else
+                    Al(Of FrmSubCategorias)(Sub(f) eliminar(f, "SUBCATEGORIA R1 EN USO "))
+                    Responder("Yes", "eliminar esta subcategoría")
+                End If
+                Correr(Sub() Clic(m, paso))
+                avisos.AddRange(Mensajes)
+            Next
+        End Using
+        Assert.Equal(2, avisos.Where(Function(t) t = "No se pueden eliminar registros ya relacionados").Count())
+        Assert.Equal(0, CInt(Valor("SELECT IsDisabled FROM Producto_Categorias WHERE id_ProductoCategoria = @p0", cat)))
+        Assert.Equal(0, CInt(Valor("SELECT IsDisabled FROM Producto_SubCategorias WHERE id_ProductoSubCategoria = @p0", subcat)))
+    End Sub
+
+    ' Rules of J52 ELIMINAR: a pending product no requisition uses is disabled; one in use is first replaced in its
+    ' requisitions through frmChangeProduct, then disabled.
+    <Fact>
+    Public Sub EliminarEnVerificacionDeshabilitaOReemplaza()
+        Dim libre = Producto("PRODUCTO R2 SIN USO", "", True)
+        Dim usado = Producto("PRODUCTO R2 EN USO", "", True)
+        Dim detalle = CInt(Valor("INSERT INTO requisicion_detalle (id_requi, producto, cantidad) VALUES (1, @p0, 2); SELECT SCOPE_IDENTITY()", usado))
+        Using m = Principal(Of frmMainValida)("compras")
+            Al(Of frmVerficarProductos)(Sub(f)
+                                            Dim g = Control(Of DataGridView)(f, "dgvDetalle1")
+                                            For Each id In {libre, usado}
+                                                ClicCelda(g, g.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = id).Index, 3)
+                                                Clic(f, "btn_Eliminar")
+                                            Next
+                                        End Sub)
+            Al(Of frmChangeProduct)(Sub(c)
+                                        Control(Of ComboBox)(c, "cboProducts").SelectedValue = 2
+                                        Clic(c, "Button5")
+                                        Application.OpenForms.OfType(Of frmVerficarProductos).Single().Close()
+                                    End Sub)
+            Correr(Sub() Clic(m, "Button8"))
+        End Using
+        Assert.Equal(1, CInt(Valor("SELECT IsDisabled FROM productos WHERE id_producto = @p0", libre)))
+        Assert.Equal(2, CInt(Valor("SELECT producto FROM requisicion_detalle WHERE id_detalle = @p0", detalle)))
+        Assert.Equal(1, CInt(Valor("SELECT IsDisabled FROM productos WHERE id_producto = @p0", usado)))
+    End Sub
+
+    ' Rule of J47/J49: only department 8 gets the catalog's "Editar" and "Eliminar" columns (almacen is of department 33).
+    <Fact>
+    Public Sub CatalogoSinEdicionFueraDelDepartamento8()
+        Dim visibles As New List(Of Boolean)
+        Using m = Principal(Of frmMainAlmacen)("almacen")
+            Al(Of frmBuscarProducto)(Sub(f)
+                                         Dim g = Control(Of DataGridView)(f, "dgv_Productos")
+                                         visibles.Add(g.Columns("Editar").Visible)
+                                         visibles.Add(g.Columns("Eliminar").Visible)
+                                         f.Close()
+                                     End Sub)
+            Correr(Sub() Clic(m, "Button10"))
+        End Using
+        Assert.Equal({False, False}, visibles)
+    End Sub
+End Class
