@@ -113,7 +113,7 @@ CREATE TABLE Producto_SubCategorias (
   IsDisabled INT NOT NULL DEFAULT 0
 );
 
--- prod_nuevo = 1 while a new product waits for purchasing to verify it (NULL once validated).
+-- prod_nuevo is 0 (not NULL) while a new product waits for purchasing to verify it (NULL once validated).
 CREATE TABLE productos (
   id_producto INT AUTO_INCREMENT PRIMARY KEY,
   prod_codigo VARCHAR(50) NULL,

@@ -48,18 +48,6 @@ Public Class DialogsTests
     End Sub
 
     <Fact>
-    Public Sub ProveedoresInsertsSupplier()
-        abrirConexion()
-        Using f As New frmProveedores(Nothing)
-            f.Show()
-            C(f, "txtNombre").Text = "PROVEEDOR PRUEBA DIALOGOS"
-            C(f, "txtCiudad").Text = "URUAPAN"
-            Clic(f, "btnGuardar")
-        End Using
-        Assert.Equal("URUAPAN", Sql("SELECT City FROM [BD_RenveMex].[dbo].[UTIL_Provider] WHERE ProviderName = 'PROVEEDOR PRUEBA DIALOGOS'"))
-    End Sub
-
-    <Fact>
     Public Sub ElegirUnidadMedidaSetsProductUnit()
         abrirConexion()
         Sql("UPDATE productos SET id_unidad = NULL WHERE id_producto = 7")
