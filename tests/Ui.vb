@@ -186,14 +186,14 @@ Friend Module Ui
         Bombear()
     End Sub
 
-    ''' <summary>The user's main window as frmLogin opens it after the user logs in (globals of Modulo set), shown.</summary>
+    ''' <summary>The user's main window as frmLogin opens it after the user logs in (globals of Modulo set), shown;
+    ''' its load runs as a job (a message box it shows is answered, a failure fails the test).</summary>
     Public Function Principal(Of T As {Form, New})(usuario As String) As T
         abrirConexion()
         usuarioRegistrado(usuario)
         isShopping = (tipoUsuario = 3)
         Dim f As New T
-        f.Show()
-        Bombear()
+        Ejecutar(Sub() f.Show())
         Return f
     End Function
 
