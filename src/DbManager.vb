@@ -229,10 +229,10 @@ Public Class DbManager
         _message = String.Empty
 
         Using sqlConnection = OpenSqlConnection()
-            ' The joins are inner joins. A detail row whose list has no Archivos row, or whose
-            ' Archivos row has no matching Moneda, is dropped. A list with several Archivos rows
-            ' repeats each detail line once per row. The column named Id_Proveedor carries
-            ' M.simbologia from Moneda, not a supplier id.
+            ' The joins are inner joins. A detail row whose list has no principal Archivos row, or
+            ' whose principal row has no matching Moneda, is dropped. Only the principal quotation
+            ' is joined, so each line comes once however many files the list has. The column named
+            ' Id_Proveedor carries M.simbologia from Moneda, not a supplier id.
             Using sqlCommand = New SqlCommand("SELECT  det.cantidad AS Cantidad, 
                 P.prod_nombre AS Producto,
                 det.precio_unitario AS Precio,
@@ -240,7 +240,7 @@ Public Class DbManager
                 M.simbologia AS Id_Proveedor
                 FROM requisicion_detalle det
                 JOIN Productos P ON det.producto = P.id_producto
-                JOIN Archivos A ON det.id_ListaCompra = A.id_ListaCompra
+                JOIN Archivos A ON det.id_ListaCompra = A.id_ListaCompra AND A.opc_Principal = 1
                 JOIN Moneda M ON A.id_Moneda = M.id_Moneda 
                 WHERE det.id_ListaCompra = @IdLista", sqlConnection)
 

@@ -15,7 +15,6 @@ Public Class frmChangeFechaRecepcion
         If db._result Then
             MsgBox("Fecha Actualizada", vbInformation, "Guardado Correctamente")
             Me.DialogResult = DialogResult.OK
-            Me.Dispose()
         Else
             ' The dialog stays open so the user can retry.
             MsgBox("Error: " & db._message, vbCritical, "Error")
@@ -23,7 +22,7 @@ Public Class frmChangeFechaRecepcion
     End Sub
 
     Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub frmChangeFechaRecepcion_Load(sender As Object, e As EventArgs) Handles MyBase.Load

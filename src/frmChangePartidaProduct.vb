@@ -101,7 +101,6 @@ Public Class frmChangePartidaProduct
                 cmd.Parameters.AddWithValue("@id", _idPartida)
                 cmd.ExecuteNonQuery()
             End Using
-            Dispose()
 
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Else

@@ -46,6 +46,7 @@ Public Class frmCrearListasCompra
     ''' shifts all of these.
     ''' </summary>
     Private Sub formato_DgvListaCompra()
+        dgvListaCompra.CurrentCell = Nothing ' leave the clicked cell before its column goes (Mono's grid fails otherwise)
         dgvListaCompra.Columns.Clear()
         dgvListaCompra.Columns.Add("00", "No.")
         dgvListaCompra.Columns.Add("0", "ID LISTA")
@@ -1019,6 +1020,7 @@ Public Class frmCrearListasCompra
 
                 Dim result As DialogResult
                 result = frmLlenarListaCompra.ShowDialog()
+                frmLlenarListaCompra.Dispose() ' a fresh form next time (under Mono it must not dispose itself while shown)
                 If result = vbOK Then
                     formato_DgvListaCompra()
                     formato_DgvDetalle()
@@ -1044,6 +1046,7 @@ Public Class frmCrearListasCompra
 
         Dim result As DialogResult
         result = frmLlenarListaCompra.ShowDialog()
+        frmLlenarListaCompra.Dispose() ' a fresh form next time (under Mono it must not dispose itself while shown)
 
         ' This is a rebuild, not an append: formato_DgvListaCompra clears the rows before
         ' cargar_ListaCompra reloads them.
@@ -1133,6 +1136,7 @@ Public Class frmCrearListasCompra
 
             Dim result As DialogResult
             result = frmLlenarListaCompra.ShowDialog()
+            frmLlenarListaCompra.Dispose() ' a fresh form next time (under Mono it must not dispose itself while shown)
             If result = vbOK Then
                 formato_DgvListaCompra()
                 formato_DgvDetalle()

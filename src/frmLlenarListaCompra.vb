@@ -507,13 +507,6 @@ Public Class frmLlenarListaCompra
         End If
     End Sub
 
-    ''' <summary>
-    ''' The instance is disposed when it closes, so it cannot be shown again.
-    ''' </summary>
-    Private Sub frmLlenarListaCompra_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
-        Me.Dispose()
-    End Sub
-
     Private Sub frmLlenarListaCompra_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             ' The order of these calls matters. Grid columns must exist before rows are added.
@@ -1403,6 +1396,9 @@ Public Class frmLlenarListaCompra
     ''' CellEndEdit, it does not refresh the MXN amount.
     ''' </summary>
     Private Sub DgvDetalle_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles DgvDetalle.CellValueChanged
+        ' The amounts this handler writes (column 6) need no recount. Mono raises the event again
+        ' even for an unchanged value, so without this the handler would call itself without end.
+        If e.ColumnIndex = 6 Then Exit Sub
         Dim TotalPartida As Double = 0.0
         Dim Total As Double = 0.0
         Dim precio_unitario As Double = 0.0

@@ -671,8 +671,12 @@ Partial Public Class frmMainValida
         End Using
 
         ' Asigna el DataTable al DataGridView
+        ' The first binding gives the form its BindingContext, and Mono then rebinds every grid of the
+        ' form, moving dgvPartidas to its first cell; the clicked cell is put back.
+        Dim celdaPartidas As DataGridViewCell = dgvPartidas.CurrentCell
         dgvMainArchivosPartida.DataSource = Nothing ' Limpia el DataGridView antes de cargar nuevos datos
         dgvMainArchivosPartida.DataSource = dt
+        dgvPartidas.CurrentCell = celdaPartidas
     End Sub
 
 End Class

@@ -95,6 +95,7 @@ Partial Public Class frmMainValida
     ''' read here.
     ''' </summary>
     Private Sub Formato_dgvPartidas(Optional showListaCompra As Object = False, Optional showRequote As Object = False, Optional showReception As Object = False, Optional showEditRequi As Object = False)
+        dgvPartidas.CurrentCell = Nothing ' leave the clicked cell before its column goes (Mono's grid fails otherwise)
         dgvPartidas.Columns.Clear()
 
         ' Verifica si el usuario tiene suplentes en la tabla USUARIOS
