@@ -193,7 +193,13 @@ Friend Module Ui
         usuarioRegistrado(usuario)
         isShopping = (tipoUsuario = 3)
         Dim f As New T
-        Ejecutar(Sub() f.Show())
+        Dim luego = pasos.ToList()   ' steps queued for the job that follows
+        pasos.Clear()
+        Try
+            Ejecutar(Sub() f.Show())
+        Finally
+            pasos.AddRange(luego)
+        End Try
         Return f
     End Function
 
