@@ -21,19 +21,6 @@ Public Class AuthorizationTests
         Return Folios(g).IndexOf(folio)
     End Function
 
-    ' What the user does next in a window whose clicks open further windows: it runs from the window's message loop
-    ' once the driver's step has returned, so the driver can answer those windows (inside a step it cannot); what it
-    ' throws reaches the driver as an exception that left a handler.
-    Private Shared Sub Luego(f As Form, accion As Action)
-        f.BeginInvoke(Sub()
-                          Try
-                              accion()
-                          Catch ex As Exception
-                              Application.OnThreadException(ex)
-                          End Try
-                      End Sub)
-    End Sub
-
     ' The user picks an item of a drop-down list (the value, then the SelectionChangeCommitted that only a user's pick raises).
     Private Shared Sub Elegir(combo As ComboBox, valor As Object)
         combo.SelectedValue = valor

@@ -5,12 +5,6 @@ Imports REQUISICIONES.Tests.WarehouseJobsTests
 ' CONTPAQi", frmSynContpaq), whose SDK stand-in (stubs/OutsideLibs/SDKCommer.vb) journals what it is sent.
 Public Class ContpaqiTests
 
-    ' What the user does in the next window of type T, run once the driver's step has returned, so that the
-    ' windows and message boxes it opens get their own steps.
-    Private Shared Sub Luego(Of T As Form)(accion As Action(Of T))
-        Cuando(Of T)(Sub(f) f.BeginInvoke(Sub() accion(f)))
-    End Sub
-
     ' J56 (almacen, "Sync Prods Comer.", Yes): products of the user's business line without a CONTPAQi code get
     ' their own code as CCODIGOPRODUCTO.
     <Fact>

@@ -7,12 +7,6 @@ Imports REQUISICIONES.Tests.WarehouseJobsTests
 ' "Agregar Factura", frmInsertarFactura_v2), and for the TRM warehouse from frmMainAlmacen's "Lista de Facturas".
 Public Class InvoiceTests
 
-    ' What the user does in the next window of type T, run once the driver's step has returned, so that the
-    ' windows and message boxes it opens get their own steps.
-    Private Shared Sub Luego(Of T As Form)(accion As Action(Of T))
-        Cuando(Of T)(Sub(f) f.BeginInvoke(Sub() accion(f)))
-    End Sub
-
     ' Enter pressed in a text box (what its KeyPress handlers see).
     Private Shared Sub Intro(c As Control)
         GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyPressEventArgs(Chr(13))})

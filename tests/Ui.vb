@@ -31,6 +31,24 @@ Friend Module Ui
         pasos.Add(New Paso With {.Texto = If(texto, ""), .Accion = Sub(f) Pulsar(f, boton)})
     End Sub
 
+    ''' <summary>What the user does in the next window of type T, run once the driver's step has returned, so that the
+    ''' windows and message boxes it opens get their own steps.</summary>
+    Public Sub Luego(Of T As Form)(accion As Action(Of T))
+        Cuando(Of T)(Sub(f) f.BeginInvoke(Sub() accion(f)))
+    End Sub
+
+    ''' <summary>What the user does next in a step's window, from the window's message loop once the step has returned,
+    ''' so the driver can answer the windows it opens; what it throws fails the job.</summary>
+    Public Sub Luego(f As Form, accion As Action)
+        f.BeginInvoke(Sub()
+                          Try
+                              accion()
+                          Catch ex As Exception
+                              Application.OnThreadException(ex)
+                          End Try
+                      End Sub)
+    End Sub
+
     ''' <summary>Runs the start of a job and every queued step; fails when a step's window never opened or a handler threw.</summary>
     Public Sub Ejecutar(inicio As Action, Optional segundos As Integer = 60)
         Mensajes.Clear() : errores.Clear() : vistos.Clear() : enCurso = 0

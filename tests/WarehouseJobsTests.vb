@@ -2,12 +2,6 @@
 ' "Recepcion" button) and frmCapturaObservacion, then the percentage rules reception rests on.
 Public Class WarehouseJobsTests
 
-    ' What the user does in the next window of type T, run once the driver's step has returned, so that the
-    ' windows and message boxes it opens get their own steps.
-    Private Shared Sub Luego(Of T As Form)(accion As Action(Of T))
-        Cuando(Of T)(Sub(f) f.BeginInvoke(Sub() accion(f)))
-    End Sub
-
     ' A packaging-material requisition of the warehouse user saved as frmRequisicionMaterialEmpaque saves it
     ' (RequisicionesManager.SaveRequiMaterialEmpaque): one purchase list in transit from supplier 3, warehouse 2,
     ' with a line of boxes (product 4, $12.50) per quantity. Returns the requisition's folio.

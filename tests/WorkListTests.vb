@@ -17,19 +17,6 @@ Public Class WorkListTests
         Return g.Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("id_partida").Value)).ToList()
     End Function
 
-    ' What the user does next in a window whose clicks open further windows: it runs from the window's message loop
-    ' once the driver's step has returned, so the driver can answer those windows (inside a step it cannot); what it
-    ' throws reaches the driver as an exception that left a handler.
-    Private Shared Sub Luego(f As Form, accion As Action)
-        f.BeginInvoke(Sub()
-                          Try
-                              accion()
-                          Catch ex As Exception
-                              Application.OnThreadException(ex)
-                          End Try
-                      End Sub)
-    End Sub
-
     ' J4: after almacen made a requisition ("GENERAR REQUISICION") and it was authorized, compras' grid lists its line
     ' with the segment the form chose, and the older lines after it.
     <Fact>
