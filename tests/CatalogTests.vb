@@ -7,46 +7,6 @@ Imports System.Reflection
 ' main window's button, then the rules they rest on.
 Public Class CatalogTests
     Private Shared ReadOnly Raiz As String = ConfigurationManager.AppSettings("FilePath")
-    Private Shared ReadOnly fallos As New List(Of Exception)
-
-    ' The driver runs a window's step inside its timer, where a message box or dialog the step opens would never
-    ' be answered: what the user does in that window runs right after the step, from the window's message queue.
-    Private Shared Sub Al(Of T As Form)(accion As Action(Of T))
-        Cuando(Of T)(Sub(f) f.BeginInvoke(New Action(Sub()
-                                                         Try
-                                                             accion(f)
-                                                         Catch ex As Exception
-                                                             fallos.Add(ex)
-                                                         End Try
-                                                     End Sub)))
-    End Sub
-
-    ' Ejecutar, failing also when a step of Al failed. The windows the job showed and closed are disposed, message
-    ' boxes included: Mono disposes no dialog, and when it finalizes one whose owner is gone too the process dies.
-    ' Windows a failed job left open are disposed too.
-    Private Shared Sub Correr(inicio As Action)
-        fallos.Clear()
-        Dim antes = Application.OpenForms.Cast(Of Form).ToList()
-        Dim vistas As New List(Of Form)
-        Dim t As New Timer With {.Interval = 20}
-        AddHandler t.Tick, Sub() vistas.AddRange(Application.OpenForms.Cast(Of Form).Except(antes).Except(vistas).ToList())
-        t.Start()
-        Try
-            Ejecutar(inicio)
-            If fallos.Count > 0 Then Throw New Exception("Un paso falló: " & fallos(0).Message, fallos(0))
-        Catch
-            For Each f In Application.OpenForms.Cast(Of Form).Except(antes).ToList()
-                f.Dispose()
-            Next
-            Throw
-        Finally
-            t.Dispose()
-            For Each f In Enumerable.Reverse(vistas).Where(Function(x) Not x.Visible).ToList()
-                f.Dispose()
-            Next
-        End Try
-    End Sub
-
     ' The file the user picks in the next file dialog (Mono's own dialog: file name box, then Open).
     Private Shared Sub ElegirArchivo(ruta As String)
         Cuando(Of Form)(Sub(d)
@@ -97,18 +57,18 @@ Public Class CatalogTests
         Producto("PRODUCTO J47 CATALOGO", foto, True)
         Dim nuevo As Object = Nothing, ancho = 0, filas = -1
         Using m = Principal(Of frmMainAlmacen)("almacen")
-            Al(Of frmBuscarProducto)(Sub(f)
-                                         Dim g = Control(Of DataGridView)(f, "dgv_Productos")
-                                         Escribir(Control(Of TextBox)(f, "txtBuscarProducto"), "J47 CATALOGO" & vbCr)
-                                         nuevo = g.Rows(0).Cells("ProductoNuevo").Value
-                                         ClicCelda(g, 0, Columna(g, "NOMBRE"))
-                                         Dim imagen = Control(Of PictureBox)(f, "ImagenArticulo").Image
-                                         ancho = If(imagen Is Nothing, 0, imagen.Width)
-                                         Escribir(Control(Of TextBox)(f, "txtBuscarProducto"), "X" & vbCr)
-                                         filas = g.Rows.Count
-                                         f.Close()
-                                     End Sub)
-            Correr(Sub() Clic(m, "Button10"))
+            Luego(Of frmBuscarProducto)(Sub(f)
+                                           Dim g = Control(Of DataGridView)(f, "dgv_Productos")
+                                           Escribir(Control(Of TextBox)(f, "txtBuscarProducto"), "J47 CATALOGO" & vbCr)
+                                           nuevo = g.Rows(0).Cells("ProductoNuevo").Value
+                                           ClicCelda(g, 0, Columna(g, "NOMBRE"))
+                                           Dim imagen = Control(Of PictureBox)(f, "ImagenArticulo").Image
+                                           ancho = If(imagen Is Nothing, 0, imagen.Width)
+                                           Escribir(Control(Of TextBox)(f, "txtBuscarProducto"), "X" & vbCr)
+                                           filas = g.Rows.Count
+                                           f.Close()
+                                       End Sub)
+            Ejecutar(Sub() Clic(m, "Button10"))
         End Using
         Assert.Equal("SI", nuevo)
         Assert.Equal(3, ancho)
@@ -123,17 +83,17 @@ Public Class CatalogTests
         Valor("INSERT INTO Producto_SubCategorias (Nombre, Descripcion, id_categoriaProducto, ClaveCompras) VALUES ('SUB J48', ' ', @p0, 'TJA-101-00000')", cat)
         Dim archivo = Png(Path.Combine(Path.GetTempPath(), "j48.png"))
         Using m = Principal(Of frmMainAlmacen)("almacen")
-            Al(Of frmProductos)(Sub(f)
-                                    Control(Of ComboBox)(f, "chkCategories").SelectedValue = cat
-                                    Clic(f, "Button2")
-                                    For Each nombre In {"PRODUCTO J48 UNO", "PRODUCTO J48 DOS"}
-                                        Control(Of TextBox)(f, "txtNombreProducto").Text = nombre
-                                        Clic(f, "Button1")
-                                    Next
-                                    f.Close()
-                                End Sub)
+            Luego(Of frmProductos)(Sub(f)
+                                      Control(Of ComboBox)(f, "chkCategories").SelectedValue = cat
+                                      Clic(f, "Button2")
+                                      For Each nombre In {"PRODUCTO J48 UNO", "PRODUCTO J48 DOS"}
+                                          Control(Of TextBox)(f, "txtNombreProducto").Text = nombre
+                                          Clic(f, "Button1")
+                                      Next
+                                      f.Close()
+                                  End Sub)
             ElegirArchivo(archivo)
-            Correr(Sub() Clic(m, "Button6"))
+            Ejecutar(Sub() Clic(m, "Button6"))
         End Using
         Assert.Equal("TJA-101-00001", Valor("SELECT prod_codigo FROM productos WHERE prod_nombre = 'PRODUCTO J48 UNO'"))
         Assert.Equal("TJA-101-00002", Valor("SELECT prod_codigo FROM productos WHERE prod_nombre = 'PRODUCTO J48 DOS'"))
@@ -149,24 +109,24 @@ Public Class CatalogTests
         Png(Raiz & foto)
         Dim id = Producto("PRODUCTO J49 EDITAR", foto, False)
         Using m = Principal(Of frmMainValida)("compras")
-            Al(Of frmBuscarProducto)(Sub(f)
-                                         Dim g = Control(Of DataGridView)(f, "dgv_Productos")
-                                         Escribir(Control(Of TextBox)(f, "txtBuscarProducto"), "J49 EDITAR" & vbCr)
-                                         ClicCelda(g, 0, Columna(g, "Editar"))
-                                         ClicCelda(g, 0, Columna(g, "Editar"))
-                                         ClicCelda(g, 0, Columna(g, "Eliminar"))
-                                         f.Close()
-                                     End Sub)
-            Al(Of frmEditarProducto)(Sub(e)
-                                         Control(Of TextBox)(e, "txtModelo").Text = "MODELO J49"
-                                         Clic(e, "Button1")
-                                     End Sub)
-            Al(Of frmEditarProducto)(Sub(e)
-                                         Control(Of TextBox)(e, "txtModelo").Text = "SIN GUARDAR"
-                                         Clic(e, "Button3")
-                                     End Sub)
+            Luego(Of frmBuscarProducto)(Sub(f)
+                                           Dim g = Control(Of DataGridView)(f, "dgv_Productos")
+                                           Escribir(Control(Of TextBox)(f, "txtBuscarProducto"), "J49 EDITAR" & vbCr)
+                                           ClicCelda(g, 0, Columna(g, "Editar"))
+                                           ClicCelda(g, 0, Columna(g, "Editar"))
+                                           ClicCelda(g, 0, Columna(g, "Eliminar"))
+                                           f.Close()
+                                       End Sub)
+            Luego(Of frmEditarProducto)(Sub(e)
+                                           Control(Of TextBox)(e, "txtModelo").Text = "MODELO J49"
+                                           Clic(e, "Button1")
+                                       End Sub)
+            Luego(Of frmEditarProducto)(Sub(e)
+                                           Control(Of TextBox)(e, "txtModelo").Text = "SIN GUARDAR"
+                                           Clic(e, "Button3")
+                                       End Sub)
             Responder("Yes", "eliminar este artículo")
-            Correr(Sub() Clic(m, "Button10"))
+            Ejecutar(Sub() Clic(m, "Button10"))
         End Using
         Assert.Equal("MODELO J49", Valor("SELECT prod_modelo FROM productos WHERE id_producto = @p0", id))
         Assert.Equal(foto, Valor("SELECT prod_foto FROM productos WHERE id_producto = @p0", id))
@@ -177,21 +137,21 @@ Public Class CatalogTests
     <Fact>
     Public Sub CategoriaSeAgregaEditaYElimina()
         Using m = Principal(Of frmPanelAdministrador)("admin")
-            Al(Of frmCategorias)(Sub(f)
-                                     Dim g = Control(Of DataGridView)(f, "dgvSimilares")
-                                     Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA J50")
-                                     Escribir(Control(Of TextBox)(f, "txtDescripcion"), "TJB")
-                                     Clic(f, "Button1")
-                                     Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA J50 ")
-                                     ClicCelda(g, 0, Columna(g, "Editar"))
-                                     Control(Of TextBox)(f, "txtDescripcion").Text = "TJC"
-                                     Clic(f, "Button1")
-                                     Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA J50 ")
-                                     ClicCelda(g, 0, Columna(g, "Eliminar"))
-                                     f.Close()
-                                 End Sub)
+            Luego(Of frmCategorias)(Sub(f)
+                                       Dim g = Control(Of DataGridView)(f, "dgvSimilares")
+                                       Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA J50")
+                                       Escribir(Control(Of TextBox)(f, "txtDescripcion"), "TJB")
+                                       Clic(f, "Button1")
+                                       Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA J50 ")
+                                       ClicCelda(g, 0, Columna(g, "Editar"))
+                                       Control(Of TextBox)(f, "txtDescripcion").Text = "TJC"
+                                       Clic(f, "Button1")
+                                       Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA J50 ")
+                                       ClicCelda(g, 0, Columna(g, "Eliminar"))
+                                       f.Close()
+                                   End Sub)
             Responder("Yes", "eliminar esta categoría")
-            Correr(Sub() Clic(m, "btnCategorias"))
+            Ejecutar(Sub() Clic(m, "btnCategorias"))
         End Using
         Assert.Equal("TJC", Valor("SELECT Descripcion FROM Producto_Categorias WHERE Nombre = 'CATEGORIA J50'"))
         Assert.Equal(1, CInt(Valor("SELECT IsDisabled FROM Producto_Categorias WHERE Nombre = 'CATEGORIA J50'")))
@@ -205,19 +165,19 @@ Public Class CatalogTests
         Dim b = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA J51 B', 'TJE'); SELECT SCOPE_IDENTITY()"))
         Dim clave As Object = Nothing
         Using m = Principal(Of frmPanelAdministrador)("admin")
-            Al(Of FrmSubCategorias)(Sub(f)
-                                        Dim g = Control(Of DataGridView)(f, "dgvSimilares")
-                                        Control(Of ComboBox)(f, "cboCategoria").SelectedValue = a
-                                        Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA J51")
-                                        Clic(f, "Button1")
-                                        clave = Valor("SELECT ClaveCompras FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA J51'")
-                                        Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA J51 ")
-                                        ClicCelda(g, 0, Columna(g, "Editar"))
-                                        Control(Of ComboBox)(f, "cboCategoria").SelectedValue = b
-                                        Clic(f, "Button1")
-                                        f.Close()
-                                    End Sub)
-            Correr(Sub() Clic(m, "btnSubCategorias"))
+            Luego(Of FrmSubCategorias)(Sub(f)
+                                          Dim g = Control(Of DataGridView)(f, "dgvSimilares")
+                                          Control(Of ComboBox)(f, "cboCategoria").SelectedValue = a
+                                          Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA J51")
+                                          Clic(f, "Button1")
+                                          clave = Valor("SELECT ClaveCompras FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA J51'")
+                                          Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA J51 ")
+                                          ClicCelda(g, 0, Columna(g, "Editar"))
+                                          Control(Of ComboBox)(f, "cboCategoria").SelectedValue = b
+                                          Clic(f, "Button1")
+                                          f.Close()
+                                      End Sub)
+            Ejecutar(Sub() Clic(m, "btnSubCategorias"))
         End Using
         Assert.Equal("TJD-101-00000", clave)
         Assert.Equal("TJE-101-00000", Valor("SELECT ClaveCompras FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA J51'"))
@@ -231,16 +191,16 @@ Public Class CatalogTests
         Png(Raiz & foto)
         Dim id = Producto("PRODUCTO J52 VERIFICAR", foto, True)
         Using m = Principal(Of frmMainValida)("compras")
-            Al(Of frmVerficarProductos)(Sub(f)
-                                            Dim g = Control(Of DataGridView)(f, "dgvDetalle1")
-                                            ClicCelda(g, g.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = id).Index, 3)
-                                            Clic(f, "Button5")
-                                            Control(Of TextBox)(f, "txtModelo").Text = "MODELO J52"
-                                            Clic(f, "Button5")
-                                            f.Close()
-                                        End Sub)
+            Luego(Of frmVerficarProductos)(Sub(f)
+                                              Dim g = Control(Of DataGridView)(f, "dgvDetalle1")
+                                              ClicCelda(g, g.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = id).Index, 3)
+                                              Clic(f, "Button5")
+                                              Control(Of TextBox)(f, "txtModelo").Text = "MODELO J52"
+                                              Clic(f, "Button5")
+                                              f.Close()
+                                          End Sub)
             Responder("Yes", "deseas modificar")
-            Correr(Sub() Clic(m, "Button8"))
+            Ejecutar(Sub() Clic(m, "Button8"))
         End Using
         Assert.Equal("MODELO J52", Valor("SELECT prod_modelo FROM productos WHERE id_producto = @p0", id))
         Assert.True(IsDBNull(Valor("SELECT prod_nuevo FROM productos WHERE id_producto = @p0", id)))
@@ -253,14 +213,14 @@ Public Class CatalogTests
         Dim id = Proveedor("PROVEEDOR J53 ELIMINAR")
         Dim quedan = -1
         Using m = Principal(Of frmMainAlmacen)("almacen")
-            Al(Of frmBuscarProveedor)(Sub(f)
-                                          Dim g = Control(Of DataGridView)(f, "dgv_BuscarProveedor")
-                                          Escribir(Control(Of TextBox)(f, "txtBuscar"), "J53 ELIMINAR" & vbCr)
-                                          ClicCelda(g, 0, Columna(g, "btnDelete"))
-                                          quedan = g.Rows.Cast(Of DataGridViewRow).Count(Function(r) CInt(r.Cells("Provider_ID").Value) = id)
-                                          f.Close()
-                                      End Sub)
-            Correr(Sub() Clic(m, "btnProveedor"))
+            Luego(Of frmBuscarProveedor)(Sub(f)
+                                            Dim g = Control(Of DataGridView)(f, "dgv_BuscarProveedor")
+                                            Escribir(Control(Of TextBox)(f, "txtBuscar"), "J53 ELIMINAR" & vbCr)
+                                            ClicCelda(g, 0, Columna(g, "btnDelete"))
+                                            quedan = g.Rows.Cast(Of DataGridViewRow).Count(Function(r) CInt(r.Cells("Provider_ID").Value) = id)
+                                            f.Close()
+                                        End Sub)
+            Ejecutar(Sub() Clic(m, "btnProveedor"))
         End Using
         Assert.Equal(0, quedan)
         Assert.True(CBool(Valor("SELECT IsDisabled FROM [BD_RenveMex].[dbo].[UTIL_Provider] WHERE Provider_ID = @p0", id)))
@@ -270,20 +230,20 @@ Public Class CatalogTests
     <Fact>
     Public Sub ProveedorSeCreaYEdita()
         Using m = Principal(Of frmMainAlmacen)("almacen")
-            Al(Of frmBuscarProveedor)(Sub(f) Clic(f, "Button5"))
-            Al(Of frmProveedores)(Sub(p)
-                                      Control(Of TextBox)(p, "txtNombre").Text = "PROVEEDOR J54"
-                                      Control(Of TextBox)(p, "txtCiudad").Text = "URUAPAN"
-                                      Clic(p, "btnGuardar")
-                                  End Sub)
-            Correr(Sub() Clic(m, "btnProveedor"))
+            Luego(Of frmBuscarProveedor)(Sub(f) Clic(f, "Button5"))
+            Luego(Of frmProveedores)(Sub(p)
+                                        Control(Of TextBox)(p, "txtNombre").Text = "PROVEEDOR J54"
+                                        Control(Of TextBox)(p, "txtCiudad").Text = "URUAPAN"
+                                        Clic(p, "btnGuardar")
+                                    End Sub)
+            Ejecutar(Sub() Clic(m, "btnProveedor"))
             Dim b = Application.OpenForms.OfType(Of frmBuscarProveedor).Single()
             Dim g = Control(Of DataGridView)(b, "dgv_BuscarProveedor")
-            Al(Of frmProveedores)(Sub(p)
-                                      Control(Of TextBox)(p, "txtCiudad").Text = "ZAMORA"
-                                      Clic(p, "btnGuardar")
-                                  End Sub)
-            Correr(Sub()
+            Luego(Of frmProveedores)(Sub(p)
+                                        Control(Of TextBox)(p, "txtCiudad").Text = "ZAMORA"
+                                        Clic(p, "btnGuardar")
+                                    End Sub)
+            Ejecutar(Sub()
                        Escribir(Control(Of TextBox)(b, "txtBuscar"), "PROVEEDOR J54" & vbCr)
                        ClicCelda(g, 0, Columna(g, "btnEdit"))
                    End Sub)
@@ -300,17 +260,17 @@ Public Class CatalogTests
         Dim detalle = CInt(Valor("INSERT INTO requisicion_detalle (id_requi, producto, cantidad, id_proveedor, status_partida, id_segmentoNegocio) VALUES (1, 1, 3, @p0, 5, 17); SELECT SCOPE_IDENTITY()", prov))
         Dim partidas As New List(Of Integer)
         Using m = Principal(Of frmMainAlmacen)("almacen4")
-            Al(Of frmBuscarProveedor)(Sub(f)
-                                          Dim g = Control(Of DataGridView)(f, "dgv_BuscarProveedor")
-                                          Escribir(Control(Of TextBox)(f, "txtBuscar"), "J55 HISTORIAL" & vbCr)
-                                          ClicCelda(g, 0, Columna(g, "btnHistory"))
-                                          f.Close()
-                                      End Sub)
-            Al(Of frmHistorialProveedor)(Sub(h)
-                                             partidas.AddRange(Control(Of DataGridView)(h, "dgvHistorial").Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("id_detalle").Value)))
-                                             Clic(h, "btnCerrar")
-                                         End Sub)
-            Correr(Sub() Clic(m, "btnProveedor"))
+            Luego(Of frmBuscarProveedor)(Sub(f)
+                                            Dim g = Control(Of DataGridView)(f, "dgv_BuscarProveedor")
+                                            Escribir(Control(Of TextBox)(f, "txtBuscar"), "J55 HISTORIAL" & vbCr)
+                                            ClicCelda(g, 0, Columna(g, "btnHistory"))
+                                            f.Close()
+                                        End Sub)
+            Luego(Of frmHistorialProveedor)(Sub(h)
+                                               partidas.AddRange(Control(Of DataGridView)(h, "dgvHistorial").Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("id_detalle").Value)))
+                                               Clic(h, "btnCerrar")
+                                           End Sub)
+            Ejecutar(Sub() Clic(m, "btnProveedor"))
         End Using
         Assert.Equal({detalle}, partidas)
     End Sub
@@ -331,13 +291,13 @@ Public Class CatalogTests
                                    f.Close()
                                End Sub
                 If paso = "btnCategorias" Then
-                    Al(Of frmCategorias)(Sub(f) eliminar(f, "CATEGORIA R1 EN USO "))
+                    Luego(Of frmCategorias)(Sub(f) eliminar(f, "CATEGORIA R1 EN USO "))
                     Responder("Yes", "eliminar esta categoría")
                 Else
-                    Al(Of FrmSubCategorias)(Sub(f) eliminar(f, "SUBCATEGORIA R1 EN USO "))
+                    Luego(Of FrmSubCategorias)(Sub(f) eliminar(f, "SUBCATEGORIA R1 EN USO "))
                     Responder("Yes", "eliminar esta subcategoría")
                 End If
-                Correr(Sub() Clic(m, paso))
+                Ejecutar(Sub() Clic(m, paso))
                 avisos.AddRange(Mensajes)
             Next
         End Using
@@ -354,19 +314,19 @@ Public Class CatalogTests
         Dim usado = Producto("PRODUCTO R2 EN USO", "", True)
         Dim detalle = CInt(Valor("INSERT INTO requisicion_detalle (id_requi, producto, cantidad, id_segmentoNegocio) VALUES (1, @p0, 2, 17); SELECT SCOPE_IDENTITY()", usado))
         Using m = Principal(Of frmMainValida)("compras")
-            Al(Of frmVerficarProductos)(Sub(f)
-                                            Dim g = Control(Of DataGridView)(f, "dgvDetalle1")
-                                            For Each id In {libre, usado}
-                                                ClicCelda(g, g.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = id).Index, 3)
-                                                Clic(f, "btn_Eliminar")
-                                            Next
-                                        End Sub)
-            Al(Of frmChangeProduct)(Sub(c)
-                                        Control(Of ComboBox)(c, "cboProducts").SelectedValue = 2
-                                        Clic(c, "Button5")
-                                        Application.OpenForms.OfType(Of frmVerficarProductos).Single().Close()
-                                    End Sub)
-            Correr(Sub() Clic(m, "Button8"))
+            Luego(Of frmVerficarProductos)(Sub(f)
+                                              Dim g = Control(Of DataGridView)(f, "dgvDetalle1")
+                                              For Each id In {libre, usado}
+                                                  ClicCelda(g, g.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = id).Index, 3)
+                                                  Clic(f, "btn_Eliminar")
+                                              Next
+                                          End Sub)
+            Luego(Of frmChangeProduct)(Sub(c)
+                                          Control(Of ComboBox)(c, "cboProducts").SelectedValue = 2
+                                          Clic(c, "Button5")
+                                          Application.OpenForms.OfType(Of frmVerficarProductos).Single().Close()
+                                      End Sub)
+            Ejecutar(Sub() Clic(m, "Button8"))
         End Using
         Assert.Equal(1, CInt(Valor("SELECT IsDisabled FROM productos WHERE id_producto = @p0", libre)))
         Assert.Equal(2, CInt(Valor("SELECT producto FROM requisicion_detalle WHERE id_detalle = @p0", detalle)))
@@ -378,13 +338,13 @@ Public Class CatalogTests
     Public Sub CatalogoSinEdicionFueraDelDepartamento8()
         Dim visibles As New List(Of Boolean)
         Using m = Principal(Of frmMainAlmacen)("almacen")
-            Al(Of frmBuscarProducto)(Sub(f)
-                                         Dim g = Control(Of DataGridView)(f, "dgv_Productos")
-                                         visibles.Add(g.Columns("Editar").Visible)
-                                         visibles.Add(g.Columns("Eliminar").Visible)
-                                         f.Close()
-                                     End Sub)
-            Correr(Sub() Clic(m, "Button10"))
+            Luego(Of frmBuscarProducto)(Sub(f)
+                                           Dim g = Control(Of DataGridView)(f, "dgv_Productos")
+                                           visibles.Add(g.Columns("Editar").Visible)
+                                           visibles.Add(g.Columns("Eliminar").Visible)
+                                           f.Close()
+                                       End Sub)
+            Ejecutar(Sub() Clic(m, "Button10"))
         End Using
         Assert.Equal({False, False}, visibles)
     End Sub

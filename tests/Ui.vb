@@ -34,7 +34,7 @@ Friend Module Ui
     ''' <summary>What the user does in the next window of type T, run once the driver's step has returned, so that the
     ''' windows and message boxes it opens get their own steps.</summary>
     Public Sub Luego(Of T As Form)(accion As Action(Of T))
-        Cuando(Of T)(Sub(f) f.BeginInvoke(Sub() accion(f)))
+        Cuando(Of T)(Sub(f) Luego(f, Sub() accion(f)))
     End Sub
 
     ''' <summary>What the user does next in a step's window, from the window's message loop once the step has returned,
