@@ -355,7 +355,8 @@ BEGIN
     INSERT INTO ListaCompra (id_requisicion, monto_total, fecha, fecha_entrega, status_lista, estatus, porcentaje, CCODIGOALMACEN)
     VALUES (idRequi, v_total, NOW(), v_entrega, 5, 0, 0, CodigoAlmacen);
     SET v_lista = LAST_INSERT_ID();
-    INSERT INTO TipoCambio (TasaCambio, fecha_tipoCambio) VALUES (v_rate, NOW());
+    -- A peso purchase's rate-1 row is dated back so that purchasing never takes it as the day's dollar rate.
+    INSERT INTO TipoCambio (TasaCambio, fecha_tipoCambio) VALUES (v_rate, IF(COALESCE(moneda, 1) = 1, '1900-01-01', NOW()));
     SET v_tc = LAST_INSERT_ID();
     INSERT INTO archivos (nombre_archivo, ruta_archivo, id_requi, id_ListaCompra, id_tipoArchivo, terminado_archivos, opc_principal,
                           id_proveedor, importe, importemx, id_moneda, id_tipoCambio, fecha_entrega)
@@ -405,7 +406,7 @@ BEGIN
            importe = cantidad * COALESCE(precio_unitario, 0), importemx = cantidad * COALESCE(precio_unitario, 0) * v_rate,
            fecha_modificacion = NOW()
      WHERE id_requi = idRequi;
-    INSERT INTO TipoCambio (TasaCambio, fecha_tipoCambio) VALUES (v_rate, NOW());
+    INSERT INTO TipoCambio (TasaCambio, fecha_tipoCambio) VALUES (v_rate, IF(COALESCE(moneda, 1) = 1, '1900-01-01', NOW()));
     SET v_tc = LAST_INSERT_ID();
     UPDATE ListaCompra l SET l.monto_total = COALESCE((SELECT SUM(importe) FROM requisicion_detalle WHERE id_ListaCompra = v_lista), 0),
            l.fecha_entrega = COALESCE((SELECT MAX(FechaEntrega) FROM requisicion_detalle WHERE id_ListaCompra = v_lista), l.fecha_entrega),

@@ -185,6 +185,42 @@ Public Class PurchasingTests
         Assert.Equal(4, CInt(Dato("requisicion", "status_requi", "id_requi", req)))
     End Sub
 
+    ' J23 after J8: a packaging purchase in pesos saved by almacen leaves the day's dollar rate to a quotation in dollars.
+    <Fact>
+    Public Sub DollarQuotationAfterAPesoPackagingPurchaseTakesTheDayRate()
+        Valor("INSERT INTO TipoCambio (TasaCambio, fecha_tipoCambio) VALUES (17.5, NOW())")
+        Using m = Principal(Of frmMainAlmacen)("almacen")
+            Luego(Of frmRequisicionMaterialEmpaque)(Sub(f)
+                                                        f.cbTipoMoneda.SelectedValue = 1
+                                                        f.txtCantidad.Text = "10"
+                                                        f.cmbDescripcionProducto.SelectedValue = 4
+                                                        f.txtPrecioUnitario.Text = "12"
+                                                        f.txtMotivo.Text = "CAJAS PARA EMPAQUE"
+                                                        Clic(f, "btnInsertarPartida")
+                                                        Clic(f, "btnSave")
+                                                    End Sub)
+            Ejecutar(Sub() Clic(m, "btnMaterialEmpaque"))
+        End Using
+        Dim req = Requisicion()
+        Dim lista = PurchasingTests.Lista(req, 4)
+        Dim det = Linea(req, 4, lista, Producto("ARTICULO EN DOLARES"), cantidad:=3)
+        Using m = Principal(Of frmMainValida)("compras")
+            Luego(Of frmCrearListasCompra)(Sub(f)
+                                                   ClicCelda(Control(Of DataGridView)(f, "dgvListaCompra"), 0, 8)
+                                                   f.Close()
+                                               End Sub)
+            Luego(Of frmLlenarListaCompra)(Sub(f)
+                                                   Control(Of ComboBox)(f, "cbProveedores").SelectedValue = 1
+                                                   Control(Of ComboBox)(f, "cbTipoMoneda").SelectedValue = 2
+                                                   Escribir(Control(Of DataGridView)(f, "DgvDetalle"), 0, 5, "12.5")
+                                                   Clic(f, "Button4")
+                                                   f.Close()
+                                               End Sub)
+            Ejecutar(Sub() ClicCelda(Grid(m), Fila(m, det), 3))
+        End Using
+        Assert.Equal(656.25D, CDec(Valor("SELECT importemx FROM archivos WHERE id_ListaCompra = @p0", lista)))
+    End Sub
+
     ' A list in transit with two lines bought from supplier 1 and two quotation files, the second one principal.
     Private Shared Function ListaEnTransito(ByRef req As Integer, ByRef det As Integer) As Integer
         req = Requisicion(4)
