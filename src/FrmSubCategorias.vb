@@ -173,11 +173,11 @@ Public Class FrmSubCategorias
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        ' While editing, Cancel only leaves edit mode. Otherwise it disposes of the form.
+        ' While editing, Cancel only leaves edit mode. Otherwise it closes the form.
         If editar <> 0 Then
             limpiarForm()
         Else
-            Me.Dispose()
+            Me.Close() ' not Dispose: Mono's modal loop never ends for a form disposed inside it
         End If
     End Sub
 

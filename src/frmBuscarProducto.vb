@@ -464,10 +464,12 @@ Public Class frmBuscarProducto
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         frmCategorias.ShowDialog()
+        frmCategorias.Dispose() ' a fresh form next time (under Mono it must not dispose itself while shown)
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         FrmSubCategorias.ShowDialog()
+        FrmSubCategorias.Dispose() ' a fresh form next time (under Mono it must not dispose itself while shown)
     End Sub
 
     Private Sub chkMiscellaneousEmpacadora_CheckedChanged(sender As Object, e As EventArgs) Handles chkMiscellaneousEmpacadora.CheckedChanged

@@ -88,7 +88,7 @@ Public Class frmCategorias
         If editar <> 0 Then
             limpiarForm()
         Else
-            Dispose()
+            Close() ' not Dispose: Mono's modal loop never ends for a form disposed inside it
         End If
     End Sub
 

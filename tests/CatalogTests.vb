@@ -134,6 +134,7 @@ Public Class CatalogTests
     End Sub
 
     ' J50: the admin adds a category, changes its code through "Editar" and deletes it; the list is rebuilt each time.
+    ' CANCELAR closes the window and the panel opens the next one.
     <Fact>
     Public Sub CategoriaSeAgregaEditaYElimina()
         Using m = Principal(Of frmPanelAdministrador)("admin")
@@ -148,17 +149,19 @@ Public Class CatalogTests
                                        Clic(f, "Button1")
                                        Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA J50 ")
                                        ClicCelda(g, 0, Columna(g, "Eliminar"))
-                                       f.Close()
+                                       Luego(f, Sub() Clic(f, "Button3"))
                                    End Sub)
             Responder("Yes", "eliminar esta categoría")
             Ejecutar(Sub() Clic(m, "btnCategorias"))
+            Cuando(Of FrmSubCategorias)(Sub(s) s.Close())
+            Ejecutar(Sub() Clic(m, "btnSubCategorias"))
         End Using
         Assert.Equal("TJC", Valor("SELECT Descripcion FROM Producto_Categorias WHERE Nombre = 'CATEGORIA J50'"))
         Assert.Equal(1, CInt(Valor("SELECT IsDisabled FROM Producto_Categorias WHERE Nombre = 'CATEGORIA J50'")))
     End Sub
 
     ' J51: the admin adds a subcategory (key TJD-101-00000) and moves it to another category through "Editar" (key
-    ' TJE-101-00000).
+    ' TJE-101-00000). CANCELAR closes the window and the panel opens the next one.
     <Fact>
     Public Sub SubcategoriaSeAgregaYCambiaDeCategoria()
         Dim a = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA J51 A', 'TJD'); SELECT SCOPE_IDENTITY()"))
@@ -175,9 +178,11 @@ Public Class CatalogTests
                                           ClicCelda(g, 0, Columna(g, "Editar"))
                                           Control(Of ComboBox)(f, "cboCategoria").SelectedValue = b
                                           Clic(f, "Button1")
-                                          f.Close()
+                                          Luego(f, Sub() Clic(f, "Button3"))
                                       End Sub)
             Ejecutar(Sub() Clic(m, "btnSubCategorias"))
+            Cuando(Of frmCategorias)(Sub(c) c.Close())
+            Ejecutar(Sub() Clic(m, "btnCategorias"))
         End Using
         Assert.Equal("TJD-101-00000", clave)
         Assert.Equal("TJE-101-00000", Valor("SELECT ClaveCompras FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA J51'"))
