@@ -151,10 +151,13 @@ Public Class PurchasingTests
         Assert.Contains(">5.00<", html)
     End Sub
 
-    ' J23: "Asignar Cotizacion", a supplier and a typed price (the amount follows), "Insertar cotizacion",
-    ' the quotation ticked as principal and "Autorizar compra": the list and its line are in transit.
+    ' J23: "Asignar Cotizacion", a supplier, dollars and a typed price (the amount follows), "Insertar cotizacion",
+    ' the quotation ticked as principal and "Autorizar compra": the list and its line are in transit. A packaging
+    ' purchase in pesos (J8) made just before leaves the day's dollar rate to the quotation.
     <Fact>
     Public Sub QuotationWithTypedPriceAuthorizesThePurchase()
+        Valor("INSERT INTO TipoCambio (TasaCambio, fecha_tipoCambio) VALUES (17.5, NOW())")
+        RequisitionTests.CompraEmpaqueEnPesos()
         Dim req = Requisicion()
         Dim lista = PurchasingTests.Lista(req, 4)
         Dim det = Linea(req, 4, lista, Producto("ARTICULO COTIZADO"), cantidad:=3)
@@ -166,6 +169,7 @@ Public Class PurchasingTests
                                                End Sub)
             Luego(Of frmLlenarListaCompra)(Sub(f)
                                                    Control(Of ComboBox)(f, "cbProveedores").SelectedValue = 1
+                                                   Control(Of ComboBox)(f, "cbTipoMoneda").SelectedValue = 2
                                                    Dim detalle = Control(Of DataGridView)(f, "DgvDetalle")
                                                    Escribir(detalle, 0, 5, "12.5")
                                                    importe = CStr(detalle.Rows(0).Cells(6).Value)
@@ -179,46 +183,11 @@ Public Class PurchasingTests
         Assert.Equal("37.5", importe)
         Assert.Equal(5, CInt(Dato("requisicion_detalle", "status_partida", "id_detalle", det)))
         Assert.Equal(37.5D, CDec(Dato("requisicion_detalle", "importe", "id_detalle", det)))
+        Assert.Equal(656.25D, CDec(Dato("requisicion_detalle", "importemx", "id_detalle", det)))
         Assert.Equal(1, CInt(Dato("requisicion_detalle", "id_proveedor", "id_detalle", det)))
         Assert.Equal(5, CInt(Dato("ListaCompra", "status_lista", "id_ListaCompra", lista)))
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM archivos WHERE id_ListaCompra = @p0 AND opc_principal = 1", lista)))
         Assert.Equal(4, CInt(Dato("requisicion", "status_requi", "id_requi", req)))
-    End Sub
-
-    ' J23 after J8: a packaging purchase in pesos saved by almacen leaves the day's dollar rate to a quotation in dollars.
-    <Fact>
-    Public Sub DollarQuotationAfterAPesoPackagingPurchaseTakesTheDayRate()
-        Valor("INSERT INTO TipoCambio (TasaCambio, fecha_tipoCambio) VALUES (17.5, NOW())")
-        Using m = Principal(Of frmMainAlmacen)("almacen")
-            Luego(Of frmRequisicionMaterialEmpaque)(Sub(f)
-                                                        f.cbTipoMoneda.SelectedValue = 1
-                                                        f.txtCantidad.Text = "10"
-                                                        f.cmbDescripcionProducto.SelectedValue = 4
-                                                        f.txtPrecioUnitario.Text = "12"
-                                                        f.txtMotivo.Text = "CAJAS PARA EMPAQUE"
-                                                        Clic(f, "btnInsertarPartida")
-                                                        Clic(f, "btnSave")
-                                                    End Sub)
-            Ejecutar(Sub() Clic(m, "btnMaterialEmpaque"))
-        End Using
-        Dim req = Requisicion()
-        Dim lista = PurchasingTests.Lista(req, 4)
-        Dim det = Linea(req, 4, lista, Producto("ARTICULO EN DOLARES"), cantidad:=3)
-        Using m = Principal(Of frmMainValida)("compras")
-            Luego(Of frmCrearListasCompra)(Sub(f)
-                                                   ClicCelda(Control(Of DataGridView)(f, "dgvListaCompra"), 0, 8)
-                                                   f.Close()
-                                               End Sub)
-            Luego(Of frmLlenarListaCompra)(Sub(f)
-                                                   Control(Of ComboBox)(f, "cbProveedores").SelectedValue = 1
-                                                   Control(Of ComboBox)(f, "cbTipoMoneda").SelectedValue = 2
-                                                   Escribir(Control(Of DataGridView)(f, "DgvDetalle"), 0, 5, "12.5")
-                                                   Clic(f, "Button4")
-                                                   f.Close()
-                                               End Sub)
-            Ejecutar(Sub() ClicCelda(Grid(m), Fila(m, det), 3))
-        End Using
-        Assert.Equal(656.25D, CDec(Valor("SELECT importemx FROM archivos WHERE id_ListaCompra = @p0", lista)))
     End Sub
 
     ' A list in transit with two lines bought from supplier 1 and two quotation files, the second one principal.

@@ -82,23 +82,29 @@ Public Class RequisitionTests
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM fechas_requisicion WHERE id_requi = @p0", folio)))
     End Sub
 
+    ' J8 as almacen does it (MATERIAL EMPAQUE): 10 boxes at 12 in pesos, no exchange rate typed, saved; returns the folio.
+    Friend Shared Function CompraEmpaqueEnPesos() As Integer
+        Dim folio As Integer
+        Using m = Principal(Of frmMainAlmacen)("almacen")
+            Ui.Luego(Of frmRequisicionMaterialEmpaque)(Sub(f)
+                                                           folio = CInt(f.lblFolio.Text)
+                                                           f.cbTipoMoneda.SelectedValue = 1
+                                                           f.txtCantidad.Text = "10"
+                                                           f.cmbDescripcionProducto.SelectedValue = 4
+                                                           f.txtPrecioUnitario.Text = "12"
+                                                           f.txtMotivo.Text = "CAJAS PARA EMPAQUE"
+                                                           Clic(f, "btnInsertarPartida")
+                                                           Clic(f, "btnSave")
+                                                       End Sub)
+            Ejecutar(Sub() Clic(m, "btnMaterialEmpaque"))
+        End Using
+        Return folio
+    End Function
+
     ' J8 (almacen, MATERIAL EMPAQUE): a purchase in pesos, with no exchange rate typed, goes to a purchase list in transit.
     <Fact>
     Public Sub PackagingPurchaseInPesosIsSaved()
-        Dim folio As Integer
-        Using m = Principal(Of frmMainAlmacen)("almacen")
-            Luego(Of frmRequisicionMaterialEmpaque)(Sub(f)
-                                                        folio = CInt(f.lblFolio.Text)
-                                                        f.cbTipoMoneda.SelectedValue = 1
-                                                        f.txtCantidad.Text = "10"
-                                                        f.cmbDescripcionProducto.SelectedValue = 4
-                                                        f.txtPrecioUnitario.Text = "12"
-                                                        f.txtMotivo.Text = "CAJAS PARA EMPAQUE"
-                                                        Clic(f, "btnInsertarPartida")
-                                                        Clic(f, "btnSave")
-                                                    End Sub)
-            Ejecutar(Sub() Clic(m, "btnMaterialEmpaque"))
-        End Using
+        Dim folio = CompraEmpaqueEnPesos()
         Assert.Equal(120D, CDec(Valor("SELECT monto_total FROM ListaCompra WHERE id_requisicion = @p0", folio)))
         Assert.Equal(1, CInt(Valor("SELECT id_moneda FROM archivos WHERE id_requi = @p0", folio)))
         Assert.Equal(120D, CDec(Valor("SELECT importemx FROM requisicion_detalle WHERE status_partida = 5 AND id_requi = @p0", folio)))
