@@ -9,6 +9,7 @@ if ! dotnet build -nologo -v q tests/REQUISICIONES.Tests.vbproj -o .run/tests >.
   grep -E "error" .run/test-build.log | sort -u | head -80; echo "0 passed, 1 failed"; exit 1
 fi
 . scripts/env.sh
+mkdir -p "$here/.run/tests/C:/requisitions"   # the runner works in the tests' folder: the print folder of env.sh, there too
 runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 cd "$run/cwd" && timeout 1800 mono "$runner" "$here/.run/tests/REQUISICIONES.Tests.dll" -parallel none -noshadow "$@" 2>&1 | tee "$run/test.log"
 sum=$(grep -E "Total: [0-9]+" "$run/test.log" | tail -1)

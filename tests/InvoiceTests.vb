@@ -94,7 +94,6 @@ Public Class InvoiceTests
         Dim xml = Factura(folioFactura)
         Valor("INSERT INTO SHOP_FacturasAndOrdenCompra (Xml_Id, id_ListaCompra, IdUserCreated) VALUES (@p0, @p1, 4)", xml, lista)
         Valor("UPDATE requisicion_detalle SET Xml_Id = @p0 WHERE id_ListaCompra = @p1", xml, lista)
-        IO.Directory.CreateDirectory("C:/requisitions") ' what scripts/env.sh makes beside the program, here in the runner's folder
         Dim inicio = Date.Now.AddSeconds(-1)
         Luego(Of frmInsertarFactura_v3)(Sub(f)
                                             ClicCelda(f.dgFacturasLista, 0, f.dgFacturasLista.Columns("btnPdfPartidas").Index)

@@ -206,8 +206,7 @@ Public Class RequisitionTests
     <Fact>
     Public Sub PrintWritesPdf()
         Dim folio = Requisicion(4)
-        IO.Directory.CreateDirectory("C:/requisitions") ' what scripts/env.sh makes beside the program, here in the runner's folder
-        IO.Directory.CreateDirectory("C:\\requisitions") ' and the folder the program makes there before its first print
+        IO.Directory.CreateDirectory("C:\\requisitions") ' the folder the program makes before its first print
         Dim antes = IO.Directory.GetFiles("C:\\requisitions")
         Using m = Principal(Of frmMainAlmacen)("almacen")
             Luego(Of frmRequisicionesS)(Sub(f)
