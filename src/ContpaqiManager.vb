@@ -30,8 +30,8 @@ Public Class ContpaqiManager
     End Function
 
     ''' <summary>
-    ''' Returns True when data came back and Nothing on failure, with _message set. If the
-    ''' connection did not open, it returns the error String instead. The rows are in _dataTable.
+    ''' Returns True when the query succeeded, even with no rows, and Nothing on failure, with _message set, also
+    ''' when the connection did not open. The rows are in _dataTable.
     ''' </summary>
     Public Function GetMonedas(idUnidadNegocio As Integer)
         _dataTable = New DataTable
@@ -50,11 +50,10 @@ Public Class ContpaqiManager
                         adapter.Fill(_dataTable)
                         ' A "Result" column is treated as an error row, and its text is read from
                         ' SqlMessage.
-                        If _dataTable.Rows.Count > 0 AndAlso Not _dataTable.Columns.Contains("Result") Then
+                        If Not _dataTable.Columns.Contains("Result") Then
                             _result = True
-                        Else
-                            ' With zero rows, Rows(0) throws and the general Catch sets _message.
-                            ' _result then stays Nothing.
+                        ElseIf _dataTable.Rows.Count > 0 Then
+                            ' _result stays Nothing and _message holds the procedure's text.
                             _message = _dataTable.Rows(0)("SqlMessage").ToString
                         End If
                     Catch ex As SqlException
@@ -64,7 +63,7 @@ Public Class ContpaqiManager
                     End Try
                 End Using
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
         End Using
 
@@ -177,8 +176,8 @@ Public Class ContpaqiManager
 
 
     ''' <summary>
-    ''' Same contract as GetMonedas: the rows land in _dataTable, and _result is True only when data
-    ''' came back.
+    ''' Same contract as GetMonedas: the rows land in _dataTable, and _result is True only when the
+    ''' query succeeded.
     ''' </summary>
     Public Function GetAlmacenes(idUnidadNegocio As Integer)
         _dataTable = New DataTable
@@ -195,11 +194,10 @@ Public Class ContpaqiManager
                     Try
                         Dim adapter As New SqlDataAdapter(command)
                         adapter.Fill(_dataTable)
-                        If _dataTable.Rows.Count > 0 AndAlso Not _dataTable.Columns.Contains("Result") Then
+                        If Not _dataTable.Columns.Contains("Result") Then
                             _result = True
-                        Else
-                            ' With zero rows, Rows(0) throws and execution ends in the general
-                            ' Catch.
+                        ElseIf _dataTable.Rows.Count > 0 Then
+                            ' The error row's text is read from SqlMessage.
                             _message = _dataTable.Rows(0)("SqlMessage").ToString
                         End If
                     Catch ex As SqlException
@@ -209,7 +207,7 @@ Public Class ContpaqiManager
                     End Try
                 End Using
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
         End Using
 
