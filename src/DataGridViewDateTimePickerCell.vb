@@ -12,8 +12,10 @@ Public Class DataGridViewDateTimePickerCell
         ' Set the value of the editing control to the current cell value.
         MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
         Dim ctl As DateTimePickerEditingControl = CType(DataGridView.EditingControl, DateTimePickerEditingControl)
-        If Not Me.Value Is Nothing Then
-            ctl.Value = Me.Value
+        If Me.Value Is Nothing OrElse Convert.IsDBNull(Me.Value) Then
+            ctl.Value = CType(Me.DefaultNewRowValue, Date)
+        Else
+            ctl.Value = CType(Me.Value, Date)
         End If
 
     End Sub
@@ -109,7 +111,8 @@ Public Class DateTimePickerEditingControl
     Public Function EditingControlWantsInputKey(ByVal key As Keys, ByVal dataGridViewWantsInputKey As Boolean) As Boolean Implements IDataGridViewEditingControl.EditingControlWantsInputKey
 
         ' Let the DateTimePicker handle the keys listed.
-        Return (key = Keys.Left) Or (key = Keys.Up) Or (key = Keys.Down) Or (key = Keys.Right) Or (key = Keys.Home) Or (key = Keys.[End]) Or (key = Keys.PageDown) Or (key = Keys.PageUp)
+        Dim k As Keys = key And Keys.KeyCode
+        Return (k = Keys.Left) Or (k = Keys.Up) Or (k = Keys.Down) Or (k = Keys.Right) Or (k = Keys.Home) Or (k = Keys.[End]) Or (k = Keys.PageDown) Or (k = Keys.PageUp) Or Not dataGridViewWantsInputKey
     End Function
 
     ' Implements the PrepareEditingControlForEdit method.
