@@ -20,10 +20,10 @@ Public Class DbManager
     ''' </summary>
     Public _dataTable As New DataTable
     ''' <summary>
-    ''' This is the status of the last call. Query methods set it to True on success, leave it
-    ''' Nothing when the procedure answered with an error row or an exception was caught, and put an
-    ''' error string here when the connection would not open. Write methods set it from the
-    ''' procedure's Result column instead, and report connection failures in _message.
+    ''' This is the status of the last call. Query methods set it to True on success, and leave it
+    ''' Nothing when the procedure answered with an error row, an exception was caught or the
+    ''' connection would not open. Write methods set it from the procedure's Result column instead.
+    ''' Connection failures are reported in _message.
     ''' </summary>
     Public _result As Object = Nothing
     ''' <summary>
@@ -55,8 +55,8 @@ Public Class DbManager
 
     ''' <summary>
     ''' This loads suppliers into _dataTable, optionally narrowed to one id and a search text. It
-    ''' returns True when rows came back, Nothing when the procedure reported an error or the call
-    ''' failed, and an error string when the connection could not be opened.
+    ''' returns True when the query succeeded, even with no rows, Nothing when the procedure reported an error, the call
+    ''' failed or the connection could not be opened.
     ''' </summary>
     Public Function GetProviders(Optional ByVal providerID As Integer? = Nothing, Optional search As String = "") As Object
 
@@ -91,6 +91,9 @@ Public Class DbManager
                         ' its absence marks success.
                         If _dataTable.Rows.Count > 0 AndAlso Not _dataTable.Columns.Contains("Result") Then
                             _result = True
+                        ElseIf _dataTable.Rows.Count = 0 AndAlso Not _dataTable.Columns.Contains("Result") Then
+                            _result = True
+                            _message = "No se encontraron registros."
                         Else
                             _message = _dataTable.Rows(0)("SqlMessage").ToString
                         End If
@@ -104,7 +107,7 @@ Public Class DbManager
                 End Using
 
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using
@@ -141,6 +144,9 @@ Public Class DbManager
 
                         If _dataTable.Rows.Count > 0 AndAlso Not _dataTable.Columns.Contains("Result") Then
                             _result = True
+                        ElseIf _dataTable.Rows.Count = 0 AndAlso Not _dataTable.Columns.Contains("Result") Then
+                            _result = True
+                            _message = "No se encontraron registros."
                         Else
                             _message = _dataTable.Rows(0)("SqlMessage").ToString
                         End If
@@ -154,7 +160,7 @@ Public Class DbManager
                 End Using
 
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using
@@ -209,7 +215,7 @@ Public Class DbManager
                 End Using
 
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using
@@ -506,7 +512,7 @@ Public Class DbManager
                 End Using
 
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using
@@ -569,6 +575,8 @@ Public Class DbManager
     ''' </summary>
     Public Function GetIdListaCompra(IdPartida As Integer) As Integer
         Dim idListaCompra As Integer = 0
+        _result = Nothing
+        _message = String.Empty
 
         Using sqlConnection = OpenSqlConnection()
             If sqlConnection.State = ConnectionState.Open Then
@@ -591,7 +599,7 @@ Public Class DbManager
 
                 End Using
             Else
-                _result = "Error: No se pudo establecer la conexión a sql."
+                _message = "Error: No se pudo establecer la conexión a sql."
             End If
         End Using
 
@@ -671,7 +679,7 @@ Public Class DbManager
                 End Using
 
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using
@@ -730,7 +738,7 @@ Public Class DbManager
                 End Using
 
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using
@@ -940,7 +948,7 @@ Public Class DbManager
                     End Try
                 End Using
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using
@@ -1007,7 +1015,7 @@ Public Class DbManager
                     End Try
                 End Using
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using
@@ -1065,7 +1073,7 @@ Public Class DbManager
                     End Try
                 End Using
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using
@@ -1124,7 +1132,7 @@ Public Class DbManager
                     End Try
                 End Using
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using
@@ -1134,7 +1142,7 @@ Public Class DbManager
 
     ''' <summary>
     ''' The return type varies. It is a List(Of UnidadNegocio) when rows exist, True when the
-    ''' procedure returned none, Nothing on an error, and an error string when the connection fails.
+    ''' procedure returned none, and Nothing on an error or when the connection fails.
     ''' Callers must check the type before casting.
     ''' </summary>
     Public Function GetUnidadNegocio() As Object
@@ -1183,7 +1191,7 @@ Public Class DbManager
                     End Try
                 End Using
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using
@@ -1242,7 +1250,7 @@ Public Class DbManager
                     End Try
                 End Using
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using
@@ -1303,7 +1311,7 @@ Public Class DbManager
                     End Try
                 End Using
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using
@@ -1359,6 +1367,13 @@ Public Class DbManager
 
         Return _result
     End Function
+    Private Shared Function HasColumn(reader As SqlDataReader, name As String) As Boolean
+        For i As Integer = 0 To reader.FieldCount - 1
+            If String.Equals(reader.GetName(i), name, StringComparison.OrdinalIgnoreCase) Then Return True
+        Next
+        Return False
+    End Function
+
     'SHOP_GetEmailFailed
     Public Function GetEmailFailed() As List(Of Dictionary(Of String, Object))
 
@@ -1388,7 +1403,7 @@ Public Class DbManager
                         If sqlDataReader.HasRows Then
                             ' The schema is checked before any row is read, because an error row
                             ' set from the procedure carries a Result column.
-                            If Not sqlDataReader.GetSchemaTable().Columns.Contains("Result") Then
+                            If Not HasColumn(sqlDataReader, "Result") Then
                                 _result = True
 
                                 Do While sqlDataReader.Read()
@@ -1416,10 +1431,13 @@ Public Class DbManager
                                     columnList = New Dictionary(Of String, Object)
                                 Loop
                                 Return myListEmailFailed
+                            Else
+                                sqlDataReader.Read()
+                                _message = sqlDataReader("SqlMessage").ToString
                             End If
 
                         Else
-                            If Not sqlDataReader.GetSchemaTable().Columns.Contains("Result") Then
+                            If Not HasColumn(sqlDataReader, "Result") Then
                                 _result = True
                                 _message = "No se encontraron registros."
                             Else
@@ -1435,7 +1453,7 @@ Public Class DbManager
                 End Using
 
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using
@@ -1550,7 +1568,7 @@ Public Class DbManager
                 End Using
 
             Else
-                _result = "Error: Unable to open SQL connection."
+                _message = "Error: Unable to open SQL connection."
             End If
 
         End Using

@@ -13,7 +13,7 @@ Public Class frmCalificarProV
     Private Sub frmCalificarProV_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim db As New DbManager()
         db.GetProviders(idProveedor)
-        If Not Equals(db._result, True) Then Exit Sub
+        If Not Equals(db._result, True) OrElse db._dataTable.Rows.Count = 0 Then Exit Sub
         proveedor = db._dataTable.Rows(0)
         lblProveedor.Text = proveedor("ProviderName").ToString
         nudRespuesta.Value = Val(proveedor("RespondTime").ToString)

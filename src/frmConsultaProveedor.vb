@@ -9,7 +9,7 @@ Public Class frmConsultaProveedor
         lblDatos.Text = ""
         Dim db As New DbManager()
         db.GetProviders(idProveedor)
-        If Not Equals(db._result, True) Then Exit Sub
+        If Not Equals(db._result, True) OrElse db._dataTable.Rows.Count = 0 Then Exit Sub
         Dim r As DataRow = db._dataTable.Rows(0)
         lblNombre.Text = r("ProviderName").ToString
         Dim campos = {{"Domicilio", "Address"}, {"Ciudad", "City"}, {"Contacto", "ContactName"}, {"Número", "Phone"}, {"Respuesta", "RespondTime"}, {"Calidad", "EvaluationQuality"}, {"Precio", "EvaluationPrice"}}

@@ -20,7 +20,7 @@ Public Class frmProveedores
         If _idProveedor = 0 Then Exit Sub
         Dim db As New DbManager()
         db.GetProviders(_idProveedor)
-        If Not Equals(db._result, True) Then Exit Sub
+        If Not Equals(db._result, True) OrElse db._dataTable.Rows.Count = 0 Then Exit Sub
         Dim r As DataRow = db._dataTable.Rows(0)
         txtNombre.Text = r("ProviderName").ToString
         If r.Table.Columns.Contains("RFC") Then txtRFC.Text = r("RFC").ToString
