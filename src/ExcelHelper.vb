@@ -21,10 +21,12 @@ Public Class ExcelHelper
             File.Copy(pathLocalTemplateFull, excelPath, True)
 
             Dim appExcel As New Excel.Application
-            Dim workBook = appExcel.Workbooks.Open(excelPath)
-            Dim workSheet As Excel.Worksheet = workBook.Sheets(1)
+            Dim workBook As Excel.Workbook = Nothing
+            Dim workSheet As Excel.Worksheet = Nothing
 
             Try
+                workBook = appExcel.Workbooks.Open(excelPath)
+                workSheet = workBook.Sheets(1)
                 Dim fila As Integer = 7
                 Dim columna As Integer
                 ' ==================================== LLENAMOS LA TABLA DE PROVEEDORES ====================================
@@ -83,15 +85,17 @@ Public Class ExcelHelper
                     MessageBox.Show("Error al generar PDF: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
 
-                workBook.Close()
-                appExcel.Quit()
-
                 ' ==================================== RETORNAMOS LA RUTA Y EL NOMBRE DEL REPORTE ====================================
                 result = (excelPath, pdfPath, True, "Exito al generar Excel")
             Catch ex As Exception
                 errorMessage = "Error al generar Excel: " & ex.Message
                 result = ("", "", False, errorMessage)
             Finally
+                Try
+                    If workBook IsNot Nothing Then workBook.Close(False)
+                Finally
+                    appExcel.Quit()
+                End Try
                 ReleaseObject(workSheet)
                 ReleaseObject(workBook)
                 ReleaseObject(appExcel)

@@ -75,7 +75,8 @@ Namespace Microsoft.Office.Interop.Excel
             Book.SaveAs(Path)
         End Sub
 
-        Public Sub Close()
+        ''' <summary>Unsaved changes are dropped (SaveChanges is not applied).</summary>
+        Public Sub Close(Optional SaveChanges As Object = Nothing)
             Book.Dispose()
         End Sub
 
