@@ -33,13 +33,14 @@ Public Class frmEntregadas
     End Sub
 
     Private Sub CARGAR_REQUISICION()
+        Dim dr As SqlDataReader = Nothing
+        Dim dr2 As SqlDataReader = Nothing
         Try
             lblFechaSolic.Text = "-"
             lblFechaRevi.Text = "-"
             lblFechaAutoriza.Text = "-"
             Dim cmd As New SqlCommand("select fecha_solicita, observacion_solicita, id_usuario, observacion_autoriza, fecha_revision, monto_aprobado, ProviderName, requisicion.id_proveedor, fecha_autorizacion, fecha_validacion FROM REQUISICION INNER JOIN [BD_RenveMex].[dbo].[UTIL_Provider] pr ON requisicion.id_proveedor = pr.Provider_ID WHERE ID_REQUI=@idRequi ", conexion)
             cmd.Parameters.AddWithValue("@idRequi", CStr(idRequi))
-            Dim dr As SqlDataReader
             dr = cmd.ExecuteReader
             ' If the provider join finds no row, Read returns False and reading dr(0) throws. The
             ' message box then shows and the date labels stay at "-".
@@ -67,7 +68,6 @@ Public Class frmEntregadas
 
             Dim cmd2 As New SqlCommand("SELECT NOMBRE_DEPARTAMENTO, FIRMA_USUARIO, nombre_completo FROM Usuarios INNER JOIN Departamento ON usuarios.id_departamento = Departamento.id_departamento where id_usuario=@usuarioRequi ", conexion)
             cmd2.Parameters.AddWithValue("@usuarioRequi", CStr(usuarioRequi))
-            Dim dr2 As SqlDataReader
             dr2 = cmd2.ExecuteReader
             dr2.Read()
             lblDepartamento.Text = CStr(dr2(0))
@@ -76,14 +76,18 @@ Public Class frmEntregadas
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            If dr2 IsNot Nothing Then dr2.Close()
         End Try
     End Sub
 
     Private Sub obtener_FirmaAutorizante()
+        Dim dr As SqlDataReader = Nothing
+        Dim dr2 As SqlDataReader = Nothing
         Try
             Dim cmd As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             cmd.Parameters.AddWithValue("@idRequi", CStr(idRequi))
-            Dim dr As SqlDataReader
             dr = cmd.ExecuteReader
             dr.Read()
             lblAutoriza.Text = CStr(dr(1))
@@ -92,7 +96,6 @@ Public Class frmEntregadas
 
             Dim cmd2 As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_validacion = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             cmd2.Parameters.AddWithValue("@idRequi", CStr(idRequi))
-            Dim dr2 As SqlDataReader
             dr2 = cmd2.ExecuteReader
             dr2.Read()
             lblCompras.Text = CStr(dr2(1))
@@ -100,22 +103,25 @@ Public Class frmEntregadas
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            If dr2 IsNot Nothing Then dr2.Close()
         End Try
     End Sub
 
 
     Private Sub cargar_fechas()
 
-        ' This expects one row with all three dates present. A missing row or a null date makes
-        ' CStr or the read throw, and with no Try here the error leaves Load.
+        ' A missing row or a null date leaves the matching labels as they are.
         Dim cmd As New SqlCommand("select entrega_estimada, fecha_recepcion, fecha_entrega from fechas_requisicion where id_requi=@idRequi", conexion)
         cmd.Parameters.AddWithValue("@idRequi", CStr(idRequi))
         Dim dr As SqlDataReader
         dr = cmd.ExecuteReader()
-        dr.Read()
-        lblEntregaEstimada.Text = CStr(dr(0))
-        lblFechaEntrega.Text = CStr(dr(1))
-        lblFechaSolicitante.Text = CStr(dr(2))
+        If dr.Read() Then
+            If dr(0) IsNot DBNull.Value Then lblEntregaEstimada.Text = CStr(dr(0))
+            If dr(1) IsNot DBNull.Value Then lblFechaEntrega.Text = CStr(dr(1))
+            If dr(2) IsNot DBNull.Value Then lblFechaSolicitante.Text = CStr(dr(2))
+        End If
         dr.Close()
 
     End Sub
