@@ -62,6 +62,7 @@ Public Class FTP_Helper
             Dim errorMessage = String.Format("-- FTP UPLOAD compra -- {0} {1}", vbNewLine, ex.Message)
             Dim loggerr = New ErrorLoggerHelper()
             loggerr.LogError(errorMessage)
+            Throw
 
         End Try
     End Sub
@@ -89,6 +90,7 @@ Public Class FTP_Helper
             Dim loggerr = New ErrorLoggerHelper()
             loggerr.LogError(errorMessage)
 
+            Throw
         End Try
     End Sub
 End Class
