@@ -67,7 +67,7 @@ Public Class FacturasManager
                 End Using
 
             Else
-                _result = "Error: No se pudo establecer la conexión a sql."
+                _message = "Error: No se pudo establecer la conexión a sql."
             End If
         End Using
 
