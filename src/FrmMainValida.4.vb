@@ -175,8 +175,8 @@ Partial Public Class frmMainValida
         ' The chief's row is skipped when the address equals the creator's, so that person gets
         ' one copy, not two. Equals is an ordinal, case-sensitive comparison. EmailEmisor is never
         ' Nothing here, because it starts as String.Empty and is only assigned from ToString.
-        ' EmailRepDir is not compared with the other two addresses.
-        If Not String.IsNullOrEmpty(EmailJefeArea) And Not EmailEmisor.Equals(EmailJefeArea) Then
+        ' It is also skipped when it equals EmailRepDir.
+        If Not String.IsNullOrEmpty(EmailJefeArea) And Not EmailEmisor.Equals(EmailJefeArea) And Not EmailRepDir.Equals(EmailJefeArea) Then
             AdpManager.InsertEmailFailed(EmailJefeArea, $"REQ AUTORIZADA FOLIO #{idRequi} ", mail.Body, "Attempt")
         End If
 
@@ -382,7 +382,7 @@ Partial Public Class frmMainValida
             If (row.Cells("folio_compras").Value IsNot Nothing AndAlso row.Cells("folio_compras").Value.ToString().Trim().ToLower().Contains(searchStr)) Or
                (row.Cells("Material").Value IsNot Nothing AndAlso row.Cells("Material").Value.ToString().Trim().ToLower().Contains(searchStr)) Or
                (row.Cells("Proveedor").Value IsNot Nothing AndAlso row.Cells("Proveedor").Value.ToString().Trim().ToLower().Contains(searchStr)) Or
-                (row.Cells("codigo_producto").Value IsNot Nothing AndAlso row.Cells("codigo_producto").Value.ToString().Contains(searchStr)) Or
+                (row.Cells("codigo_producto").Value IsNot Nothing AndAlso row.Cells("codigo_producto").Value.ToString().Trim().ToLower().Contains(searchStr)) Or
                (row.Cells("Departamento").Value IsNot Nothing AndAlso row.Cells("Departamento").Value.ToString().Trim().ToLower().Contains(searchStr)) Or
                 (row.Cells("Solicitante").Value IsNot Nothing AndAlso row.Cells("Solicitante").Value.ToString().Trim().ToLower().Contains(searchStr)) Then
 
@@ -562,7 +562,8 @@ Partial Public Class frmMainValida
                         Dim Ilista As Integer = Convert.ToInt32(dgvPartidas.CurrentRow.Cells("id_lista").Value)
                         IId_ListaCompraRecepcion = Ilista
                         idRequi = Ifolio
-                        If frmRecepcionPedido.ShowDialog() = DialogResult.OK Or 3 Then
+                        Dim resultadoRecepcion As DialogResult = frmRecepcionPedido.ShowDialog()
+                        If resultadoRecepcion = DialogResult.OK Or resultadoRecepcion = DialogResult.Abort Then
                             If enumDateType > 0 Then
                                 dvPartidas_Load(fechaInicio, fechaFin, enumDateType, "")
                             Else
@@ -576,7 +577,8 @@ Partial Public Class frmMainValida
                         Dim Ilista As Integer = Convert.ToInt32(dgvPartidas.CurrentRow.Cells("id_lista").Value)
                         IId_ListaCompraRecepcion = Ilista
                         idRequi = Ifolio
-                        If frmRecepcionPedido.ShowDialog() = DialogResult.OK Or 3 Then
+                        Dim resultadoRecepcion As DialogResult = frmRecepcionPedido.ShowDialog()
+                        If resultadoRecepcion = DialogResult.OK Or resultadoRecepcion = DialogResult.Abort Then
                             If enumDateType > 0 Then
                                 dvPartidas_Load(fechaInicio, fechaFin, enumDateType, "")
                             Else
@@ -648,6 +650,7 @@ Partial Public Class frmMainValida
             If Not dr(1) Is System.DBNull.Value Then
                 id_ListaCompra = CInt(dr(1))
             End If
+            dr.Close()
 
 
             'SI SOLO ES TRANSITO PUEDE CAMBIAR CANTIDADES, DESPUES DEL ESTATUS EN ALMACEN (ENTREGADO O PARCIAL) YA NO SE PUEDEN TOCAR
