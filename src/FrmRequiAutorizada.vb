@@ -28,6 +28,7 @@ Public Class frmRequiAutorizada
         Dim lectura As SqlDataReader
 
         lectura = comand.ExecuteReader()
+        Using lectura
 
         While lectura.Read
             ' A second reader is opened on conexion while lectura is still open, so the connection
@@ -37,24 +38,26 @@ Public Class frmRequiAutorizada
             ' name.
             comand2.Parameters.AddWithValue("@id_producto", lectura.Item(2))
             comand2.Connection = conexion
-            Dim reader As SqlDataReader = comand2.ExecuteReader
+            Using reader As SqlDataReader = comand2.ExecuteReader
             reader.Read()
 
             ' Each row takes its id, quantity and reason from lectura and its name from the first
-            ' matching product row.
-            dgv_Detalle.Rows.Add(New Object() {lectura.Item(0), lectura.Item(1), reader.Item(0), lectura.Item(3)})
+            ' matching product row, left blank when no product matches.
+            dgv_Detalle.Rows.Add(New Object() {lectura.Item(0), lectura.Item(1), If(reader.HasRows, reader.Item(0), DBNull.Value), lectura.Item(3)})
             ' Closing the inner reader on each pass lets the next lookup run on the same
             ' connection.
             reader.Close()
+            End Using
         End While
         lectura.Close()
+        End Using
 
     End Sub
 
     Private Sub CARGAR_REQUISICION()
 
-        ' The inner join returns no row for a requisition that lacks a fechas_requisicion record.
-        Dim command As New SqlCommand("select fecha_emision, observacion_solicita, id_usuario, observacion_autoriza, fecha_revision, monto_aprobado, fecha_autorizacion FROM REQUISICION INNER JOIN fechas_requisicion on requisicion.id_requi= fechas_requisicion.id_requi  WHERE requisicion.id_requi=@id_requi ", conexion)
+        ' The left join still returns the requisition row when it lacks a fechas_requisicion record.
+        Dim command As New SqlCommand("select fecha_emision, observacion_solicita, id_usuario, observacion_autoriza, fecha_revision, monto_aprobado, fecha_autorizacion FROM REQUISICION LEFT JOIN fechas_requisicion on requisicion.id_requi= fechas_requisicion.id_requi  WHERE requisicion.id_requi=@id_requi ", conexion)
         command.Parameters.AddWithValue("@id_requi", idRequi)
         Dim reader As SqlDataReader
 
@@ -75,7 +78,7 @@ Public Class frmRequiAutorizada
             lblFechaAutoriza.Text = Format(reader.Item(6), "dd/MM/yyyy HH:mm:ss")
         End If
 
-        txtObservacionesS.Text = reader.Item(1)
+        txtObservacionesS.Text = reader.Item(1).ToString()
         ' usuarioRequi is set here because the requester query below reads it. The reader is
         ' closed first so that query can use the same connection.
         usuarioRequi = reader.Item(2)
@@ -88,7 +91,7 @@ Public Class frmRequiAutorizada
         Dim reader2 As SqlDataReader
 
         reader2 = command2.ExecuteReader()
-        reader2.Read()
+        If reader2.Read() Then
 
         lblDepartamento.Text = reader2.Item(0)
         ' The signature image is set only when the stored file name is not blank. The name is
@@ -99,6 +102,7 @@ Public Class frmRequiAutorizada
 
         txtSolicitante.Text = reader2.Item(2)
         lblSolicita.Text = reader2.Item(2)
+        End If
 
         reader2.Close()
 
@@ -116,6 +120,7 @@ Public Class frmRequiAutorizada
             Dim readerFI As SqlDataReader
 
             readerFI = commandFI.ExecuteReader()
+            Using readerFI
             readerFI.Read()
 
             If Not readerFI.IsDBNull(0) AndAlso Not String.IsNullOrWhiteSpace(readerFI(0)) Then
@@ -135,6 +140,7 @@ Public Class frmRequiAutorizada
             End If
 
             readerFI.Close()
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
