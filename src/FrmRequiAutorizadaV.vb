@@ -52,6 +52,8 @@ Public Class frmRequiAutorizadaV
         renglon.Close()
     End Sub
     Private Sub CARGAR_REQUISICION()
+        Dim row_requisicion As SqlDataReader = Nothing
+        Dim row As SqlDataReader = Nothing
         Try
             ' Each date label starts as PENDIENTE and keeps that text when its column is null.
             lblFechaSolic.Text = "PENDIENTE"
@@ -61,7 +63,6 @@ Public Class frmRequiAutorizadaV
             'Agregagado de la tabla de requisicion a la informacion
             Dim comando As New SqlCommand("select fecha_solicita, observacion_solicita, id_usuario, observacion_autoriza, fecha_revision, monto_aprobado, ProviderName, requisicion.id_proveedor, fecha_autorizacion FROM REQUISICION INNER JOIN [BD_RenveMex].[dbo].[UTIL_Provider] PR ON requisicion.id_proveedor = PR.Provider_ID WHERE ID_REQUI=@idRequi ", conexion)
             comando.Parameters.AddWithValue("@idRequi", idRequi)
-            Dim row_requisicion As SqlDataReader
 
             ' The inner join with the provider table means a requisition whose id_proveedor has no
             ' provider gives no row, so Read returns False, the next column read throws, and the
@@ -80,7 +81,7 @@ Public Class frmRequiAutorizadaV
             If row_requisicion(8) IsNot DBNull.Value Then
                 lblFechaAutoriza.Text = Format(row_requisicion(8), "dd/MM/yyyy HH:mm:ss")
             End If
-            txtObservacionesS.Text = row_requisicion(1)
+            txtObservacionesS.Text = Convert.ToString(row_requisicion(1))
             usuarioRequi = row_requisicion(2)
             ' Format "$ ###,###" groups thousands with no decimals, so 1234567 shows as "$
             ' 1,234,567"; a value of 0 shows only "$ ".
@@ -95,7 +96,6 @@ Public Class frmRequiAutorizadaV
 
             Dim comando2 As New SqlCommand("SELECT NOMBRE_DEPARTAMENTO, FIRMA_USUARIO, nombre_completo FROM Usuarios INNER JOIN Departamento ON usuarios.id_departamento = Departamento.id_departamento where id_usuario=@usuario ", conexion)
             comando2.Parameters.AddWithValue("@usuario", usuarioRequi)
-            Dim row As SqlDataReader
 
             row = comando2.ExecuteReader
             row.Read()
@@ -111,6 +111,9 @@ Public Class frmRequiAutorizadaV
             row.Close()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If row_requisicion IsNot Nothing Then row_requisicion.Close()
+            If row IsNot Nothing Then row.Close()
         End Try
     End Sub
     Private Sub cargar_fechas()
@@ -123,12 +126,12 @@ Public Class frmRequiAutorizadaV
         row.Close()
     End Sub
     Private Sub obtener_FirmaAutorizante()
+        Dim row As SqlDataReader = Nothing
         Try
             ' The signature comes from the user in requisicion.id_autorizante, not from the
             ' requester.
             Dim comando3 As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             comando3.Parameters.AddWithValue("@idRequi", idRequi)
-            Dim row As SqlDataReader
             row = comando3.ExecuteReader
             row.Read()
             ' A null or blank signature leaves the picture box empty but still shows the name.
@@ -140,6 +143,8 @@ Public Class frmRequiAutorizadaV
             row.Close()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If row IsNot Nothing Then row.Close()
         End Try
     End Sub
     Private Sub obtener_firmaValidacion()
@@ -223,7 +228,7 @@ Public Class frmRequiAutorizadaV
     End Sub
 
     Private Sub dgv_Archivos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
-        If dgv_Archivos.RowCount <> 0 Then
+        If e.RowIndex >= 0 AndAlso dgv_Archivos.RowCount <> 0 Then
             ' Reads the row by CurrentRow rather than e.RowIndex, and cell 2 is the RUTA column.
             With dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells(2)
                 Dim ruta As String = Convert.ToString(.Value)
