@@ -188,9 +188,6 @@ Public Class FrmSubCategorias
             ' Control characters such as Backspace still pass through.
             e.Handled = True
         End If
-        ' KeyPress fires before the key reaches the box, so this search runs on the text without
-        ' the character just typed.
-        mostrartabla()
     End Sub
 
     '---------SOLO SE ACEPTAN LETRAS, NÚMEROS Y GIONES MEDIOS
@@ -202,6 +199,7 @@ Public Class FrmSubCategorias
     End Sub
 
     Private Sub txtNombre_TextChanged(sender As Object, e As EventArgs) Handles txtNombre.TextChanged
+        mostrartabla()
     End Sub
 
     ''' <summary>
@@ -220,9 +218,9 @@ Public Class FrmSubCategorias
             Exit Sub
         End If
 
-        ' IsDisabled is not filtered, so disabled subcategories still show up here.
+        ' Disabled subcategories are left out of this search.
         Dim consulta As String = "SELECT S.id_ProductoSubCategoria AS ID, S.id_categoriaProducto AS [IDCAT], S.Nombre AS NOMBRE, C.Nombre AS [CATEGORÍA], S.ClaveCompras AS [CLAVE] FROM Producto_Subcategorias S " &
-                         "INNER JOIN Producto_Categorias C ON C.id_ProductoCategoria = S.id_CategoriaProducto WHERE (S.nombre LIKE @texto OR S.ClaveCompras LIKE @texto)"
+                         "INNER JOIN Producto_Categorias C ON C.id_ProductoCategoria = S.id_CategoriaProducto WHERE (S.nombre LIKE @texto OR S.ClaveCompras LIKE @texto) AND ISNULL(S.IsDisabled, 0) = 0"
         Using comando As New SqlCommand(consulta, conexion)
             ' The % on both sides matches the typed text anywhere in the name or in the purchase
             ' code.
@@ -321,7 +319,7 @@ Public Class FrmSubCategorias
                 End If
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 End Class
