@@ -46,6 +46,7 @@ Module Modulo
             respuesta.Close()
 
         Catch ex As Exception
+            If respuesta IsNot Nothing Then respuesta.Close()
             MsgBox(ex.ToString)
         End Try
 
@@ -70,6 +71,7 @@ Module Modulo
             respuesta.Close()
 
         Catch ex As Exception
+            If respuesta IsNot Nothing Then respuesta.Close()
             MsgBox(ex.ToString)
         End Try
 
@@ -190,6 +192,7 @@ Module Modulo
             respuesta.Close()
 
         Catch ex As Exception
+            If respuesta IsNot Nothing Then respuesta.Close()
             MsgBox(ex.ToString)
         End Try
 
@@ -214,6 +217,7 @@ Module Modulo
             respuesta.Close()
 
         Catch ex As Exception
+            If respuesta IsNot Nothing Then respuesta.Close()
             MsgBox(ex.ToString)
         End Try
 
