@@ -69,8 +69,9 @@ Public Class PDFRequi_Helper
     ''' ends the method without opening a file.
     ''' </summary>
     Public Sub CreateListaCompraPdf(filePath As String)
+        Dim writer As PdfWriter = Nothing
         Try
-            Dim writer As New PdfWriter(filePath)
+            writer = New PdfWriter(filePath)
             Dim pdf As New PdfDocument(writer)
             Dim document As New Document(pdf)
             ' A PdfFont belongs to the PdfDocument it is used in, so the fonts are created per
@@ -95,7 +96,7 @@ Public Class PDFRequi_Helper
             If Me.UnidadNegocio = "AGROEXPORT JALISCO" Then
                 text = $"Lote 1, Parque Industrial Ejemplo, Ciudad Ejemplo."
             End If
-            Dim addressParagraph As Paragraph = New Paragraph("").SetFont(fontRegular).SetFontSize(10).SetFontColor(ColorConstants.BLACK).SetTextAlignment(TextAlignment.LEFT)
+            Dim addressParagraph As Paragraph = New Paragraph(text).SetFont(fontRegular).SetFontSize(10).SetFontColor(ColorConstants.BLACK).SetTextAlignment(TextAlignment.LEFT)
             Dim titleCell As Cell = New Cell().Add(titleParagraph).Add(addressParagraph)
             titleCell.SetBorder(Border.NO_BORDER)
             titleTable.AddCell(titleCell)
@@ -255,6 +256,8 @@ Public Class PDFRequi_Helper
             ' Opens the file with whatever program the shell associates with .pdf.
             Process.Start(filePath)
         Catch ex As Exception
+            If writer IsNot Nothing Then writer.Close()
+            Throw
         End Try
     End Sub
 
@@ -265,8 +268,9 @@ Public Class PDFRequi_Helper
     ''' per-requisition dictionaries are not read here.
     ''' </summary>
     Public Sub CreatePdf(filePath As String)
+        Dim writer As PdfWriter = Nothing
         Try
-            Dim writer As New PdfWriter(filePath)
+            writer = New PdfWriter(filePath)
             Dim pdf As New PdfDocument(writer)
             Dim document As New Document(pdf)
             Dim fontBold As PdfFont = PdfFontFactory.CreateFont("Helvetica-Bold")
@@ -289,7 +293,7 @@ Public Class PDFRequi_Helper
             If Me.UnidadNegocio = "AGROEXPORT JALISCO" Then
                 text = $"Lote 1, Parque Industrial Ejemplo, Ciudad Ejemplo."
             End If
-            Dim addressParagraph As Paragraph = New Paragraph("").SetFont(fontRegular).SetFontSize(10).SetFontColor(ColorConstants.BLACK).SetTextAlignment(TextAlignment.LEFT)
+            Dim addressParagraph As Paragraph = New Paragraph(text).SetFont(fontRegular).SetFontSize(10).SetFontColor(ColorConstants.BLACK).SetTextAlignment(TextAlignment.LEFT)
             Dim titleCell As Cell = New Cell().Add(titleParagraph).Add(addressParagraph)
             titleCell.SetBorder(Border.NO_BORDER)
             titleTable.AddCell(titleCell)
@@ -413,6 +417,8 @@ Public Class PDFRequi_Helper
             document.Close()
             Process.Start(filePath)
         Catch ex As Exception
+            If writer IsNot Nothing Then writer.Close()
+            Throw
         End Try
     End Sub
 
@@ -442,10 +448,10 @@ Public Class PDFRequi_Helper
         cell.SetBorder(Border.NO_BORDER)
         cell.SetTextAlignment(TextAlignment.CENTER)
 
-        ' The image is skipped only for a null or empty path. Callers always pass a non-empty
-        ' concatenated path, so a file that cannot be loaded throws here and ends the document in
-        ' the caller.
-        If Not String.IsNullOrEmpty(imagePath) Then
+        ' The image is skipped for an empty path or one that is only the FilePath folder, as
+        ' happens when the stored signature path is blank. Any other file that cannot be loaded
+        ' throws here and ends the document in the caller.
+        If Not String.IsNullOrWhiteSpace(imagePath) AndAlso Not String.Equals(imagePath.TrimEnd(), ConfigurationManager.AppSettings.Get("FilePath")) Then
             Dim signature As New Image(ImageDataFactory.Create(imagePath))
             ' The fixed 100 by 50 size is applied whatever the source proportions, so signatures
             ' with other aspect ratios are stretched to fit.

@@ -17,6 +17,9 @@ Namespace iText.Kernel.Pdf
         Public Sub New(filePath As String)
             Me.FilePath = filePath
         End Sub
+        ''' <summary>Nothing is held open here: Document.Close writes the file.</summary>
+        Public Sub Close()
+        End Sub
     End Class
 
     Public Class PdfDocument
