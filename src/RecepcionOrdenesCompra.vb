@@ -145,7 +145,7 @@ Public Class RecepcionOrdenesCompra
         With cmbProveedores
             .DataSource = dtProve
             .DisplayMember = "ProviderName"
-            .ValueMember = "Provider_ID"
+            .ValueMember = "id_proveedor"
         End With
     End Sub
 
@@ -471,12 +471,15 @@ Public Class RecepcionOrdenesCompra
 
             ' A non-zero row count is treated as True.
             If cmdInsertArchivoCOM.ExecuteNonQuery() Then
+                txtTipoArchivo.Text = ""
+                If CInt(cmbTipoDocumento.SelectedValue) = 2 Then
 
 
                 Dim cmdFacturaStatus As New SqlCommand("UPDATE ListaCompra SET FacturaRecibida = 1 WHERE id_ListaCompra = @id_ListaCompra ", conexion)
                 cmdFacturaStatus.Parameters.AddWithValue("@id_ListaCompra", IId_ListaCompra)
 
                 cmdFacturaStatus.ExecuteNonQuery()
+                End If
 
 
             End If
@@ -497,8 +500,8 @@ Public Class RecepcionOrdenesCompra
             Dim comando2 As New SqlCommand("Select count(*) from Listacompra where id_requisicion= @id_requi and id_listaCompra=@id_ListaCompra and FacturaRecibida=1", conexion)
             comando2.Parameters.AddWithValue("@id_requi", idRequi)
             comando2.Parameters.AddWithValue("@id_ListaCompra", IId_ListaCompra)
-            ' FacturaRecibida was set to 1 just above when the insert succeeded, so in that case
-            ' this count is at least 1 and the 10 is always added.
+            ' FacturaRecibida was set to 1 just above when an invoice of type 2 was inserted, so in
+            ' that case this count is at least 1 and the 10 is added.
             Dim Flag_FacturaPago As Integer = comando2.ExecuteScalar.ToString
             If Flag_FacturaPago > 0 Then
                 Flag_DosSolicitudes = 10
@@ -508,9 +511,12 @@ Public Class RecepcionOrdenesCompra
 
             ' Received quantity earns up to 90 points and an invoice earns the other 10. Example:
             ' ordered 10 and 10, received 5 and 10, so 15 * 90 / 20 = 67.5. CInt rounds half to
-            ' even, giving 68, plus 10 is 78. This needs a non-zero ordered total, because
-            ' dividing by zero gives a value CInt cannot convert, and that raises an exception.
-            porcentaje = CInt((Parciales_monto * 90) / sumFactura) + Flag_DosSolicitudes
+            ' even, giving 68, plus 10 is 78. With no ordered quantity only the invoice points count.
+            If sumFactura <> 0 Then
+                porcentaje = CInt((Parciales_monto * 90) / sumFactura) + Flag_DosSolicitudes
+            Else
+                porcentaje = Flag_DosSolicitudes
+            End If
 
 
             Dim cmdNewPorcent As New SqlCommand("UPDATE ListaCompra SET porcentaje=@porcentaje where id_listaCompra= @id_ListaCompra", conexion)
@@ -606,7 +612,11 @@ Public Class RecepcionOrdenesCompra
                 End If
                 ' This uses the same 90 + 10 split as inserting an invoice. Here the 10 depends on
                 ' whether any type 2 files remain for this order, not on the FacturaRecibida flag.
-                porcentaje = CInt((parciales_monto * 90) / sumFactura) + Flag_DosSolicitudes
+                If sumFactura <> 0 Then
+                    porcentaje = CInt((parciales_monto * 90) / sumFactura) + Flag_DosSolicitudes
+                Else
+                    porcentaje = Flag_DosSolicitudes
+                End If
 
                 comando = New SqlCommand("UPDATE ListaCompra SET porcentaje=@porcentaje where id_listaCompra= @id_ListaCompra", conexion)
                 comando.Parameters.AddWithValue("@porcentaje", porcentaje)
@@ -655,17 +665,16 @@ Public Class RecepcionOrdenesCompra
     End Sub
 
     Private Sub txtMonto_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtMonto.KeyPress
-        ' Only digits, control keys such as Backspace, and punctuation get through.
-        If ((Not Char.IsDigit(e.KeyChar)) And (Not Char.IsControl(e.KeyChar)) And (Not Char.IsPunctuation(e.KeyChar))) Then
+        ' Only digits, control keys such as Backspace, and the decimal point get through.
+        If ((Not Char.IsDigit(e.KeyChar)) And (Not Char.IsControl(e.KeyChar)) And (Not e.KeyChar = "."c)) Then
 
             e.Handled = True
         Else
 
-            If Char.IsPunctuation(e.KeyChar) Then
-                ' Punctuation is rejected only when a "." already sits after the first character.
-                ' Example: in "12." a second "." is refused, but after a lone leading "." another
-                ' one is accepted.
-                If ((sender.Text.IndexOf(".")) > 0) Then
+            If e.KeyChar = "."c Then
+                ' A "." is rejected when the text already holds one.
+                ' Example: in "12." or "." a second "." is refused.
+                If ((sender.Text.IndexOf(".")) >= 0) Then
                     e.Handled = True
                 Else
                     e.Handled = False
