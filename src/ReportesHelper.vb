@@ -63,9 +63,10 @@ Public Class PDFRequi_Helper
     ''' </summary>
     Public Sub CreatePdf(filePath As String)
 
+        Dim writer As PdfWriter = Nothing
         Try
             ' Crear el escritor y el documento PDF
-            Dim writer As New PdfWriter(filePath)
+            writer = New PdfWriter(filePath)
             Dim pdf As New PdfDocument(writer)
             Dim document As New Document(pdf)
 
@@ -91,7 +92,7 @@ Public Class PDFRequi_Helper
             If Me.UnidadNegocio = "AGROEXPORT JALISCO" Then
                 subtitleDireccion = "Lote # 1, Av. Muestra, Parque Industrial. Ciudad Muestra."
             End If
-            Dim subtitle As New Paragraph("")
+            Dim subtitle As New Paragraph(subtitleDireccion)
             subtitle.SetFont(font).SetFontSize(10).SetFontColor(ColorConstants.BLACK).SetTextAlignment(TextAlignment.LEFT)
 
             ' Crear la celda para el título y el subtítulo
@@ -204,12 +205,12 @@ Public Class PDFRequi_Helper
             End If
             ' Signature paths are appended to AppSettings("FilePath") with no separator, so the
             ' stored paths must begin with one.
-            AddSignatureCell(signatureTable, leyendaSolicitante, SolicitanteNombre, ConfigurationManager.AppSettings("FilePath") + SolicitanteSignaturePath)
+            AddSignatureCell(signatureTable, leyendaSolicitante, SolicitanteNombre, If(String.IsNullOrWhiteSpace(SolicitanteSignaturePath), "", ConfigurationManager.AppSettings("FilePath") + SolicitanteSignaturePath))
             ' The signature table has three equal columns, but only the requester cell is always
             ' added. The manager cell needs Estatus of 3 or more, and the purchasing cell needs a
             ' non-blank stored path, so the row can hold one, two or three cells.
             If Estatus >= 3 Then
-                AddSignatureCell(signatureTable, "AUTORIZÓ", GerenteNombre, ConfigurationManager.AppSettings("FilePath") + GerenteSignaturePath)
+                AddSignatureCell(signatureTable, "AUTORIZÓ", GerenteNombre, If(String.IsNullOrWhiteSpace(GerenteSignaturePath), "", ConfigurationManager.AppSettings("FilePath") + GerenteSignaturePath))
             End If
             ' The blank check runs on the raw stored path, before the FilePath prefix is added, so
             ' an empty value skips the purchasing cell entirely.
@@ -228,7 +229,7 @@ Public Class PDFRequi_Helper
                 signatureCreador.SetHorizontalAlignment(iText.Layout.Properties.HorizontalAlignment.CENTER) ' Center the table horizontally
                 signatureCreador.SetMarginTop(10)
 
-                AddSignatureCell(signatureCreador, "SOLICITANTE", CreadorNombre, ConfigurationManager.AppSettings("FilePath") + CreadorSignaturePath)
+                AddSignatureCell(signatureCreador, "SOLICITANTE", CreadorNombre, If(String.IsNullOrWhiteSpace(CreadorSignaturePath), "", ConfigurationManager.AppSettings("FilePath") + CreadorSignaturePath))
 
                 document.Add(signatureCreador)
             End If
@@ -240,6 +241,8 @@ Public Class PDFRequi_Helper
             ' Abrir el documento PDF para verificar su contenido
             Process.Start(filePath)
         Catch ex As Exception
+            If writer IsNot Nothing Then writer.Close()
+            MessageBox.Show($"Error al generar PDF: {ex.Message}", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
