@@ -323,8 +323,8 @@ Public Class dashboardViewModel
         End If
 
         ' On the first call the filter lists are not loaded yet, so SelectedUnidadNegocio is still
-        ' Nothing and every query runs with a null unit id. The default unit chosen further down
-        ' only applies from the next call on.
+        ' Nothing and every query runs with a null unit id. Once the default unit is chosen further
+        ' down, the queries run again with it.
         _db.GetRequisByDpt(StartDate, EndDate, segmentoList, listStatus, selectedUnidadNegocioId)
         If _db._result Then
             _requisDepartmentList = _db.ConvertRequisDepartmentToList(_db._dataTable)
@@ -366,12 +366,18 @@ Public Class dashboardViewModel
             MessageBox.Show("Ocurrio un error al obtener listas de filtro.")
         End Try
 
+        If selectedUnidadNegocioId Is Nothing AndAlso SelectedUnidadNegocio IsNot Nothing Then
+            SeedData(filter)
+        End If
+
     End Sub
 
     Public Sub PageLoad()
-        ' With no department rows the method returns early. Totals, filter collections and charts
-        ' then keep their previous values, or stay unset on the first load.
+        ' With no department rows the method returns early after assigning the filter collections.
+        ' Totals and charts then keep their previous values, or stay unset on the first load.
         If _requisDepartmentList.Count = 0 Then
+            UnidadNegocioObserv = New ObservableCollection(Of UnidadNegocio)(_unidadesNegocio)
+            StatusRequiObserv = New ObservableCollection(Of StatusRequis)(_statusRequis)
             Return
         End If
         'Calculate Totals
