@@ -72,14 +72,15 @@ Public Class frmAsociarConceptosFactura
             Next
 
             dg_conceptosFactura.Columns("ConceptoXml_Id").Visible = False
-            dg_conceptosFactura.Columns("ctrlProduct" & ChrW(&HFEFF) & "oConcepto_Id").Visible = False
+            dg_conceptosFactura.Columns("ctrlProductoConcepto_Id").Visible = False
             dg_conceptosFactura.Columns("id_producto").Visible = False
             dg_conceptosFactura.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
 
             ' Turned off after filling so the save loop sees only concept rows.
             dg_conceptosFactura.AllowUserToAddRows = False
         Catch ex As Exception
-
+            dg_conceptosFactura.AllowUserToAddRows = False
+            MessageBox.Show("Ocurrio un error al cargar los conceptos: " & ex.Message)
         End Try
     End Sub
 
@@ -94,8 +95,7 @@ Public Class frmAsociarConceptosFactura
             Dim dr As DataRow = dtConceptos.NewRow()
 
             If row.Cells("prod_nombre").Value Is Nothing Then
-                Me.DialogResult = System.Windows.Forms.DialogResult.OK
-                Return
+                Continue For
             End If
 
             dr("ConceptoXml_Id") = row.Cells("ConceptoXml_Id").Value
