@@ -150,6 +150,7 @@ Public Class frmAsociarOrden
             detallesRequi.Columns.Add("TotalUSD", GetType(System.Decimal))
 
             For Each row As DataGridViewRow In dgvConceptos.Rows
+                If row.IsNewRow Then Continue For
                 ' Values are added by position, so this column order must match the column order
                 ' of the table type dbo.HelperRequiDetalle; reordering either side silently shifts
                 ' values between fields.
