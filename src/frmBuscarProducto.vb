@@ -95,12 +95,13 @@ Public Class frmBuscarProducto
             ' which means no edit rights.
             Dim commandidDepartamento As New SqlCommand("SELECT id_departamento FROM Usuarios WHERE id_usuario = @id_usuario", conexion)
             commandidDepartamento.Parameters.AddWithValue("@id_usuario", usuarioID)
-            Dim reader5 As SqlDataReader = commandidDepartamento.ExecuteReader()
             Dim departamento As Integer
-            reader5.Read()
-            If reader5(0) IsNot DBNull.Value Then
-                departamento = reader5(0)
-            End If
+            Using reader5 As SqlDataReader = commandidDepartamento.ExecuteReader()
+                reader5.Read()
+                If reader5(0) IsNot DBNull.Value Then
+                    departamento = reader5(0)
+                End If
+            End Using
             Dim editPermiso As Boolean = False
             If departamento = 8 Then
                 editPermiso = True
@@ -216,16 +217,18 @@ Public Class frmBuscarProducto
                 End If
             End If
         Catch ex As Exception
-
+            MessageBox.Show("Error al eliminar el artículo: " & ex.Message)
         End Try
     End Sub
 
     Private Sub dgv_Productos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Productos.CellDoubleClick
         Try
+            ' A double-click on the header row or on a button cell picks nothing.
+            If e.RowIndex < 0 Then Exit Sub
+            If e.ColumnIndex >= 0 AndAlso TypeOf dgv_Productos.Columns(e.ColumnIndex) Is DataGridViewButtonColumn Then Exit Sub
             If dgv_Productos.RowCount <> 0 Then
                 ' The picked ID goes back to the caller through the shared idProducto, not through
-                ' a form property. A double-click on the header row has RowIndex -1, which fails
-                ' here and is shown by the Catch.
+                ' a form property.
                 idProducto = dgv_Productos.Rows(e.RowIndex).Cells("ID").Value
                 Me.Dispose()
                 Me.DialogResult = DialogResult.OK
@@ -369,12 +372,13 @@ Public Class frmBuscarProducto
 
             Dim commandidDepartamento As New SqlCommand("SELECT id_departamento FROM Usuarios WHERE id_usuario = @id_usuario", conexion)
             commandidDepartamento.Parameters.AddWithValue("@id_usuario", usuarioID)
-            Dim reader5 As SqlDataReader = commandidDepartamento.ExecuteReader()
             Dim departamento As Integer
-            reader5.Read()
-            If reader5(0) IsNot DBNull.Value Then
-                departamento = reader5(0)
-            End If
+            Using reader5 As SqlDataReader = commandidDepartamento.ExecuteReader()
+                reader5.Read()
+                If reader5(0) IsNot DBNull.Value Then
+                    departamento = reader5(0)
+                End If
+            End Using
             Dim editPermiso As Boolean = False
             If departamento = 8 Then
                 editPermiso = True
@@ -428,12 +432,13 @@ Public Class frmBuscarProducto
 
             Dim commandidDepartamento As New SqlCommand("SELECT id_departamento FROM Usuarios WHERE id_usuario = @id_usuario", conexion)
             commandidDepartamento.Parameters.AddWithValue("@id_usuario", usuarioID)
-            Dim reader5 As SqlDataReader = commandidDepartamento.ExecuteReader()
             Dim departamento As Integer
-            reader5.Read()
-            If reader5(0) IsNot DBNull.Value Then
-                departamento = reader5(0)
-            End If
+            Using reader5 As SqlDataReader = commandidDepartamento.ExecuteReader()
+                reader5.Read()
+                If reader5(0) IsNot DBNull.Value Then
+                    departamento = reader5(0)
+                End If
+            End Using
             Dim editPermiso As Boolean = False
             If departamento = 8 Then
                 editPermiso = True
