@@ -126,6 +126,8 @@ Public Class frmBuscarProveedor
         objDbManager.GetProviders(Nothing, search)
         If CBool(objDbManager._result) Then
             dgv_BuscarProveedor.DataSource = objDbManager._dataTable
+        Else
+            MessageBox.Show(String.Format("Error al cargar proveedores. {0}", objDbManager._message))
         End If
     End Sub
     Private Sub frmBuscarProveedor_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress, txtBuscar.KeyPress
@@ -165,6 +167,8 @@ Public Class frmBuscarProveedor
             ' Cells(0) is the first data column, hidden during formatting. When the form is shown
             ' with ShowDialog, setting DialogResult closes it and hands OK back to the caller,
             ' which reads Modulo.idProveedor.
+            If e.RowIndex < 0 Then Exit Sub
+            If e.ColumnIndex >= 0 AndAlso TypeOf dgv_BuscarProveedor.Columns(e.ColumnIndex) Is DataGridViewButtonColumn Then Exit Sub
             Modulo.idProveedor = CInt(dgv_BuscarProveedor.Rows(dgv_BuscarProveedor.CurrentRow.Index).Cells(0).Value)
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Catch ex As Exception
