@@ -57,8 +57,9 @@ Public Class frmCapturaObservacion
             Dim cmdUpdatePartida As New SqlClient.SqlCommand("UPDATE requisicion_detalle SET status_partida=2 WHERE id_requi = @idRequi ", conexion)
             cmdUpdatePartida.Parameters.AddWithValue("@idRequi", idRequi)
             cmdUpdatePartida.ExecuteNonQuery()
-            Dim cmdUpdatefecha As New SqlClient.SqlCommand("UPDATE fechas_requisicion SET fecha_revision=@fecha ", conexion)
+            Dim cmdUpdatefecha As New SqlClient.SqlCommand("UPDATE fechas_requisicion SET fecha_revision=@fecha WHERE id_requi = @idRequi ", conexion)
             cmdUpdatefecha.Parameters.AddWithValue("@fecha", fecha)
+            cmdUpdatefecha.Parameters.AddWithValue("@idRequi", idRequi)
             cmdUpdatefecha.ExecuteNonQuery()
         End If
 
@@ -202,9 +203,13 @@ Public Class frmCapturaObservacion
 
         MailObj.IsBodyHtml = True
         MailObj.Priority = System.Net.Mail.MailPriority.Normal
-        ' This runs outside the Try, so an empty or malformed requester address throws here, after
-        ' the updates above are already committed.
-        MailObj.To.Add(usuarioNombreCorreo)
+        ' An empty or malformed requester address cannot take the mail: the requester is left out
+        ' and nothing is queued for that address, since the updates above are already committed.
+        Try
+            MailObj.To.Add(usuarioNombreCorreo)
+        Catch ex As Exception
+            usuarioNombreCorreo = String.Empty
+        End Try
         ' The authorizer is copied only when a row with an address was found at 238.
         If Not String.IsNullOrEmpty(correoAuxAutoriza) Then MailObj.CC.Add(correoAuxAutoriza)
 
@@ -213,7 +218,7 @@ Public Class frmCapturaObservacion
             Dim dbManager = New DbManager()
             ' The message is only recorded through DbManager with status "Attempt"; nothing in
             ' this method hands it to the SMTP client.
-            dbManager.InsertEmailFailed(usuarioNombreCorreo, Subject_mail, MailObj.Body, "Attempt")
+            If Not String.IsNullOrEmpty(usuarioNombreCorreo) Then dbManager.InsertEmailFailed(usuarioNombreCorreo, Subject_mail, MailObj.Body, "Attempt")
             ' One record per recipient, with the same subject and body.
             If Not String.IsNullOrEmpty(correoAuxAutoriza) Then dbManager.InsertEmailFailed(correoAuxAutoriza, Subject_mail, MailObj.Body, "Attempt")
 
@@ -223,7 +228,7 @@ Public Class frmCapturaObservacion
             Dim dbManager = New DbManager()
             ' On failure the same rows are written with the exception text in place of "Attempt",
             ' one per recipient.
-            dbManager.InsertEmailFailed(usuarioNombreCorreo, Subject_mail, MailObj.Body, ex.Message)
+            If Not String.IsNullOrEmpty(usuarioNombreCorreo) Then dbManager.InsertEmailFailed(usuarioNombreCorreo, Subject_mail, MailObj.Body, ex.Message)
             If Not String.IsNullOrEmpty(correoAuxAutoriza) Then dbManager.InsertEmailFailed(correoAuxAutoriza, Subject_mail, MailObj.Body, ex.Message)
 
         End Try
