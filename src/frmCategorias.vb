@@ -99,9 +99,9 @@ Public Class frmCategorias
             e.Handled = True
         End If
 
-        ' KeyPress fires before the typed character reaches the box, so the search runs on the
-        ' text as it was before this key.
-        mostrartabla()
+        ' KeyPress fires before the typed character reaches the box, so the search is queued to
+        ' run after this key has been applied to the text.
+        BeginInvoke(New MethodInvoker(AddressOf mostrartabla))
     End Sub
     Private Sub mostrartabla()
         Dim txt = txtNombre.Text.Trim()
@@ -219,7 +219,7 @@ Public Class frmCategorias
                 End If
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
