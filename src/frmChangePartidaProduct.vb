@@ -36,19 +36,19 @@ Public Class frmChangePartidaProduct
             ' Every query here runs on the shared conexion, and SqlClient allows only one open
             ' reader per connection unless MARS is enabled, so each reader has to be closed before
             ' the next command runs.
-            Dim readerProduct As SqlDataReader = cmdProduct.ExecuteReader()
+            Using readerProduct As SqlDataReader = cmdProduct.ExecuteReader()
             While readerProduct.Read()
                 ' # Producto actual
                 txtActualProd_Nombre.Text = readerProduct(1)
                 If Not IsDBNull(readerProduct(2)) And readerProduct(2) IsNot Nothing Then
                     txtActualProd_Modelo.Text = readerProduct(2)
                 End If
-                txtActualProd_Description.Text = readerProduct(3)
-                txtActualProd_Dept.Text = readerProduct(4)
-                txtCategory.Text = readerProduct(5)
-                txtUnidadMedida.Text = readerProduct(6)
+                txtActualProd_Description.Text = readerProduct(3).ToString()
+                txtActualProd_Dept.Text = readerProduct(4).ToString()
+                txtCategory.Text = readerProduct(5).ToString()
+                txtUnidadMedida.Text = readerProduct(6).ToString()
                 ' Image Product
-                If Not String.IsNullOrEmpty(readerProduct(7)) Then
+                If Not String.IsNullOrEmpty(readerProduct(7).ToString()) Then
                     ' FilePath is joined to the stored file name with no separator added, so it
                     ' has to end in one: "C:\img\" & "a.JPG" gives "C:\img\a.JPG", and its
                     ' extension reads ".jpg" after ToLower.
@@ -69,6 +69,7 @@ Public Class frmChangePartidaProduct
             ' Must close before the combo query below, and before binding the combo fires
             ' SelectedIndexChanged, which runs its own reader on the same connection.
             readerProduct.Close()
+            End Using
 
             ' # Esto es para llenar el combo
             ' ------------------------------
@@ -93,7 +94,7 @@ Public Class frmChangePartidaProduct
     ''' closes the dialog with OK.
     ''' </summary>
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
-        If cboProducts.SelectedItem("id_producto") IsNot Nothing Then
+        If cboProducts.SelectedItem IsNot Nothing AndAlso cboProducts.SelectedItem("id_producto") IsNot Nothing Then
             Dim idProductoNuevo = cboProducts.SelectedItem("id_producto")
             Dim query As String = "UPDATE requisicion_detalle SET producto = @id_producto WHERE id_detalle = @id"
             Using cmd As New SqlCommand(query, conexion)
@@ -178,7 +179,7 @@ Public Class frmChangePartidaProduct
                     txtNewProd_UnidadMedida.Text = String.Empty
                 End If
 
-                If Not String.IsNullOrEmpty(reader(7)) Then
+                If Not String.IsNullOrEmpty(reader(7).ToString()) Then
                     Dim rutaImagen As String = ConfigurationManager.AppSettings("FilePath") & reader(7)
                     Dim extension As String = Path.GetExtension(rutaImagen).ToLower()
                     Dim imageExtensions As String() = {".jpg", ".jpeg", ".png", ".bmp", ".gif"}
@@ -191,9 +192,10 @@ Public Class frmChangePartidaProduct
                     ImageArticuloNew.Image = Nothing
                 End If
             End While
-            reader.Close()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
+        Finally
+            reader.Close()
         End Try
     End Sub
 
@@ -223,11 +225,15 @@ Public Class frmChangePartidaProduct
 
             Dim cmd As SqlDataReader = commando.ExecuteReader()
 
+            Dim idEncontrado As Object = Nothing
             If cmd.Read = True Then
-                cboProducts.SelectedValue = cmd(0)
+                idEncontrado = cmd(0)
             End If
             ' Frees the connection for the query in SelectedIndexChanged and for the save.
             cmd.Close()
+            If idEncontrado IsNot Nothing Then
+                cboProducts.SelectedValue = idEncontrado
+            End If
         End If
     End Sub
 
