@@ -94,9 +94,9 @@ Public Class frmChangeSegmento
 
        ' Verificar el departamento y ajustar la consulta según sea necesario
        If ((idDepartamento = 5) Or (idDepartamento = 8) Or (idDepartamento = 9) Or (idDepartamento = 14) Or (idDepartamento = 10) Or (idDepartamento = 35) Or (idDepartamento = 12) Or (idDepartamento = 34) Or (idDepartamento = 37) Or (idDepartamento = 42) Or (idDepartamento = 24) Or (idDepartamento = 58) Or (idDepartamento = 52) Or (idDepartamento = 51) Or (idDepartamento = 30) Or (idDepartamento = 49)) And (tipoUsuario <> 4) Then
-           ' This department list and the tipoUsuario check differ from those in
-           ' cbUnidadNegocio_SelectedIndexChanged, so the segments offered after a unit change can
-           ' differ from the ones shown at load.
+           ' This department list and the tipoUsuario check match those in
+           ' cbUnidadNegocio_SelectedIndexChanged, so the segments offered after a unit change
+           ' match the ones shown at load.
            query = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio AND id_departamento <> 14 AND id_departamento <> 39"
        ElseIf idDepartamento = 17 Then
            query = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio AND (id_departamento = 17 OR id_departamento = 23 OR id_departamento = 42)"
@@ -162,13 +162,21 @@ Public Class frmChangeSegmento
        Dim query As String = ""
         
        ' Verificar el departamento y ajustar la consulta según sea necesario
-       If ((idDepartamento = 8) Or (idDepartamento = 9) Or (idDepartamento = 10) Or (idDepartamento = 35) Or (idDepartamento = 12) Or (idDepartamento = 17) Or (idDepartamento = 34) Or (idDepartamento = 37) Or (idDepartamento = 42) Or (idDepartamento = 24) Or (idDepartamento = 49)) Then
+       If ((idDepartamento = 5) Or (idDepartamento = 8) Or (idDepartamento = 9) Or (idDepartamento = 14) Or (idDepartamento = 10) Or (idDepartamento = 35) Or (idDepartamento = 12) Or (idDepartamento = 34) Or (idDepartamento = 37) Or (idDepartamento = 42) Or (idDepartamento = 24) Or (idDepartamento = 58) Or (idDepartamento = 52) Or (idDepartamento = 51) Or (idDepartamento = 30) Or (idDepartamento = 49)) And (tipoUsuario <> 4) Then
            query = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio AND id_departamento <> 14 AND id_departamento <> 39"
+       ElseIf idDepartamento = 17 Then
+           query = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio AND (id_departamento = 17 OR id_departamento = 23 OR id_departamento = 42)"
+       ElseIf idDepartamento = 48 Then
+           query = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio AND (id_departamento = 48 OR id_departamento = 46 OR id_departamento = 33)"
        ElseIf idDepartamento = 3 Then
            query = "SELECT * FROM Departamento WHERE (id_departamento = @idDepartamento OR id_departamento = 1) AND id_UnidadNegocio = @idUnidadNegocio"
 
        Else
-           query = "SELECT * FROM Departamento WHERE id_departamento = @idDepartamento AND id_UnidadNegocio = @idUnidadNegocio AND id_departamento <> 14 AND id_departamento <> 39"
+           If tipoUsuario = 4 Then
+               query = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio AND id_departamento <> 14 AND id_departamento <> 39"
+           Else
+               query = "SELECT * FROM Departamento WHERE id_departamento = @idDepartamento AND id_UnidadNegocio = @idUnidadNegocio AND id_departamento <> 14 AND id_departamento <> 39"
+           End If
        End If
 
        ' Crear el adaptador de datos y el DataTable
@@ -201,6 +209,10 @@ Public Class frmChangeSegmento
             Dim idStr As Integer = lblIdRequi.Text
             ' The segment saved on the detail lines is an id_departamento, the ValueMember of the
             ' segment list.
+            If cbSegmentoNegocio.SelectedValue Is Nothing Then
+                MessageBox.Show("Seleccione un segmento de negocio")
+                Return
+            End If
             idSegmentoNegocioSelected = cbSegmentoNegocio.SelectedValue
             idUnidadNegocio = cbUnidadNegocio.SelectedValue
             
