@@ -4,8 +4,8 @@ Imports System.Data.SqlClient
 ''' Lets the user move one requisition to another business unit and department. The constructor
 ''' receives the requisition id and current segment name. On load, SeedData reads the signed-in
 ''' user's department, fills the unit list, then fills the department list under rules keyed on that
-''' department and on tipoUsuario. Changing the unit refills the department list under a narrower
-''' rule set. Saving writes the chosen department id to every detail line and the chosen unit to the
+''' department and on tipoUsuario. Changing the unit refills the department list under the same
+''' rules. Saving writes the chosen department id to every detail line and the chosen unit to the
 ''' requisition header, then closes with DialogResult.OK.
 ''' </summary>
 Public Class frmChangeSegmento
@@ -147,9 +147,8 @@ Public Class frmChangeSegmento
     End Sub
 
     ''' <summary>
-    ''' Runs whenever the unit changes and rebuilds the department list for the new unit. Its rules
-    ''' differ from llenar_segmentoNegocioAgro: tipoUsuario is not checked, and departments 17 and
-    ''' 48 get no special lists.
+    ''' Runs whenever the unit changes and rebuilds the department list for the new unit, under the
+    ''' same rules as llenar_segmentoNegocioAgro.
     ''' </summary>
     Private Sub cbUnidadNegocio_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbUnidadNegocio.SelectedIndexChanged
         Dim UnifiedNegocioSelected As Object = cbUnidadNegocio.SelectedItem("id_unidadNegocio")
@@ -164,16 +163,21 @@ Public Class frmChangeSegmento
             End If
         End Using
         Dim queryDepartamento As String = ""
-        ' Only these departments see every department of the unit except 14 and 39. For example,
-        ' department 5 sees the full list on load, but after a unit change it sees only its own
-        ' department.
-        If valorSegmentoPorUsuario = 8 Or valorSegmentoPorUsuario = 9 Or valorSegmentoPorUsuario = 10 Or valorSegmentoPorUsuario = 35 Or valorSegmentoPorUsuario = 12 Or valorSegmentoPorUsuario = 17 Or valorSegmentoPorUsuario = 34 Or valorSegmentoPorUsuario = 37 Or valorSegmentoPorUsuario = 42 Or
-        valorSegmentoPorUsuario = 24 Or valorSegmentoPorUsuario = 49 Then
+        ' The same departments as at load see every department of the unit except 14 and 39.
+        If (valorSegmentoPorUsuario = 5 Or valorSegmentoPorUsuario = 8 Or valorSegmentoPorUsuario = 9 Or valorSegmentoPorUsuario = 14 Or
+                valorSegmentoPorUsuario = 10 Or valorSegmentoPorUsuario = 35 Or valorSegmentoPorUsuario = 12 Or valorSegmentoPorUsuario = 34 Or valorSegmentoPorUsuario = 37 Or valorSegmentoPorUsuario = 42 Or
+                valorSegmentoPorUsuario = 24 Or valorSegmentoPorUsuario = 58 Or valorSegmentoPorUsuario = 52 Or valorSegmentoPorUsuario = 51 Or valorSegmentoPorUsuario = 30 Or valorSegmentoPorUsuario = 49) And tipoUsuario <> 4 Then
 
             queryDepartamento = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio AND id_departamento <> 14 AND id_departamento <> 39"
 
+        ElseIf valorSegmentoPorUsuario = 17 Then
+            queryDepartamento = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio AND (id_departamento = 17 OR id_departamento = 23 OR id_departamento = 42)"
+        ElseIf valorSegmentoPorUsuario = 48 Then
+            queryDepartamento = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio AND (id_departamento = 48 OR id_departamento = 46 OR id_departamento = 33)"
         ElseIf valorSegmentoPorUsuario = 3 Then
             queryDepartamento = "SELECT * FROM Departamento WHERE (id_departamento = @idDepartamento OR id_departamento = 1) AND id_UnidadNegocio = @idUnidadNegocio"
+        ElseIf tipoUsuario = 4 Then
+            queryDepartamento = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio AND id_departamento <> 14 AND id_departamento <> 39"
         Else
             queryDepartamento = "SELECT * FROM Departamento WHERE id_departamento = @idDepartamento AND id_UnidadNegocio = @idUnidadNegocio AND id_departamento <> 14 AND id_departamento <> 39"
         End If
@@ -203,7 +207,11 @@ Public Class frmChangeSegmento
             ' --- DATOS QUE CAMBIAR ---
             Dim idRequi As Integer = CInt(lblIdRequi.Text)
             ' The department id is written as the segment. With nothing selected, SelectedValue is
-            ' Nothing and CInt gives 0, which is saved as is.
+            ' Nothing and nothing is saved.
+            If cbSegmentoNegocio.SelectedValue Is Nothing Then
+                MessageBox.Show("Seleccione un departamento")
+                Exit Sub
+            End If
             idSegmentoNegocioSelected = CInt(cbSegmentoNegocio.SelectedValue)
             idUnidadNegocio = CInt(cbUnidadNegocio.SelectedValue)
             ' --- ACTUALIZACION EN REQUISICION DETALLE ---
