@@ -122,7 +122,7 @@ Public Class frmCrearListasCompra
                 Dr_List = cmd_List.ExecuteReader
                 If Dr_List.Read Then
                     NombreProveedor = Dr_List.Item(0)
-                    DFECHA = Date.Now.ToString("dd/MM/yyyy HH:mm:ss")
+                    If Not IsDBNull(Dr_List.Item(1)) Then DFECHA = CDate(Dr_List.Item(1)).ToString("dd/MM/yyyy HH:mm:ss")
                     idMoneda = Dr_List.Item(2)
                 End If
                 Dr_List.Close()
@@ -162,7 +162,7 @@ Public Class frmCrearListasCompra
 
     ''' <summary>
     ''' Loads requester data, including usuarioRequi, which enviar_correo later uses as sender. Any
-    ''' error is swallowed: the labels keep their "-" text and usuarioRequi keeps its previous
+    ''' error is shown in a message: the labels keep their "-" text and usuarioRequi keeps its previous
     ''' value. The INNER JOIN means a requisition without a FECHAS_REQUISICION row reads nothing.
     ''' </summary>
     Private Sub CARGAR_REQUISICION()
@@ -196,6 +196,7 @@ Public Class frmCrearListasCompra
             End If
             Sdr.Close()
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -255,9 +256,9 @@ Public Class frmCrearListasCompra
     ''' logged-in usuarioID as validator.
     ''' </summary>
     Private Sub completar_requisicion()
-        Dim DfechaValida As String
+        Dim DfechaValida As Date
         Dim DMonto_aprobado As Double = 0
-        DfechaValida = Date.Now.ToString("dd/MM/yyyy HH:mm:ss")
+        DfechaValida = Date.Now
 
         Dim cmd_ML As New SqlClient.SqlCommand("select monto_total FROM ListaCompra where id_requisicion= @idRequi", conexion)
         cmd_ML.Parameters.AddWithValue("@idRequi", idRequi)
@@ -265,7 +266,7 @@ Public Class frmCrearListasCompra
 
         Dr_ML = cmd_ML.ExecuteReader
         Do While Dr_ML.Read
-            DMonto_aprobado += Dr_ML.Item(0)
+            If Not IsDBNull(Dr_ML.Item(0)) Then DMonto_aprobado += Dr_ML.Item(0)
         Loop
         Dr_ML.Close()
 
@@ -275,7 +276,7 @@ Public Class frmCrearListasCompra
         cmd_ML.Parameters.AddWithValue("@idRequi", idRequi)
         cmd_ML.ExecuteNonQuery()
 
-        ' DfechaValida is sent as dd/MM/yyyy text, so SQL Server converts it using the session's
+        ' DfechaValida is sent as a date value, so no text conversion depends on the session's
         ' date format. The same value goes to both fecha_validacion and fecha_revision.
         cmd_ML = New SqlClient.SqlCommand("UPDATE fechas_requisicion SET fecha_validacion=@fechaValida, fecha_revision=@fechaValida WHERE id_requi = @idRequi", conexion)
         cmd_ML.Parameters.AddWithValue("@fechaValida", DfechaValida)
@@ -555,8 +556,8 @@ Public Class frmCrearListasCompra
         If result = DialogResult.OK Then
             Dim StextoFecha As String = Format(Date.Today, "ddMMyy")
             Sextension = System.IO.Path.GetExtension(OpenFileDialog1.FileName)
-            ' The comparison is case-sensitive, so only a lowercase .pdf extension passes.
-            If Sextension = ".pdf" Then
+            ' The comparison ignores case, so .pdf and .PDF both pass.
+            If String.Equals(Sextension, ".pdf", StringComparison.OrdinalIgnoreCase) Then
                 Dim Nrandom As Integer = DateTime.Now.Millisecond And Integer.MaxValue
                 SnombreFinal = StextoFecha & "_" & idRequi & "_" & usuarioID & "_" & Nrandom & ".pdf"
                 SRutaFinal = "\" & SnombreFinal
@@ -821,6 +822,7 @@ Public Class frmCrearListasCompra
 
         ' Reads CurrentRow rather than e.RowIndex, so a header click reloads the currently
         ' selected list.
+        If dgvListaCompra.CurrentRow Is Nothing Then Exit Sub
         IId_ListaCompra = dgvListaCompra.Rows(dgvListaCompra.CurrentRow.Index).Cells(1).Value
         Dim icons As Integer
 
@@ -890,7 +892,7 @@ Public Class frmCrearListasCompra
             Else
 
                 Dim Scampo_SIN As String = ""
-                Dim Scampo_CON As String = ""
+                Dim Scampo_CON As String = Sdepartamento
                 Dim SNumero_Serie As String = ""
 
                 Dim moneda As String
@@ -926,6 +928,7 @@ Public Class frmCrearListasCompra
                 ' The optional headers depend on the first loop. DfechaSol and DESCRIPCION are
                 ' assigned only from non-null values, so a header appears when any line of the
                 ' list had a requested date or an Eco value.
+                Dim BfechaSol As Boolean = DfechaSol IsNot Nothing
                 If DfechaSol IsNot Nothing Then
                     Mensaje4 += " <th style='border: 1px solid #ccc; padding: 5px;'>FECHA SOLICITADA DE ENTREGA</th>"
                 End If
@@ -943,7 +946,7 @@ Public Class frmCrearListasCompra
                 Do While DrVerCuerpoCompra.Read
                     Cantidad = DrVerCuerpoCompra.Item(0)
                     Producto = DrVerCuerpoCompra.Item(1)
-                    If Not IsDBNull(DrVerCuerpoCompra.Item(2)) Then DfechaSol = Convert.ToDateTime(DrVerCuerpoCompra.Item(2))
+                    If Not IsDBNull(DrVerCuerpoCompra.Item(2)) Then DfechaSol = Convert.ToDateTime(DrVerCuerpoCompra.Item(2)) Else DfechaSol = Nothing
                     If Not IsDBNull(DrVerCuerpoCompra.Item(3)) Then DESCRIPCION = DrVerCuerpoCompra.Item(3)
 
                     Dim cmd_BuscarA As New SqlClient.SqlCommand("Select prod_nombre, UNIDAD_TIPO, prod_descripcion, prod_modelo from productos INNER JOIN unidades  ON  productos.id_unidad=unidades.id_unidad where id_producto=@idProducto", conexion)
@@ -973,8 +976,8 @@ Public Class frmCrearListasCompra
                                     "<td style='border: 1px solid #ccc; padding: 5px;'>" & nombreProducto & "</td>" &
                                     "<td style='border: 1px solid #ccc; padding: 5px;'>" & SNumero_Serie & " / " & Scampo_SIN & "</td>"
 
-                        If DfechaSol IsNot Nothing Then
-                            Mensaje4 += " <td style='border: 1px solid #ccc; padding: 5px;'>" & DfechaSol.Value.ToString("dd-MM-yyyy") & "</td>"
+                        If BfechaSol Then
+                            Mensaje4 += " <td style='border: 1px solid #ccc; padding: 5px;'>" & If(DfechaSol Is Nothing, "", DfechaSol.Value.ToString("dd-MM-yyyy")) & "</td>"
                         End If
 
                         If DrVerCuerpoCompra.IsDBNull(3) = False Then
@@ -1042,6 +1045,7 @@ Public Class frmCrearListasCompra
     ''' </summary>
     Private Sub dgvListaCompra_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvListaCompra.CellDoubleClick
 
+        If dgvListaCompra.CurrentRow Is Nothing Then Exit Sub
         IId_ListaCompra = dgvListaCompra.Rows(dgvListaCompra.CurrentRow.Index).Cells(1).Value
 
         Dim result As DialogResult
