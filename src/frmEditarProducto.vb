@@ -298,6 +298,7 @@ Public Class frmEditarProducto
                     ftpHelper.SaveFile(OpenFileDialog1.FileName, ConfigurationManager.AppSettings("FTPHost") + filePath)
                 Catch ex As Exception
                     MessageBox.Show("Ocurrió un error al guardar el archivo, favor de intentarlo mas tarde.")
+                    Return
                 End Try
 
                 imagenProducto.ImageLocation = rutaFTP + filePath
