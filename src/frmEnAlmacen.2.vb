@@ -27,7 +27,7 @@ Public Class frmEnAlmacen
             command.Parameters.AddWithValue("@idRequi", idRequi)
 
             ' Ejecutar el comando y obtener los detalles de la requisición
-            Dim detalleRequisicion As SqlDataReader = command.ExecuteReader()
+            Using detalleRequisicion As SqlDataReader = command.ExecuteReader()
 
             ' Recorrer los detalles y agregarlos al DataGridView
             While detalleRequisicion.Read()
@@ -83,6 +83,7 @@ Public Class frmEnAlmacen
             End While
 
             detalleRequisicion.Close()
+            End Using
 
             If dgv_Detalle.RowCount > 0 Then
                 dgv_Detalle.Rows(0).Selected = True
