@@ -25,6 +25,7 @@ Public Class frmEnAlmacen
     ''' with multiple active result sets.
     ''' </summary>
     Private Sub CargarDgvDetalle()
+        Dim DtReader1, DtReader2, DtReader3, DtereaderUnidad, DataReader4 As SqlDataReader
         Try
             pctFotoProducto.Image = Nothing 'limpiamos
 
@@ -33,7 +34,7 @@ Public Class frmEnAlmacen
             Dim CommandoDetalle As SqlCommand = New SqlCommand("SELECT id_detalle, cantidad, producto, motivo, id_proveedor FROM requisicion_detalle WHERE id_requi = @idRequi", conexion)
             CommandoDetalle.Parameters.AddWithValue("@idRequi", idRequi)
 
-            Dim DtReader1 As SqlDataReader = CommandoDetalle.ExecuteReader()
+            DtReader1 = CommandoDetalle.ExecuteReader()
 
             While DtReader1.Read()
                 Dim cant As Integer = CInt(DtReader1(1))
@@ -48,7 +49,7 @@ Public Class frmEnAlmacen
                 Dim CommandoProveedor As SqlCommand = New SqlCommand("SELECT ProviderName FROM [BD_RenveMex].[dbo].[UTIL_Provider] WHERE Provider_ID = @proveedorID", conexion)
                 CommandoProveedor.Parameters.AddWithValue("@proveedorID", idproveedor)
 
-                Dim DtReader2 As SqlDataReader = CommandoProveedor.ExecuteReader()
+                DtReader2 = CommandoProveedor.ExecuteReader()
 
                 If DtReader2.Read() Then
                     proveedor = CStr(DtReader2(0))
@@ -62,7 +63,7 @@ Public Class frmEnAlmacen
                 Dim CommandoProducto As SqlCommand = New SqlCommand("SELECT prod_nombre, prod_foto, id_unidad, prod_codigo FROM productos WHERE id_producto = @productoId", conexion)
                 CommandoProducto.Parameters.AddWithValue("@productoId", idproducto)
 
-                Dim DtReader3 As SqlDataReader = CommandoProducto.ExecuteReader()
+                DtReader3 = CommandoProducto.ExecuteReader()
 
                 If DtReader3.Read() Then
                     nombreProducto = CStr(DtReader3(0))
@@ -73,7 +74,7 @@ Public Class frmEnAlmacen
                     Dim CommandoUnidad As SqlCommand = New SqlCommand("SELECT unidad_tipo FROM unidades WHERE id_unidad = @unidadId", conexion)
                     CommandoUnidad.Parameters.AddWithValue("@unidadId", img2)
 
-                    Dim DtereaderUnidad As SqlDataReader = CommandoUnidad.ExecuteReader()
+                    DtereaderUnidad = CommandoUnidad.ExecuteReader()
                     Dim unidad As String = ""
 
                     If DtereaderUnidad.Read() Then
@@ -103,7 +104,7 @@ Public Class frmEnAlmacen
                     CommandoImg.Parameters.AddWithValue("@productoIdSeleccionado", productoId)
 
                     ' Ejecutar la consulta y leer el resultado
-                    Dim DataReader4 As SqlDataReader = CommandoImg.ExecuteReader()
+                    DataReader4 = CommandoImg.ExecuteReader()
 
                     If DataReader4.Read() Then
                         ' The image path is the FilePath app setting followed directly by
@@ -120,8 +121,12 @@ Public Class frmEnAlmacen
             End If
         Catch ex As Exception
             ' Any failure only shows its message. Rows added before it stay in the grid, and
-            ' readers opened before it are not closed by this code.
+            ' readers opened before it are closed in the Finally block.
             MessageBox.Show(ex.Message)
+        Finally
+            For Each lector As SqlDataReader In {DataReader4, DtereaderUnidad, DtReader3, DtReader2, DtReader1}
+                If lector IsNot Nothing AndAlso Not lector.IsClosed Then lector.Close()
+            Next
         End Try
     End Sub
 
