@@ -43,6 +43,8 @@ Public Class frmEntregadas
     ''' steps afterwards.
     ''' </summary>
     Private Sub CARGAR_REQUISICION()
+        Dim resultado As SqlDataReader = Nothing
+        Dim resultado2 As SqlDataReader = Nothing
         Try
 
             ' Dates left NULL in the database keep this dash.
@@ -54,7 +56,7 @@ Public Class frmEntregadas
             ' shows the error.
             Dim comando As New SqlCommand("select fecha_solicita, observacion_solicita, id_usuario, observacion_autoriza, fecha_revision, monto_aprobado, ProviderName, requisicion.id_proveedor, fecha_autorizacion, fecha_validacion FROM REQUISICION INNER JOIN [BD_AgroExport].[dbo].[UTIL_Provider] pr ON requisicion.id_proveedor = pr.Provider_ID WHERE ID_REQUI=@idRequi ", conexion)
             comando.Parameters.AddWithValue("@idRequi", CStr(idRequi))
-            Dim resultado As SqlDataReader = comando.ExecuteReader
+            resultado = comando.ExecuteReader
 
             resultado.Read()
             ' Dates are shown as day/month/four-digit year and 24-hour time with seconds.
@@ -75,7 +77,7 @@ Public Class frmEntregadas
 
             Dim comando2 As New SqlCommand("SELECT NOMBRE_DEPARTAMENTO, FIRMA_USUARIO, nombre_completo FROM Usuarios INNER JOIN Departamento ON usuarios.id_departamento = Departamento.id_departamento where id_usuario=@idUsuario ", conexion)
             comando2.Parameters.AddWithValue("@idUsuario", CStr(usuarioRequi))
-            Dim resultado2 As SqlDataReader = comando2.ExecuteReader
+            resultado2 = comando2.ExecuteReader
             resultado2.Read()
             lblDepartamento.Text = resultado2(0)
 
@@ -83,6 +85,9 @@ Public Class frmEntregadas
             resultado2.Close()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If resultado IsNot Nothing Then resultado.Close()
+            If resultado2 IsNot Nothing Then resultado2.Close()
         End Try
 
 
@@ -93,11 +98,13 @@ Public Class frmEntregadas
     ''' nombre_completo, column 1.
     ''' </summary>
     Private Sub obtener_FirmaAutorizante()
+        Dim resultado As SqlDataReader = Nothing
+        Dim resultado2 As SqlDataReader = Nothing
 
         Try
             Dim comando As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             comando.Parameters.AddWithValue("@idRequi", CStr(idRequi))
-            Dim resultado As SqlDataReader = comando.ExecuteReader
+            resultado = comando.ExecuteReader
             resultado.Read()
             lblAutoriza.Text = resultado(1)
 
@@ -105,13 +112,16 @@ Public Class frmEntregadas
 
             Dim comando2 As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_validacion = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             comando2.Parameters.AddWithValue("@idRequi", CStr(idRequi))
-            Dim resultado2 As SqlDataReader = comando2.ExecuteReader
+            resultado2 = comando2.ExecuteReader
             resultado2.Read()
             lblCompras.Text = resultado2(1)
             resultado2.Close()
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If resultado IsNot Nothing Then resultado.Close()
+            If resultado2 IsNot Nothing Then resultado2.Close()
         End Try
     End Sub
 
@@ -120,10 +130,11 @@ Public Class frmEntregadas
         comando.Parameters.AddWithValue("@idRequi", CStr(idRequi))
         Dim resultado As SqlDataReader = comando.ExecuteReader
         ' Read is called once, so only the first matching row of fechas_requisicion is shown.
-        resultado.Read()
-        lblEntregaEstimada.Text = resultado(0)
-        lblFechaEntrega.Text = resultado(1)
-        lblFechaSolicitante.Text = resultado(2)
+        If resultado.Read() Then
+            If resultado(0) IsNot DBNull.Value Then lblEntregaEstimada.Text = resultado(0)
+            If resultado(1) IsNot DBNull.Value Then lblFechaEntrega.Text = resultado(1)
+            If resultado(2) IsNot DBNull.Value Then lblFechaSolicitante.Text = resultado(2)
+        End If
         resultado.Close()
     End Sub
 
