@@ -47,9 +47,9 @@ Public Class frmFirmarRequisicion
     ''' the stored file name.
     ''' </summary>
     Private Sub obtener_FirmaAutorizante()
+        Dim drd_solic As SqlClient.SqlDataReader = Nothing
         Try
             Dim cmd_solic As SqlClient.SqlCommand
-            Dim drd_solic As SqlClient.SqlDataReader
             ' INNER JOIN on id_autorizante: a requisition without an authorizer returns no row,
             ' and reading its columns then throws into the catch. The purchasing user is a LEFT
             ' JOIN and may be absent.
@@ -98,6 +98,8 @@ Public Class frmFirmarRequisicion
         Catch ex As Exception
             MessageBox.Show(ex.Message())
 
+        Finally
+            If drd_solic IsNot Nothing Then drd_solic.Close()
         End Try
 
     End Sub
@@ -107,12 +109,13 @@ Public Class frmFirmarRequisicion
     ''' click on a detail row.
     ''' </summary>
     Private Sub cargar_dgvDetalle()
+        Dim dr As SqlClient.SqlDataReader = Nothing
         Try
             pctFotoProducto.Image = Nothing
             Dim cmd As New SqlClient.SqlCommand("SELECT id_detalle, cantidad, producto, motivo FROM requisicion_detalle WHERE id_requi = @idRequi",
                                                 conexion)
             cmd.Parameters.AddWithValue("@idRequi", idRequi) ' Aquí pasas el valor del id_requi
-            Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+            dr = cmd.ExecuteReader()
 
             ' dr stays open while cmd2 runs on the same connection. This only works if conexion
             ' allows multiple active result sets; otherwise the second ExecuteReader throws into
@@ -169,6 +172,8 @@ Public Class frmFirmarRequisicion
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message())
+        Finally
+            If dr IsNot Nothing Then dr.Close()
         End Try
     End Sub
 
@@ -532,7 +537,10 @@ Public Class frmFirmarRequisicion
 
             ' This form closes with OK only when the observation dialog returns OK; cancelling it
             ' leaves the requisition open here.
-            If (rechazado.ShowDialog() = DialogResult.OK) Then
+            Dim resultadoRechazo As DialogResult = rechazado.ShowDialog()
+            rechazado.Dispose()
+            dialog.Dispose()
+            If (resultadoRechazo = DialogResult.OK) Then
                 DialogResult = DialogResult.OK
                 Me.Close()
             End If
@@ -652,7 +660,7 @@ Public Class frmFirmarRequisicion
             dataReader5.Read()
 
 
-            vecCont = vecCont & "<b> <font color= ""#FDA856""> ●  " & dataReader3(0) & " " & dataReader5(0) & " <font color= ""#666666"">" & ", para / motivo: " & "</b>" & dataReader3(2) & "</font>" & "<br>"
+            vecCont = vecCont & "<b> <font color= ""#FDA856""> ●  " & dataReader3(0) & " " & If(dataReader5.HasRows, dataReader5(0), "") & " <font color= ""#666666"">" & ", para / motivo: " & "</b>" & dataReader3(2) & "</font>" & "<br>"
 
         End While
 
