@@ -42,6 +42,7 @@ Public Class frmFirmarRequisicion
     ''' the requester id for the requisition in idRequi.
     ''' </summary>
     Private Sub obtener_FirmaAutorizante()
+        Dim registro As SqlDataReader = Nothing
         Try
             Dim comando As New SqlCommand("SELECT  U.FIRMA_USUARIO,
                                            U.nombre_completo,
@@ -53,7 +54,6 @@ Public Class frmFirmarRequisicion
                                            INNER JOIN Usuarios U ON R.id_autorizante = U.id_usuario
                                            WHERE id_REQUI=@idRequi ", conexion)
             comando.Parameters.AddWithValue("@idRequi", idRequi)
-            Dim registro As SqlDataReader
 
             registro = comando.ExecuteReader
             ' The result of Read is not checked. The INNER JOIN on id_autorizante returns no row
@@ -101,6 +101,8 @@ Public Class frmFirmarRequisicion
             registro.Close()
         Catch ex As System.Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If registro IsNot Nothing Then registro.Close()
         End Try
     End Sub
     ''' <summary>
@@ -108,12 +110,13 @@ Public Class frmFirmarRequisicion
     ''' the first line's photo.
     ''' </summary>
     Private Sub cargar_dgvDetalle()
+        Dim registro As SqlDataReader = Nothing
         Try
             pctFotoProducto.Image = Nothing
 
             Dim comando As New SqlCommand("SELECT id_detalle, cantidad, producto, motivo FROM requisicion_detalle WHERE id_requi = @idRequi", conexion)
             comando.Parameters.AddWithValue("@idRequi", idRequi)
-            Dim registro As SqlDataReader = comando.ExecuteReader
+            registro = comando.ExecuteReader
 
             While registro.Read()
                 ' CInt throws on a NULL product. The catch then shows the message and keeps the
@@ -164,6 +167,8 @@ Public Class frmFirmarRequisicion
 
         Catch ex As System.Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If registro IsNot Nothing Then registro.Close()
         End Try
     End Sub
     ''' <summary>
@@ -491,6 +496,7 @@ Public Class frmFirmarRequisicion
         If Not reader(0) Is DBNull.Value Then
             fase = reader(0)
         End If
+        reader.Close()
 
         ' Only status values above 3 block a rejection. Status 3 is what autorizar_requisicion
         ' writes, so an authorized requisition can still be rejected here. A NULL status leaves
@@ -503,7 +509,10 @@ Public Class frmFirmarRequisicion
             ' A confirmed rejection also closes with DialogResult.OK, the same result Button2
             ' returns after authorizing. The caller cannot tell the two apart from the result
             ' alone.
-            If formCaptura.ShowDialog() = DialogResult.OK Then
+            Dim resultadoCaptura As DialogResult = formCaptura.ShowDialog()
+            formCaptura.Dispose()
+            observacion.Dispose()
+            If resultadoCaptura = DialogResult.OK Then
                 DialogResult = DialogResult.OK
                 Close()
             End If
@@ -602,7 +611,7 @@ Public Class frmFirmarRequisicion
             cmdmateriales.Parameters.AddWithValue("@idProducto", reader11(1))
             Dim regmateriales As SqlDataReader = cmdmateriales.ExecuteReader
             regmateriales.Read()
-            material = material & "<b> <font color= ""#FDA856""> ●  " & reader11(0) & " " & WebUtility.HtmlEncode(regmateriales(0).ToString()) & " <font color= ""#666666"">" & ", para / motivo: " & "</b>" & WebUtility.HtmlEncode(reader11(2).ToString()) & "</font>" & "<br>"
+            material = material & "<b> <font color= ""#FDA856""> ●  " & reader11(0) & " " & WebUtility.HtmlEncode(If(regmateriales.HasRows, regmateriales(0), "").ToString()) & " <font color= ""#666666"">" & ", para / motivo: " & "</b>" & WebUtility.HtmlEncode(reader11(2).ToString()) & "</font>" & "<br>"
         End While
         reader11.Close()
 
