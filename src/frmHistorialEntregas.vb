@@ -28,8 +28,7 @@ Public Class frmHistorialEntregas
 
         Dim con11 As New SqlCommand("select id_historialEntrega, historial_fecha, historial_Cantidad, comentarios, id_detalleRequsicion from historialEntrega where id_lista= @id_lista  order by historial_fecha, id_detalleRequsicion", conexion)
         con11.Parameters.AddWithValue("@id_lista", IId_ListaCompra)
-        Dim leer11 As SqlDataReader
-        leer11 = con11.ExecuteReader
+        Using leer11 As SqlDataReader = con11.ExecuteReader
         While leer11.Read = True
             i += 1
             id_historial = leer11.Item(0)
@@ -44,24 +43,23 @@ Public Class frmHistorialEntregas
             ' allows only when the connection has multiple active result sets enabled.
             Dim con12 As New SqlCommand("select producto, recibido from requisicion_detalle where id_detalle= @id_detalle ", conexion)
             con12.Parameters.AddWithValue("@id_detalle", idDetalleRequis)
-            Dim leer12 As SqlDataReader
-            leer12 = con12.ExecuteReader
-            ' When no detail row matches, estadoEntrega and descripcion keep the values from the
-            ' previous row.
+            estadoEntrega = ""
+            descripcion = ""
+            Using leer12 As SqlDataReader = con12.ExecuteReader
+            ' When no detail row matches, estadoEntrega and descripcion stay empty.
             If leer12.Read = True Then
                 ID_producto = leer12.Item(0)
                 estadoEntrega = leer12.Item(1)
 
                 Dim con13 As New SqlCommand("select prod_nombre from productos where id_producto= @id_producto ", conexion)
                 con13.Parameters.AddWithValue("@id_producto", ID_producto)
-                Dim leer13 As SqlDataReader
-                leer13 = con13.ExecuteReader
+                Using leer13 As SqlDataReader = con13.ExecuteReader
                 If leer13.Read = True Then
                     descripcion = leer13.Item(0)
                 End If
-                leer13.Close()
+                End Using
             End If
-            leer12.Close()
+            End Using
 
 
             ' Values fill the columns by position, so their order must match the columns added in
@@ -69,7 +67,7 @@ Public Class frmHistorialEntregas
             dgv_historialEntrega.Rows.Add(i, id_historial, Format(fecha, "dd/MM/yyyy HH:mm:ss"), folio, estadoEntrega,
                                           descripcion, cantidadEntregada, comentarios)
         End While
-        leer11.Close()
+        End Using
     End Sub
 
     Private Sub frmHistorialEntregas_Load(sender As Object, e As EventArgs) Handles MyBase.Load
