@@ -82,7 +82,11 @@ Public Class frmInsertarFactura
             ' Received quantity is worth up to 90 points and a recorded invoice adds 10. For
             ' example, 10 received of 20 estimated gives 45, plus 10, for 55. CInt rounds to the
             ' nearest whole number, and halves go to the even one.
-            porcentaje = CInt((sumCantidadRecibida * 90) / sumCantidadEstimada) + cantidadPrincipal
+            If sumCantidadEstimada > 0 Then
+                porcentaje = CInt((sumCantidadRecibida * 90) / sumCantidadEstimada) + cantidadPrincipal
+            Else
+                porcentaje = cantidadPrincipal
+            End If
             Dim ActualizarListaC As New SqlCommand("UPDATE ListaCompra SET porcentaje=" & porcentaje & " where id_listaCompra= " & id_listaC & "", conexion)
             ActualizarListaC.ExecuteNonQuery()
 
@@ -196,8 +200,13 @@ Public Class frmInsertarFactura
 
             SnombreFinal = "FAC" & idRequi & "-" & usuarioID & Val & extension
             SRutaFinal = SRuta + SnombreFinal
+            While File.Exists(SRutaFinal)
+                Val += 1
+                SnombreFinal = "FAC" & idRequi & "-" & usuarioID & Val & extension
+                SRutaFinal = SRuta + SnombreFinal
+            End While
 
-            ' Overwrite is on, so a file that already has this name is replaced.
+            ' The loop above picked a name no file has yet, so the overwrite replaces nothing.
             File.Copy(OpenFileDialog1.FileName, SRutaFinal, True)
 
             txtTipoArchivo.Text = SnombreFinal
