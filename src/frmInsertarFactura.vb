@@ -99,9 +99,12 @@ Public Class frmInsertarFactura
 
             ' Received quantity is worth up to 90 points and the invoice is worth 10. For example,
             ' 7 received of 12 gives 630/12 = 52.5, and CInt rounds half to even, so this becomes
-            ' 52 + 10 = 62. With no detail rows the divisor is 0, and CInt of the resulting NaN
-            ' throws.
-            porcentaje = CInt((porcentaje2 * 90) / sumPorcentaje) + porcentaje3
+            ' 52 + 10 = 62. With no detail rows the divisor is 0, so only the invoice points count.
+            If sumPorcentaje <> 0 Then
+                porcentaje = CInt((porcentaje2 * 90) / sumPorcentaje) + porcentaje3
+            Else
+                porcentaje = porcentaje3
+            End If
 
             cmdInsertarArchivos = New SqlCommand("UPDATE ListaCompra SET porcentaje=" & porcentaje & " where id_listaCompra= " & idListaCompra & "", conexion)
         cmdInsertarArchivos.ExecuteNonQuery()
@@ -231,11 +234,16 @@ Public Class frmInsertarFactura
 
             ' SRuta is prefixed directly, so it must already end with a path separator.
             SRutaFinal = SRuta & SnombreFinal
+            While System.IO.File.Exists(SRutaFinal)
+                random += 1
+                SnombreFinal = "FAC" & idRequi & "-" & usuarioID & random & extension
+                SRutaFinal = SRuta & SnombreFinal
+            End While
 
             ' GRABAR ARCHIVO
             System.IO.File.Copy(OpenFileDialog1.FileName, SRutaFinal, True)
-            ' Copy is called with overwrite True, so an existing file of the same name is
-            ' replaced. Filling this box is what lets the insert button pass its check.
+            ' The loop above picked a name no file has yet, so the overwrite replaces nothing.
+            ' Filling this box is what lets the insert button pass its check.
             txtTipoArchivo.Text = SnombreFinal
         Else
             MsgBox("No seleccionaste nada")
