@@ -28,6 +28,11 @@ Public Class frmInsertarFactura_v2
         If (e.KeyChar = Chr(13)) Then
             Dim search As String = txtBuscar.Text.Trim()
             LLenar_facturas(search)
+            RemoveHandler dgv_Facturas.CellContentClick, AddressOf Me.dgv_CellContentClick
+            If dgv_Facturas.Columns.Contains("btnAsociarRequi") Then dgv_Facturas.Columns.Remove("btnAsociarRequi")
+            If dgv_Facturas.Columns.Contains("btnAsociarOrden") Then dgv_Facturas.Columns.Remove("btnAsociarOrden")
+            If dgv_Facturas.Columns.Contains("btnVerPdf") Then dgv_Facturas.Columns.Remove("btnVerPdf")
+            formato_dgvFacturas()
             e.Handled = True
         End If
     End Sub
@@ -102,8 +107,8 @@ Public Class frmInsertarFactura_v2
             btnVerpdf.UseColumnTextForButtonValue = True
             dgv_Facturas.Columns.Add(btnVerpdf)
 
-            ' Called only from Load. Calling it again would add the button columns and this
-            ' handler a second time, so each click would run twice.
+            ' Calling it again without first removing the button columns and this handler would
+            ' add them a second time, so each click would run twice.
             AddHandler dgv_Facturas.CellContentClick, AddressOf Me.dgv_CellContentClick
         End If
     End Sub
@@ -128,6 +133,10 @@ Public Class frmInsertarFactura_v2
 
                     Dim db = New DbManager()
                     db.AsocFacturaRequi(xmlId, _listaComprasID, Nothing)
+                    If Not db._result Then
+                        MessageBox.Show($"Error. {db._message}")
+                        Return
+                    End If
                     ModifyPercentages()
 
                     ' Only when unidadNegocioUsuario is 4, lines with everything received are also
@@ -185,6 +194,7 @@ Public Class frmInsertarFactura_v2
             End If
         Catch ex As Exception
             Dim resp As String = "hola"
+            MessageBox.Show($"Error. {ex.Message}")
         End Try
 
 
@@ -227,7 +237,11 @@ Public Class frmInsertarFactura_v2
         ' A flat 10 points is added to 90 points scaled by the received share. For example, 1 of 4
         ' units received gives 22.5. CInt rounds that half to the even value 22, so the result is
         ' 32. 20 of 20 units received gives 90 + 10 = 100.
-        porcentajetCalculo = CInt((cantidadRecibidaSumatoria * 90) / cantidadSumatoria) + porcentajeFactura
+        If cantidadSumatoria > 0 Then
+            porcentajetCalculo = CInt((cantidadRecibidaSumatoria * 90) / cantidadSumatoria) + porcentajeFactura
+        Else
+            porcentajetCalculo = porcentajeFactura
+        End If
 
         comando = New SqlCommand("UPDATE ListaCompra SET porcentaje=@porcentaje where id_listaCompra= @idListaCompra", conexion)
         comando.Parameters.AddWithValue("@porcentaje", porcentajetCalculo)
@@ -237,9 +251,9 @@ Public Class frmInsertarFactura_v2
         ' Only lines that reach exactly 100 are touched; lines below 100 keep their old porcentaje
         ' and status. A line at 100 becomes status 7 only if cantidadEntrega_solicitante equals
         ' cantidad_recibida; otherwise it becomes 6.
-        Dim sql As String = "UPDATE requisicion_detalle SET porcentaje = ((cantidad_recibida * 90) / cantidad + @porcentajeFactura), " &
-                    "status_partida = CASE WHEN ((cantidad_recibida * 90) / cantidad + @porcentajeFactura) = 100 AND cantidadEntrega_solicitante = cantidad_recibida THEN 7 ELSE 6 END " &
-                    "WHERE id_listaCompra = @idListaCompra AND ((cantidad_recibida * 90) / cantidad + @porcentajeFactura) = 100"
+        Dim sql As String = "UPDATE requisicion_detalle SET porcentaje = ((cantidad_recibida * 90) / NULLIF(cantidad, 0) + @porcentajeFactura), " &
+                    "status_partida = CASE WHEN ((cantidad_recibida * 90) / NULLIF(cantidad, 0) + @porcentajeFactura) = 100 AND cantidadEntrega_solicitante = cantidad_recibida THEN 7 ELSE 6 END " &
+                    "WHERE id_listaCompra = @idListaCompra AND ((cantidad_recibida * 90) / NULLIF(cantidad, 0) + @porcentajeFactura) = 100"
 
         comando = New SqlCommand(sql, conexion)
         comando.Parameters.AddWithValue("@porcentajeFactura", porcentajeFactura)
