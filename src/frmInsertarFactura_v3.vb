@@ -130,8 +130,8 @@ Public Class frmInsertarFactura_v3
                 Dim dt As New DataTable
                 adapter.Fill(dt)
 
+                Me.dgvConceptos.DataSource = dt
                 If dt.Rows.Count > 0 Then
-                    Me.dgvConceptos.DataSource = dt
 
                     ' Modificar propiedades de las columnas
                     Me.dgvConceptos.Columns("ConceptoXml_Id").Visible = False
@@ -344,7 +344,8 @@ Public Class frmInsertarFactura_v3
         If Me._IsPageLoad OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
         Dim dt As DataGridView = CType(sender, DataGridView)
         Dim row As DataGridViewRow = dt.Rows(e.RowIndex)
-        Dim id As Integer = row.Cells("GroupFile_ID").Value.ToString
+        Dim idValue As Object = row.Cells("GroupFile_ID").Value
+        Dim id As Integer = If(idValue Is Nothing OrElse IsDBNull(idValue), 0, Convert.ToInt32(idValue))
 
         If dgFacturasLista.Columns(e.ColumnIndex).Name = "btnEliminar" Then
             ' Obtener el ID de la factura seleccionada
