@@ -41,6 +41,8 @@ Public Class frmListaProductos
         DgvDetalle2.Columns(4).Visible = False
     End Sub
     Private Sub cargar_dgvDetalle1()
+        Dim dr As SqlDataReader = Nothing
+        Dim drow As SqlDataReader = Nothing
         Try
             Dim UltimoPrecio$ = ""
             Dim UltimoPrecio2$ = ""
@@ -51,7 +53,7 @@ Public Class frmListaProductos
             cmd.Parameters.AddWithValue("@id_requi", CStr(idRequi))
             ' cmd4 and cmd2 run while this reader is still open on the same connection, which
             ' SqlClient allows only when the connection string enables MultipleActiveResultSets.
-            Dim dr As SqlDataReader = cmd.ExecuteReader
+            dr = cmd.ExecuteReader
             While (dr.Read())
                 Dim dt As New DataTable
 
@@ -91,7 +93,6 @@ Public Class frmListaProductos
                     End If
                 End If
 
-                Dim drow As SqlDataReader
                 drow = cmd2.ExecuteReader
                 ' Read's result is not checked; if the product row is missing, reading drow(0)
                 ' throws and the catch shows the message, ending the load for the remaining items.
@@ -108,6 +109,9 @@ Public Class frmListaProductos
             dr.Close()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If drow IsNot Nothing AndAlso Not drow.IsClosed Then drow.Close()
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
         End Try
     End Sub
 
@@ -117,6 +121,8 @@ Public Class frmListaProductos
         Dim cmd As New SqlCommand("select id_detalle, cantidad, producto from requisicion_detalle where id_listaCompra= @id_listaCompra ", conexion)
         cmd.Parameters.AddWithValue("@id_listaCompra", CStr(IId_ListaCompra))
         Dim dr As SqlDataReader = cmd.ExecuteReader
+        Dim drAsignado As SqlDataReader = Nothing
+        Try
         While (dr.Read())
             cantidad = dr(1)
             ' Column 2 of requisicion_detalle is the product id, so id_detalle here holds the
@@ -126,7 +132,7 @@ Public Class frmListaProductos
                                        "from productos INNER JOIN unidades  ON  productos.id_unidad=unidades.id_unidad where id_producto=@id_producto",
                                        conexion)
             cmd2.Parameters.AddWithValue("@id_producto", CStr(id_detalle))
-            Dim drAsignado As SqlDataReader = cmd2.ExecuteReader
+            drAsignado = cmd2.ExecuteReader
             drAsignado.Read()
             ' Only five values are added, so the two price columns stay empty for items already on
             ' the list.
@@ -140,6 +146,10 @@ Public Class frmListaProductos
         DgvDetalle2.Columns(5).Width = 250
         DgvDetalle2.Columns(6).Width = 250
         dr.Close()
+        Finally
+            If drAsignado IsNot Nothing AndAlso Not drAsignado.IsClosed Then drAsignado.Close()
+            If Not dr.IsClosed Then dr.Close()
+        End Try
     End Sub
 
     Private Sub btnAgregar_Click(sender As Object, e As EventArgs) Handles btnAgregar.Click
@@ -204,20 +214,11 @@ Public Class frmListaProductos
 
             Dim Fecha = Date.Now.ToString("dd/MM/yyyy HH:mm:ss")
             If DgvDetalle2.Rows.Count > 0 Then
-                Dim cmd As New SqlCommand("INSERT INTO ListaCompra (id_requisicion, monto_total, fecha, status_lista) VALUES (@id_requisicion, '0' ,@fecha, 4)", conexion)
+                ' The new list's id comes back from the insert itself.
+                Dim cmd As New SqlCommand("INSERT INTO ListaCompra (id_requisicion, monto_total, fecha, status_lista) VALUES (@id_requisicion, '0' ,@fecha, 4); SELECT SCOPE_IDENTITY()", conexion)
                 cmd.Parameters.AddWithValue("@id_requisicion", CStr(idRequi))
                 cmd.Parameters.AddWithValue("@fecha", Fecha)
-                cmd.ExecuteNonQuery()
-
-                ' The new list's id is read back as the highest id for this requisition, so this
-                ' must run right after the insert above.
-                Dim cmd2 As New SqlCommand("SELECT max(id_ListaCompra) FROM ListaCompra where id_requisicion=@id_requisicion ", conexion)
-                cmd2.Parameters.AddWithValue("@id_requisicion", CStr(idRequi))
-                Dim dr1 As SqlDataReader = cmd2.ExecuteReader
-                While dr1.Read
-                    id_lista = dr1(0)
-                End While
-                dr1.Close()
+                id_lista = CInt(cmd.ExecuteScalar())
 
                 For Each row As DataGridViewRow In DgvDetalle2.Rows
                     If row IsNot Nothing Then
