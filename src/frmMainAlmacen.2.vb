@@ -180,7 +180,7 @@ Public Class frmMainAlmacen
     Private Sub EditRequiMaterialEmpaque(sender As Object, e As EventArgs)
         If dgvPartidas.SelectedRows.Count > 0 Then
 
-            Dim id_detalle = dgvPartidas.CurrentRow.Cells("id_partida").Value
+            Dim id_detalle = dgvPartidas.SelectedRows(0).Cells("id_partida").Value
             Dim id_partidaMaterial As Integer
             Dim id_partidaStatus As Integer
             Dim idUnidadNegocio As Integer
@@ -213,7 +213,7 @@ Public Class frmMainAlmacen
                 Return
             End If
             frmRequisicionMaterialEmpaque._isEditMode = True
-            frmRequisicionMaterialEmpaque._IdRequisicionInserted = idRequi
+            frmRequisicionMaterialEmpaque._IdRequisicionInserted = dgvPartidas.SelectedRows(0).Cells("FOLIOOC").Value
             If frmRequisicionMaterialEmpaque.ShowDialog() = DialogResult.OK Then
 
             End If
@@ -221,7 +221,7 @@ Public Class frmMainAlmacen
         End If
     End Sub
     Private Sub DeleteRequi()
-        Dim id_detalle = dgvPartidas.CurrentRow.Cells("id_partida").Value
+        Dim id_detalle = dgvPartidas.SelectedRows(0).Cells("id_partida").Value
         Dim idProducto As Integer
         Dim id_partidaStatus As Integer
         Dim idUnidadNegocio As Integer
@@ -263,14 +263,14 @@ Public Class frmMainAlmacen
         End If
         Dim fecha1 As Date = DTFecha1.Value
         Dim fecha2 As Date = DTFecha2.Value
-        id_detalle = dgvPartidas.CurrentRow.Cells("id_partida").Value
+        id_detalle = dgvPartidas.SelectedRows(0).Cells("id_partida").Value
         Dim sqlupdate As String = "SELECT status_partida FROM requisicion_detalle WHERE id_Detalle = @id_detalle"
 
         If dgvPartidas.SelectedRows.Count > 0 Then
 
             Dim myresult As DialogResult = MessageBox.Show("¿Estas seguro de eliminar? La partida no podrá ser recuperada.", "Eliminar", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
             If myresult = DialogResult.Yes Then
-                Dim id_partidaDelete = dgvPartidas.CurrentRow.Cells("id_partida").Value
+                Dim id_partidaDelete = dgvPartidas.SelectedRows(0).Cells("id_partida").Value
                 Dim newData As New RequisicionesManager
                 newData.DeletePartida(id_partidaDelete)
                 If newData._result Then
@@ -594,8 +594,8 @@ Public Class frmMainAlmacen
                     Folio_partida,
                     OC,
                     FECHA_ENTRGA_PROG,
-                    Nombre_Coordinador,
                     Nombre_Solicitante,
+                    Nombre_Coordinador,
                     Depto,
                     Dirigido,
                     Fecha_Requi,
@@ -609,7 +609,7 @@ Public Class frmMainAlmacen
                     codigoContpaq,
                     Nombre_proveedor,
                     "NA",
-                    Fecha_Entr_Prov,
+                    Fecha_Envio_Prov,
                     Dias_Resp,
                     id_lista,
                     id_Det,
@@ -858,7 +858,7 @@ Public Class frmMainAlmacen
             For Each row As DataGridViewRow In dgvAlmacen.Rows
                 If row.Cells("id_partida") IsNot Nothing AndAlso Convert.ToInt32(row.Cells("id_partida").Value) = id_partida Then
                     row.Selected = True
-                    dgvListas.FirstDisplayedScrollingRowIndex = row.Index ' Asegurar que la fila seleccionada sea visible
+                    dgvAlmacen.FirstDisplayedScrollingRowIndex = row.Index ' Asegurar que la fila seleccionada sea visible
                     Exit For
                 End If
             Next
@@ -867,10 +867,10 @@ Public Class frmMainAlmacen
     End Sub
     Private Sub dgvPartidas_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvPartidas.CellClick
 
+        If dgvPartidas.CurrentRow Is Nothing Then Exit Sub
         Dim status As String = dgvPartidas.CurrentRow.Cells("Estatus").Value
         If dgvPartidas.RowCount > 0 Then
-            ' idRequi is kept module-wide. The context-menu edit uses it later, so it reflects the
-            ' last row clicked here.
+            ' idRequi is kept module-wide, so it reflects the last row clicked here.
             idRequi = dgvPartidas.CurrentRow.Cells("FOLIOOC").Value
         End If
         Dim ID_Detalle As Integer = dgvPartidas.CurrentRow.Cells("id_partida").Value
@@ -1170,7 +1170,7 @@ Public Class frmMainAlmacen
             ' sincronizar runs on a worker thread so the UI stays responsive during the long
             ' stored-procedure call.
             Dim result As Integer = Await Task.Run(Function() sincronizar())
-            LabelEspere.Text = "Operación Correcta"
+            LabelEspere.Text = If(result = 1, "Operación Correcta", "Error en la sincronización")
 
             ' Task.Delay keeps the UI responsive while the notice stays up for 4 s. The notice
             ' shows whatever sincronizar reported.
@@ -1209,6 +1209,7 @@ Public Class frmMainAlmacen
                             _message = _dataTable.Rows(0)("SqlMessage").ToString()
                             MessageBox.Show(_message)
                         End If
+                        If Not _dataTable.Columns.Contains("Result") Then Return 1
 
                     Catch exSql As SqlException
                         MessageBox.Show("SQL Error: " & exSql.Message)
