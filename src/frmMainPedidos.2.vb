@@ -362,6 +362,7 @@ Public Class frmMainPedidos
             ' Reset after every row so an order without a principal file does not show the
             ' previous order's provider or date.
             cadena = "NO ASIGNADO"
+            datofecha = ""
 
             granTotal = granTotal + mt
             mt = 0
@@ -408,7 +409,10 @@ Public Class frmMainPedidos
 
         If var = 4 Then
 
-            Dim cmd As New SqlClient.SqlCommand("select requisicion.id_requi, consecutivo, id_usuario, status_requi, requi_leida, fecha_emision, porcentaje from requisicion INNER JOIN fechas_requisicion on requisicion.id_requi=fechas_requisicion.id_requi WHERE STATUS_REQUI=4  and terminado=1 order by FECHA_VALIDACION", conexion)
+            Dim cmd As New SqlClient.SqlCommand("select requisicion.id_requi, consecutivo, id_usuario, status_requi, requi_leida, fecha_emision, porcentaje from requisicion INNER JOIN fechas_requisicion on requisicion.id_requi=fechas_requisicion.id_requi WHERE STATUS_REQUI=4  and terminado=1 and (@periodo = 0 or fecha_emision between @ini and @fin) order by FECHA_VALIDACION", conexion)
+            cmd.Parameters.AddWithValue("@periodo", If(chkFiltroPeriodo.Checked, 1, 0))
+            cmd.Parameters.AddWithValue("@ini", fecha1)
+            cmd.Parameters.AddWithValue("@fin", fecha2)
 
             Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
             ' dra is opened while dr is still reading on conexion, so this needs
@@ -443,7 +447,10 @@ Public Class frmMainPedidos
 
 
         ElseIf var = 6 Then
-            Dim cmd As New SqlClient.SqlCommand("select requisicion.id_requi, consecutivo, id_usuario, status_requi, requi_leida, fecha_emision, porcentaje from requisicion INNER JOIN fechas_requisicion on requisicion.id_requi=fechas_requisicion.id_requi WHERE STATUS_REQUI=6  and terminado=1 order by id_requi", conexion)
+            Dim cmd As New SqlClient.SqlCommand("select requisicion.id_requi, consecutivo, id_usuario, status_requi, requi_leida, fecha_emision, porcentaje from requisicion INNER JOIN fechas_requisicion on requisicion.id_requi=fechas_requisicion.id_requi WHERE STATUS_REQUI=6  and terminado=1 and (@periodo = 0 or fecha_emision between @ini and @fin) order by id_requi", conexion)
+            cmd.Parameters.AddWithValue("@periodo", If(chkFiltroPeriodo.Checked, 1, 0))
+            cmd.Parameters.AddWithValue("@ini", fecha1)
+            cmd.Parameters.AddWithValue("@fin", fecha2)
 
             Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
             While dr.Read
@@ -463,7 +470,11 @@ Public Class frmMainPedidos
                 dra.Close()
 
 
-                dgv_Requisiciones.Rows.Add("■", idComprasR, consec, Format(date_emision, "dd/MM/yyyy HH:mm:ss"), Nombre_usuario, estatus, leida, "Entregada Almacen", Format(porcent, "###.##"))
+                If (porcent = 0) Then
+                    dgv_Requisiciones.Rows.Add("■", idComprasR, consec, Format(date_emision, "dd/MM/yyyy HH:mm:ss"), Nombre_usuario, estatus, leida, "Entregada Almacen", porcent)
+                Else
+                    dgv_Requisiciones.Rows.Add("■", idComprasR, consec, Format(date_emision, "dd/MM/yyyy HH:mm:ss"), Nombre_usuario, estatus, leida, "Entregada Almacen", Format(porcent, "###.##"))
+                End If
 
             End While
             dr.Close()
@@ -569,7 +580,7 @@ Public Class frmMainPedidos
 
         Try
             ' Column 9 is the "Ver" button. Hidden column 5 picks the dialog: 4 opens
-            ' frmRecepcionPedido, 6 frmEnAlmacen. Afterwards the grid is rebuilt and reloaded.
+            ' frmRecepcionPedido, 6 frmEnAlmacen. On OK or Abort the grid is rebuilt and reloaded.
             If dgv_Requisiciones.CurrentCell.ColumnIndex = 9 Then
 
                 dgv_Requisiciones.BeginEdit(True)
@@ -583,7 +594,8 @@ Public Class frmMainPedidos
                 Requi_var = dgv_Requisiciones.CurrentRow.Cells(5).Value
 
                 If Requi_var = 4 Then
-                    If (frmRecepcionPedido.ShowDialog() = DialogResult.OK Or DialogResult.Abort) Then
+                    Dim resRecepcion As DialogResult = frmRecepcionPedido.ShowDialog()
+                    If (resRecepcion = DialogResult.OK Or resRecepcion = DialogResult.Abort) Then
 
                         Formato_dgvRequisiciones()
 
@@ -594,7 +606,8 @@ Public Class frmMainPedidos
                 End If
 
                 If Requi_var = 6 Then
-                    If (frmEnAlmacen.ShowDialog() = DialogResult.OK Or DialogResult.Abort) Then
+                    Dim resEnAlmacen As DialogResult = frmEnAlmacen.ShowDialog()
+                    If (resEnAlmacen = DialogResult.OK Or resEnAlmacen = DialogResult.Abort) Then
 
 
                         Formato_dgvRequisiciones()
@@ -794,6 +807,7 @@ Public Class frmMainPedidos
                 ' the order would hide the bar.
                 e.Graphics.FillRectangle(Brushes.Gainsboro, e.CellBounds)
                 e.Graphics.FillRectangle(br, rect)
+                br.Dispose()
 
             Else
 
@@ -806,6 +820,7 @@ Public Class frmMainPedidos
 
                 e.Graphics.FillRectangle(Brushes.Gainsboro, e.CellBounds)
                 e.Graphics.FillRectangle(br, rect)
+                br.Dispose()
 
             End If
 
@@ -846,7 +861,8 @@ Public Class frmMainPedidos
             Requi_var = dgv_Requisiciones.CurrentRow.Cells(5).Value
 
             If Requi_var = 4 Then
-                If (frmRecepcionPedido.ShowDialog() = DialogResult.OK Or DialogResult.Abort) Then
+                Dim resRecepcion As DialogResult = frmRecepcionPedido.ShowDialog()
+                If (resRecepcion = DialogResult.OK Or resRecepcion = DialogResult.Abort) Then
                     Formato_dgvRequisiciones()
                     ESCOJER_OPCION()
 
@@ -934,7 +950,8 @@ Public Class frmMainPedidos
             Requi_var = dgv_Requisiciones.CurrentRow.Cells(5).Value
 
             If Requi_var = 4 Then
-                If (frmRecepcionPedido.ShowDialog() = DialogResult.OK Or DialogResult.Abort) Then
+                Dim resRecepcion As DialogResult = frmRecepcionPedido.ShowDialog()
+                If (resRecepcion = DialogResult.OK Or resRecepcion = DialogResult.Abort) Then
 
                     Formato_dgvRequisiciones()
                     ESCOJER_OPCION()
@@ -1262,9 +1279,9 @@ Public Class frmMainPedidos
             ESCOJER_OPCION()
 
         Else
-            ' DISTINCT applies to the whole (id_requi, ProviderName) pair. A requisition with two
-            ' providers matching the substring is listed twice.
-            Dim cmdProv As New SqlClient.SqlCommand("select distinct(id_requi), ProviderName from requisicion_detalle inner join [BD_RenveMex].[dbo].[UTIL_Provider] PR on requisicion_detalle.id_proveedor=PR.Provider_ID where ProviderName like '%' + @proveedor + '%'", conexion)
+            ' DISTINCT applies to id_requi, so a requisition with two providers matching the
+            ' substring is listed once.
+            Dim cmdProv As New SqlClient.SqlCommand("select distinct(id_requi) from requisicion_detalle inner join [BD_RenveMex].[dbo].[UTIL_Provider] PR on requisicion_detalle.id_proveedor=PR.Provider_ID where ProviderName like '%' + @proveedor + '%'", conexion)
             cmdProv.Parameters.AddWithValue("@proveedor", proveedor)
             Dim drProv As SqlClient.SqlDataReader = cmdProv.ExecuteReader
             ' Three readers are open at once here (drProv, drCompras, dra), all on conexion.
@@ -1349,6 +1366,7 @@ Public Class frmMainPedidos
 
                 e.Graphics.FillRectangle(Brushes.WhiteSmoke, e.CellBounds)
                 e.Graphics.FillRectangle(br, rect)
+                br.Dispose()
 
             Else
 
@@ -1360,6 +1378,7 @@ Public Class frmMainPedidos
 
                 e.Graphics.FillRectangle(Brushes.WhiteSmoke, e.CellBounds)
                 e.Graphics.FillRectangle(br, rect)
+                br.Dispose()
 
             End If
 
@@ -1390,6 +1409,7 @@ Public Class frmMainPedidos
         Dim uni As String = ""
         Dim fotoP As String = ""
 
+        If dgvListaCompra.CurrentRow Is Nothing Then Exit Sub
         IId_ListaCompra = dgvListaCompra.Rows.Item(dgvListaCompra.CurrentRow.Index).Cells(1).Value
 
         Dim cmdDetalle As New SqlClient.SqlCommand("select id_detalle, cantidad, producto, precio_unitario, cantidad_recibida from requisicion_detalle where id_listaCompra= @idLista ", conexion)
