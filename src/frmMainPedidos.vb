@@ -364,6 +364,7 @@ Public Class frmMainPedidos
             TOTAL_BASE = TOTAL_BASE + total
             total = 0
             fecha_ent = "NO ASIGNADO"
+            dias_r = ""
 
         End While
         reader_lista.Close()
@@ -407,7 +408,10 @@ Public Class frmMainPedidos
         ' Status 4 lists finished requisitions labelled EN TRANSITO, ordered by validation date.
         If escojer_red = 4 Then
 
-            Dim COMANDO As New SqlCommand("select requisicion.id_requi, consecutivo, id_usuario, status_requi, requi_leida, fecha_emision, porcentaje from requisicion INNER JOIN fechas_requisicion on requisicion.id_requi=fechas_requisicion.id_requi WHERE STATUS_REQUI=4  and terminado=1 order by FECHA_VALIDACION", conexion)
+            Dim COMANDO As New SqlCommand("select requisicion.id_requi, consecutivo, id_usuario, status_requi, requi_leida, fecha_emision, porcentaje from requisicion INNER JOIN fechas_requisicion on requisicion.id_requi=fechas_requisicion.id_requi WHERE STATUS_REQUI=4  and terminado=1 and (@periodo = 0 or fecha_emision between @ini and @fin) order by FECHA_VALIDACION", conexion)
+            COMANDO.Parameters.AddWithValue("@periodo", If(chkFiltroPeriodo.Checked, 1, 0))
+            COMANDO.Parameters.AddWithValue("@ini", FechaIni)
+            COMANDO.Parameters.AddWithValue("@fin", FechaFinal)
             Dim LECTOR As SqlDataReader = COMANDO.ExecuteReader()
             While LECTOR.Read
                 ID_requi = CInt(LECTOR(0))
@@ -440,7 +444,10 @@ Public Class frmMainPedidos
 
         ElseIf escojer_red = 6 Then
             ' Status 6 lists finished requisitions labelled Entregada Almacen, ordered by id.
-            Dim COMANDO As New SqlCommand("select requisicion.id_requi, consecutivo, id_usuario, status_requi, requi_leida, fecha_emision, porcentaje from requisicion INNER JOIN fechas_requisicion on requisicion.id_requi=fechas_requisicion.id_requi WHERE STATUS_REQUI=6  and terminado=1 order by id_requi", conexion)
+            Dim COMANDO As New SqlCommand("select requisicion.id_requi, consecutivo, id_usuario, status_requi, requi_leida, fecha_emision, porcentaje from requisicion INNER JOIN fechas_requisicion on requisicion.id_requi=fechas_requisicion.id_requi WHERE STATUS_REQUI=6  and terminado=1 and (@periodo = 0 or fecha_emision between @ini and @fin) order by id_requi", conexion)
+            COMANDO.Parameters.AddWithValue("@periodo", If(chkFiltroPeriodo.Checked, 1, 0))
+            COMANDO.Parameters.AddWithValue("@ini", FechaIni)
+            COMANDO.Parameters.AddWithValue("@fin", FechaFinal)
             Dim LECTOR As SqlDataReader = COMANDO.ExecuteReader()
             While LECTOR.Read
                 ID_requi = CInt(LECTOR(0))
@@ -457,8 +464,8 @@ Public Class frmMainPedidos
                     USUARI_SOLIC = CStr(READ_SOLI_U(0))
                 End While
                 READ_SOLI_U.Close()
-                ' Here the percentage is always formatted with "###.##".
-                dgv_Requisiciones.Rows.Add("■", ID_requi, con_requi, Format(FECHA_EMISION, "dd/MM/yyyy HH:mm:ss"), USUARI_SOLIC, ESTADUS_REQUI, LEIDA_OPC, "Entregada Almacen", Format(PCTS, "###.##"))
+                ' As in status 4, a zero percentage is stored raw and other values use "###.##".
+                dgv_Requisiciones.Rows.Add("■", ID_requi, con_requi, Format(FECHA_EMISION, "dd/MM/yyyy HH:mm:ss"), USUARI_SOLIC, ESTADUS_REQUI, LEIDA_OPC, "Entregada Almacen", If(PCTS = 0, CObj(PCTS), CObj(Format(PCTS, "###.##"))))
             End While
             LECTOR.Close()
         End If
@@ -560,13 +567,15 @@ Public Class frmMainPedidos
                 ' frmEnAlmacen, both with idRequi already set to the row's folio.
                 estado = CInt(dgv_Requisiciones.CurrentRow.Cells(5).Value)
                 If estado = 4 Then
-                    If (frmRecepcionPedido.ShowDialog = Windows.Forms.DialogResult.OK) Or 3 Then
+                    Dim resRecepcion As DialogResult = frmRecepcionPedido.ShowDialog
+                    If resRecepcion = Windows.Forms.DialogResult.OK Or resRecepcion = Windows.Forms.DialogResult.Abort Then
                         Formato_dgvRequisiciones()
                         ESCOJER_OPCION()
                     End If
                 End If
                 If estado = 6 Then
-                    If (frmEnAlmacen.ShowDialog = Windows.Forms.DialogResult.OK) Or 3 Then
+                    Dim resEnAlmacen As DialogResult = frmEnAlmacen.ShowDialog
+                    If resEnAlmacen = Windows.Forms.DialogResult.OK Or resEnAlmacen = Windows.Forms.DialogResult.Abort Then
                         Formato_dgvRequisiciones()
                         ESCOJER_OPCION()
                     End If
@@ -727,6 +736,7 @@ Public Class frmMainPedidos
                 Dim backBrush = New LinearGradientBrush(rect, Color.WhiteSmoke, BackColor_gradient, 80)
                 e.Graphics.FillRectangle(Brushes.Gainsboro, e.CellBounds)
                 e.Graphics.FillRectangle(backBrush, rect)
+                backBrush.Dispose()
             Else
                 ' A zero-width rectangle cannot be used to build a gradient brush, so 0% draws a
                 ' 1-pixel red sliver instead.
@@ -734,6 +744,7 @@ Public Class frmMainPedidos
                 Dim backBrush = New LinearGradientBrush(rect, Color.WhiteSmoke, Color.Red, 80)
                 e.Graphics.FillRectangle(Brushes.Gainsboro, e.CellBounds)
                 e.Graphics.FillRectangle(backBrush, rect)
+                backBrush.Dispose()
             End If
             ' The text is rounded to a whole number: 87.46 shows "87%".
             e.Graphics.DrawString(Convert.ToInt32(PercentF).ToString() & "%", Me.Font, Brushes.Black, e.CellBounds, m_sf)
@@ -768,7 +779,8 @@ Public Class frmMainPedidos
             idRequi = CInt(dgv_Requisiciones.CurrentRow.Cells(1).Value)
             estado = CInt(dgv_Requisiciones.CurrentRow.Cells(5).Value)
             If estado = 4 Then
-                If (frmRecepcionPedido.ShowDialog = Windows.Forms.DialogResult.OK) Or 3 Then
+                Dim resRecepcion As DialogResult = frmRecepcionPedido.ShowDialog
+                If resRecepcion = Windows.Forms.DialogResult.OK Or resRecepcion = Windows.Forms.DialogResult.Abort Then
                     Formato_dgvRequisiciones()
                     ESCOJER_OPCION()
                 End If
@@ -845,7 +857,8 @@ Public Class frmMainPedidos
             idRequi = CInt(dgv_Requisiciones.CurrentRow.Cells(1).Value)
             estado = CInt(dgv_Requisiciones.CurrentRow.Cells(5).Value)
             If estado = 4 Then
-                If (frmRecepcionPedido.ShowDialog = Windows.Forms.DialogResult.OK) Or 3 Then
+                Dim resRecepcion As DialogResult = frmRecepcionPedido.ShowDialog
+                If resRecepcion = Windows.Forms.DialogResult.OK Or resRecepcion = Windows.Forms.DialogResult.Abort Then
                     Formato_dgvRequisiciones()
                     ESCOJER_OPCION()
                 End If
@@ -1154,9 +1167,9 @@ Public Class frmMainPedidos
 
         Else
 
-            ' DISTINCT applies to the id and name pair, so a requisition with lines from two
-            ' matching suppliers comes back twice and is added twice.
-            Dim comando_id_proveedor As New SqlCommand("select distinct(id_requi), ProviderName from requisicion_detalle inner join [BD_RenveMex].[dbo].[UTIL_Provider] PR on requisicion_detalle.id_proveedor=PR.Provider_ID where ProviderName like @proveedor", conexion)
+            ' DISTINCT applies to the id, so a requisition with lines from several matching
+            ' suppliers comes back once.
+            Dim comando_id_proveedor As New SqlCommand("select distinct(id_requi) from requisicion_detalle inner join [BD_RenveMex].[dbo].[UTIL_Provider] PR on requisicion_detalle.id_proveedor=PR.Provider_ID where ProviderName like @proveedor", conexion)
             comando_id_proveedor.Parameters.AddWithValue("@proveedor", "%" & Variable_Proveedor & "%")
             Dim lector_id_proveedor As SqlDataReader = comando_id_proveedor.ExecuteReader()
 
@@ -1225,12 +1238,14 @@ Public Class frmMainPedidos
                 Dim backBrush = New LinearGradientBrush(rect, Color.WhiteSmoke, If(rect.Width < 90, Color.Red, Color.Green), 90)
                 e.Graphics.FillRectangle(Brushes.WhiteSmoke, e.CellBounds)
                 e.Graphics.FillRectangle(backBrush, rect)
+                backBrush.Dispose()
             Else
                 ' Same zero-width guard as the requisition grid: 0% draws a 1-pixel sliver.
                 rect.Width = 1
                 Dim backBrush = New LinearGradientBrush(rect, Color.WhiteSmoke, If(rect.Width < 90, Color.Red, Color.Green), 90)
                 e.Graphics.FillRectangle(Brushes.WhiteSmoke, e.CellBounds)
                 e.Graphics.FillRectangle(backBrush, rect)
+                backBrush.Dispose()
             End If
             e.Graphics.DrawString(Convert.ToInt32(PercentF).ToString() & "%", Me.Font, Brushes.Black, e.CellBounds, m_sf)
 
@@ -1260,6 +1275,7 @@ Public Class frmMainPedidos
         Dim unidad As String = ""
         Dim producto As String = ""
         Dim foto As String = ""
+        If dgvListaCompra.CurrentRow Is Nothing Then Return
         IId_ListaCompra = CInt(dgvListaCompra.Rows(dgvListaCompra.CurrentRow.Index).Cells(1).Value)
 
         Dim comando As New SqlCommand("select id_detalle, cantidad, producto, precio_unitario, cantidad_recibida from requisicion_detalle where id_listaCompra= '" & IId_ListaCompra & "' ", conexion)
