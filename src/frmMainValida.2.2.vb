@@ -302,11 +302,12 @@ Partial Public Class frmMainValida
 
                 ' No status check is made here. The grid reloads only when the replacement dialog
                 ' returns OK.
-                Dim formReemplazo As New frmChangePartidaProduct(idPartida)
-                If formReemplazo.ShowDialog() = DialogResult.OK Then
-                    ' Recargar la grid
-                    dvPartidas_Load(fecha1, fecha2, filtro, txtBuscar.Text)
-                End If
+                Using formReemplazo As New frmChangePartidaProduct(idPartida)
+                    If formReemplazo.ShowDialog() = DialogResult.OK Then
+                        ' Recargar la grid
+                        dvPartidas_Load(fecha1, fecha2, filtro, txtBuscar.Text)
+                    End If
+                End Using
             End If
         Catch ex As Exception
             ' Any failure while replacing is shown as a message instead of being raised.
@@ -403,7 +404,7 @@ Partial Public Class frmMainValida
 
         Dim numeroStatus As Integer
 
-        Dim currentId As Object = dgvPartidas.CurrentRow.Cells("id_partida").Value
+        Dim currentId As Object = dgvPartidas.CurrentRow?.Cells("id_partida").Value
 
         Dim query As String = "SELECT status_partida FROM requisicion_detalle WHERE id_Detalle = @id_detalle"
 
@@ -543,7 +544,7 @@ Partial Public Class frmMainValida
                                                     WHERE id_detalle = {0}", idDetalle)
 
         Using cmd As New SqlClient.SqlCommand(query, conexion)
-            Dim reader As SqlClient.SqlDataReader = cmd.ExecuteReader()
+            Using reader As SqlClient.SqlDataReader = cmd.ExecuteReader()
 
             While reader.Read()
                 Dim quoteQty As Double = 0
@@ -581,7 +582,7 @@ Partial Public Class frmMainValida
                     quoteImporteMXN = reader("importemx")
                 End If
 
-                descripcion = reader("Descripcion")
+                descripcion = reader("Descripcion").ToString()
 
                 ' Obtener el nombre y la imagen del producto
                 Dim cmdProduct As New SqlClient.SqlCommand("Select prod_nombre, prod_foto FROM Productos WHERE id_producto = @IdProducto", conexion)
@@ -589,14 +590,14 @@ Partial Public Class frmMainValida
                 ' This opens a second reader while the outer reader is still open on conexion.
                 ' SqlClient allows that only when the connection has MultipleActiveResultSets
                 ' enabled, and the same holds for the currency readers below.
-                Dim readerProduct As SqlClient.SqlDataReader = cmdProduct.ExecuteReader()
+                Using readerProduct As SqlClient.SqlDataReader = cmdProduct.ExecuteReader()
                 If readerProduct.Read() Then
 
                     productName = readerProduct("prod_nombre")
-                    productImagePath = readerProduct("prod_foto")
+                    productImagePath = readerProduct("prod_foto").ToString()
 
                 End If
-                readerProduct.Close()
+                End Using
                 'tomar el id de la moneda con respecto al id de la lista de compra
                 'buscar la simbologia
 
@@ -609,20 +610,20 @@ Partial Public Class frmMainValida
                 ' file, or a null symbol, the column shows "ND".
                 cmdIdMoneda.Parameters.AddWithValue("@OpcPrincipal", CStr(opc_principal))
                 cmdIdMoneda.Parameters.AddWithValue("@IdListaCompra", reader("id_ListaCompra"))
-                Dim readerIdMoneda As SqlClient.SqlDataReader = cmdIdMoneda.ExecuteReader()
+                Using readerIdMoneda As SqlClient.SqlDataReader = cmdIdMoneda.ExecuteReader()
                 If readerIdMoneda.Read() Then
 
                     Dim cmdSimb As New SqlClient.SqlCommand("SELECT simbologia FROM moneda WHERE id_moneda= @IdMoneda ", conexion)
                     cmdSimb.Parameters.AddWithValue("@IdMoneda", readerIdMoneda("id_moneda"))
-                    Dim readerSimb As SqlClient.SqlDataReader = cmdSimb.ExecuteReader()
+                    Using readerSimb As SqlClient.SqlDataReader = cmdSimb.ExecuteReader()
                     If (readerSimb.Read()) Then
                         If Not readerSimb("simbologia") Is DBNull.Value Then
                             simboloMoneda = readerSimb("simbologia")
                         End If
                     End If
-                    readerSimb.Close()
+                    End Using
                 End If
-                readerIdMoneda.Close()
+                End Using
 
                 ' Indexes are swapped in the format, so the text is requisition first, then item:
                 ' id_requi 120 and id_detalle 45 give "120/45".
@@ -640,7 +641,7 @@ Partial Public Class frmMainValida
 
 
                 ' Cargar la imagen si existe
-                If productImagePath IsNot Nothing Then
+                If Not String.IsNullOrEmpty(productImagePath) Then
                     Dim filePath As String = ConfigurationManager.AppSettings("FilePath")
                     Dim fullImagePath As String = filePath & productImagePath
                     ' LoadAsync fetches the image in the background so the click does not block.
@@ -651,7 +652,7 @@ Partial Public Class frmMainValida
                 End If
             End While
 
-            reader.Close()
+            End Using
         End Using
 
         ' Actualiza folioAnterior
