@@ -336,6 +336,7 @@ Partial Public Class frmMainValida
                 If formChangeProduct.ShowDialog() = DialogResult.OK Then
                     dvPartidas_Load(fecha1, fecha2, fechasFilter, txtBuscar.Text)
                 End If
+                formChangeProduct.Dispose()
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -379,7 +380,7 @@ Partial Public Class frmMainValida
             ' reads as 0 and is rejected.
             If estatusPartida > 4 Then
             Else
-                MessageBox.Show("Esta partida no se puede recotizar. La requisicion tiene que estar en un estatus posterior.", "Error", MessageBoxButton.YesNo, MessageBoxImage.Error)
+                MessageBox.Show("Esta partida no se puede recotizar. La requisicion tiene que estar en un estatus posterior.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 Exit Sub
             End If
 
@@ -415,7 +416,7 @@ Partial Public Class frmMainValida
         Dim fecha1 As Date = DTFecha1.Value
         Dim fecha2 As Date = DTFecha2.Value
 
-        Dim partidaId = dgvPartidas.CurrentRow.Cells("id_partida").Value
+        Dim partidaId = dgvPartidas.CurrentRow?.Cells("id_partida").Value
 
         Dim sqlEstatusPartida As String = "SELECT status_partida FROM requisicion_detalle WHERE id_Detalle = @id_detalle"
 
@@ -543,7 +544,7 @@ Partial Public Class frmMainValida
             ' The product, currency and symbol queries below run on the same connection while this
             ' reader is still open. SqlClient allows that only when the connection string enables
             ' MultipleActiveResultSets; without it the first nested ExecuteReader throws.
-            Dim reqReader As SqlDataReader = reqCmd.ExecuteReader()
+            Using reqReader As SqlDataReader = reqCmd.ExecuteReader()
             While reqReader.Read()
                 'DEFINICION DE VARIABLES Especificas para datagrid de Listas
                 Dim cantidad As Double = 0
@@ -575,8 +576,8 @@ Partial Public Class frmMainValida
                 importe = reqReader("importe")
                 ' A null peso amount stays 0 and is shown as zero currency.
                 If Not reqReader("importemx") Is DBNull.Value Then importe_mx = reqReader("importemx")
-                descripcion = reqReader("Descripcion")
-                motivoRevision = reqReader("RevisionCommentary")
+                descripcion = reqReader("Descripcion").ToString()
+                motivoRevision = reqReader("RevisionCommentary").ToString()
 
                 'OBTENCION DEL PRODUCTO
                 Dim cmd2 As New SqlCommand("Select prod_nombre, prod_foto FROM Productos WHERE id_producto = @idProducto", conexion)
@@ -584,7 +585,7 @@ Partial Public Class frmMainValida
                 Dim rdr2 As SqlDataReader = cmd2.ExecuteReader()
                 If rdr2.Read() Then
                     nombreProducto = rdr2("prod_nombre")
-                    Imagen = rdr2("prod_foto")
+                    If Not rdr2("prod_foto") Is DBNull.Value Then Imagen = rdr2("prod_foto")
                 End If
                 rdr2.Close()
 
@@ -622,7 +623,7 @@ Partial Public Class frmMainValida
                 ' dgvListas. The "C" format uses the machine's culture symbol, not the requisition
                 ' currency; that currency is shown separately through simbolo.
                 dgvListas.Rows.Add(idDetalleRequi, Reqq, id_detalleSubRequi, nombreProducto, id_ListaCompra, cantidad, precio_unitario.ToString("C", System.Globalization.CultureInfo.CurrentCulture), importe.ToString("C", System.Globalization.CultureInfo.CurrentCulture), simbolo, importe_mx.ToString("C", System.Globalization.CultureInfo.CurrentCulture), If(fechaEntrega = "NA", "NA", CDate(fechaEntrega).ToString("dd/MM/yyyy HH:mm:ss")))
-                If Not Imagen Is Nothing Then
+                If Not String.IsNullOrEmpty(Imagen) Then
                     ' The setting is joined directly to prod_foto with no separator added, so it
                     ' must end with a path separator when photo names do not start with one.
                     Dim lpath As String = ConfigurationManager.AppSettings("FilePath")
@@ -635,6 +636,7 @@ Partial Public Class frmMainValida
             End While
 
             reqReader.Close()
+            End Using
         End Using
         folioAnterior = Lstom
         ' This needs a dgvListas column named id_partida holding the detail id. The first matching
