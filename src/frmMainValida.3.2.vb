@@ -278,7 +278,7 @@ Partial Public Class frmMainValida
             cmdSelect.Parameters.AddWithValue("@id_detalle", id_partida)
             ' The grid is formatted again here, just before the rows for this line are added.
             Me.Formato_dgvAlmacen()
-            Dim readerConsulta As SqlDataReader = cmdSelect.ExecuteReader()
+            Using readerConsulta As SqlDataReader = cmdSelect.ExecuteReader()
 
             While readerConsulta.Read
                 Dim fecha_req As String = "NA"
@@ -360,7 +360,7 @@ Partial Public Class frmMainValida
 
                 Dim COT_REQUI As String = String.Format("{1}-{0}", readerConsulta.Item("id_detalle"), readerConsulta.Item("id_requi"))
                 Dim id_detalle = readerConsulta.Item("id_detalle")
-                DESCRIPCION_PDK = readerConsulta("Descripcion")
+                DESCRIPCION_PDK = readerConsulta("Descripcion").ToString()
 
                 Me.dgvAlmacen.Rows.Add(id_detalle, COT_REQUI, fecha_req, dias, cantidad_recibida, cantidad_pendiente, provider_name,
                                        "2", cantidadEntrega_solicitante, date_recibe_solicitante)
@@ -370,12 +370,13 @@ Partial Public Class frmMainValida
                 Dim partidaId As Integer = Convert.ToInt32(row.Cells("id_partida").Value)
                 If partidaId = id_partida Then
                     row.Selected = True
-                    dgvListas.FirstDisplayedScrollingRowIndex = row.Index
+                    dgvAlmacen.FirstDisplayedScrollingRowIndex = row.Index
                     Exit For
                 End If
             Next
 
             readerConsulta.Close()
+            End Using
         End Using
 
     End Sub
@@ -415,7 +416,7 @@ Partial Public Class frmMainValida
 
             ' Requoting is allowed only from status 5 (in transit) onward.
             If statusPartida <= 4 Then
-                System.Windows.MessageBox.Show("Esta partida no se puede recotizar. La requisicion tiene que estar en un estatus posterior.", "Error", System.Windows.MessageBoxButton.YesNo, System.Windows.MessageBoxImage.Error)
+                System.Windows.MessageBox.Show("Esta partida no se puede recotizar. La requisicion tiene que estar en un estatus posterior.", "Error", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
                 Return
             End If
 
@@ -442,7 +443,7 @@ Partial Public Class frmMainValida
 
             ' Reception likewise needs status 5 or later.
             If statusPartida < 5 Then
-                System.Windows.MessageBox.Show("Esta partida aún no se encuentra en transito.", "Error", System.Windows.MessageBoxButton.YesNo, System.Windows.MessageBoxImage.Error)
+                System.Windows.MessageBox.Show("Esta partida aún no se encuentra en transito.", "Error", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
                 Return
             End If
 
@@ -470,6 +471,7 @@ Partial Public Class frmMainValida
             If formModify.ShowDialog = DialogResult.OK Then
                 dvPartidas_Load(fechaInicio, fechaFin, typeFilter, Me.txtBuscar.Text)
             End If
+            formModify.Dispose()
         ElseIf Me.dgvPartidas.CurrentCell.Value.Equals("Eliminar") Then
 
             Dim res As DialogResult = System.Windows.MessageBox.Show("¿Estas seguro de eliminar? La requisición no podrá ser recuperada.", "Eliminar", System.Windows.MessageBoxButton.YesNo, System.Windows.MessageBoxImage.Warning)
@@ -517,8 +519,8 @@ Partial Public Class frmMainValida
                     requisicionMannager.AuthorizeRequi(id_partida, isAuthorized, usuarioID)
                     If requisicionMannager._result Then
 
+                        SendCorreo()
                         If typeFilter > 0 Then
-                            SendCorreo()
                             dvPartidas_Load(fechaInicio, fechaFin, typeFilter, Me.txtBuscar.Text)
                         Else
                             dvPartidas_Load()
