@@ -256,7 +256,7 @@ Partial Public Class frmMainValida
                 command.Parameters.AddWithValue("@id_detalle", detalleID)
                 Formato_dgvAlmacen()
 
-                Dim reader As SqlDataReader = command.ExecuteReader()
+                Using reader As SqlDataReader = command.ExecuteReader()
                 While reader.Read()
                     Dim fechaRecepcion As String = "NA"
                     Dim cantRecibida As Double = 0
@@ -341,7 +341,7 @@ Partial Public Class frmMainValida
 
                     Dim folios As String = String.Format("{1}-{0}", reader("id_detalle"), reader("id_requi"))
                     Dim id_partida As Object = reader("id_detalle")
-                    descripcionFinal = reader("Descripcion")
+                    descripcionFinal = reader("Descripcion").ToString()
 
                     dgvAlmacen.Rows.Add(id_partida, folios, fechaRecepcion, atraso, cantRecibida, cantPendientes, Proveedor, "2", cantidadEntrega_solicitante, fechaUltimaEntrega)
                 End While
@@ -350,12 +350,13 @@ Partial Public Class frmMainValida
                 For Each fila As DataGridViewRow In dgvAlmacen.Rows
                     If Convert.ToInt32(fila.Cells("id_partida").Value) = detalleID Then
                         fila.Selected = True
-                        dgvListas.FirstDisplayedScrollingRowIndex = fila.Index
+                        dgvAlmacen.FirstDisplayedScrollingRowIndex = fila.Index
                         Exit For
                     End If
                 Next
 
                 reader.Close()
+                End Using
             End Using
         End If
     End Sub
@@ -395,7 +396,7 @@ Partial Public Class frmMainValida
         ElseIf dgvPartidas.CurrentCell.Value.Equals("Recotizar") Then
             ' Requoting is only allowed for status 5 or higher, which is in transit or later.
             If (Not (id_status > 4)) Then
-                MessageBox.Show("Esta partida no se puede recotizar. La requisicion tiene que estar en un estatus posterior.", "Error", MessageBoxButton.YesNo, MessageBoxImage.Error)
+                MessageBox.Show("Esta partida no se puede recotizar. La requisicion tiene que estar en un estatus posterior.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 Exit Sub
             End If
 
@@ -419,7 +420,7 @@ Partial Public Class frmMainValida
         ElseIf dgvPartidas.CurrentCell.Value.Equals("Recepcion") Then
             ' Reception needs the item to be at least in transit, status 5.
             If (id_status < 5) Then
-                MessageBox.Show("Esta partida aún no se encuentra en transito.", "Error", MessageBoxButton.YesNo, MessageBoxImage.Error)
+                MessageBox.Show("Esta partida aún no se encuentra en transito.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 Exit Sub
             End If
 
@@ -441,6 +442,7 @@ Partial Public Class frmMainValida
             If modifica.ShowDialog = Windows.Forms.DialogResult.OK Then
                 dvPartidas_Load(date1, date2, CampanaVisual, txtBuscar.Text)
             End If
+            modifica.Dispose()
         ElseIf dgvPartidas.CurrentCell.Value.Equals("Eliminar") Then
             Dim result As DialogResult = MessageBox.Show("¿Estas seguro de eliminar? La requisición no podrá ser recuperada.", "Eliminar", MessageBoxButton.YesNo, MessageBoxImage.Exclamation)
 
@@ -486,8 +488,8 @@ Partial Public Class frmMainValida
                     Dim management = New RequisicionesManager()
                     management.AuthorizeRequi(id_detalle, autorizado, usuarioID)
                     If (management._result) Then
+                        SendCorreo()
                         If (CampanaVisual > 0) Then
-                            SendCorreo()
                             dvPartidas_Load(date1, date2, CampanaVisual, txtBuscar.Text)
                         Else
                             dvPartidas_Load()
