@@ -148,8 +148,8 @@ Partial Public Class frmMainValida
             emailSpam.InsertEmailFailed(userCorreo, $"REQ AUTORIZADA FOLIO #{idRequi}", mail.Body, "Attempt")
         End If
         ' The coordinator is skipped when the address equals the creator's exactly, which is a
-        ' case-sensitive match. CorreoSolicitante is not compared with either address.
-        If Not String.IsNullOrEmpty(CoordinadorCorreo) And Not userCorreo.Equals(CoordinadorCorreo) Then
+        ' case-sensitive match. It is also skipped when it equals CorreoSolicitante.
+        If Not String.IsNullOrEmpty(CoordinadorCorreo) And Not userCorreo.Equals(CoordinadorCorreo) And Not CorreoSolicitante.Equals(CoordinadorCorreo) Then
             emailSpam.InsertEmailFailed(CoordinadorCorreo, $"REQ AUTORIZADA FOLIO #{idRequi} ", mail.Body, "Attempt")
         End If
     End Sub
@@ -329,13 +329,13 @@ Partial Public Class frmMainValida
             Dim row As DataGridViewRow = dgvPartidas.Rows(rowIndex)
 
             ' All six columns must exist in the grid, or Cells(name) throws. Because Or does not
-            ' short-circuit, every column is checked. codigo_producto is compared untrimmed
-            ' against the lowercased text, so letters in a code only match when stored in
-            ' lowercase.
+            ' short-circuit, every column is checked. codigo_producto is compared untrimmed,
+            ' but lowercased like the search text, so letters in a code match in any
+            ' case.
             If (row.Cells("folio_compras").Value IsNot Nothing AndAlso row.Cells("folio_compras").Value.ToString().Trim().ToLower().Contains(searchText)) Or
                (row.Cells("Material").Value IsNot Nothing AndAlso row.Cells("Material").Value.ToString().Trim().ToLower().Contains(searchText)) Or
                (row.Cells("Proveedor").Value IsNot Nothing AndAlso row.Cells("Proveedor").Value.ToString().Trim().ToLower().Contains(searchText)) Or
-               (row.Cells("codigo_producto").Value IsNot Nothing AndAlso row.Cells("codigo_producto").Value.ToString().Contains(searchText)) Or
+               (row.Cells("codigo_producto").Value IsNot Nothing AndAlso row.Cells("codigo_producto").Value.ToString().ToLower().Contains(searchText)) Or
                (row.Cells("Departamento").Value IsNot Nothing AndAlso row.Cells("Departamento").Value.ToString().Trim().ToLower().Contains(searchText)) Or
                (row.Cells("Solicitante").Value IsNot Nothing AndAlso row.Cells("Solicitante").Value.ToString().Trim().ToLower().Contains(searchText)) Then
                 row.Selected = True
@@ -544,7 +544,7 @@ Partial Public Class frmMainValida
 
             Dim getStatusCommand As New SqlCommand("SELECT status_partida, id_ListaCompra FROM requisicion_detalle WHERE id_detalle = @id", conexion)
             getStatusCommand.Parameters.AddWithValue("@id", idPartida)
-            ' This reader is left open, and the UPDATE below runs on the same connection. Read's
+            ' This reader is closed before the UPDATE below runs on the same connection. Read's
             ' result is not checked, so a missing id_detalle makes getStatusReader(0) throw.
             Dim getStatusReader As SqlDataReader = getStatusCommand.ExecuteReader()
 
@@ -560,6 +560,7 @@ Partial Public Class frmMainValida
                 idListaCompra = getStatusReader(1)
 
             End If
+            getStatusReader.Close()
 
 
             ' El usuario está editando la columna "Cantidad"
