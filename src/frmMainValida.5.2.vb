@@ -179,11 +179,14 @@ Partial Public Class frmMainValida
     End Sub
 
     Private Sub btnExportarExce_Click(sender As Object, e As EventArgs)
+        Dim excelApp As Excel.Application = Nothing
+        Dim excelLibro As Excel.Workbook = Nothing
+        Dim excelHoja As Excel.Worksheet = Nothing
         Try
             ' Crear nueva aplicación de Excel
-            Dim excelApp As New Excel.Application()
-            Dim excelLibro As Excel.Workbook = excelApp.Workbooks.Add()
-            Dim excelHoja As Excel.Worksheet = excelLibro.Sheets(1)
+            excelApp = New Excel.Application()
+            excelLibro = excelApp.Workbooks.Add()
+            excelHoja = excelLibro.Sheets(1)
 
             ' Crear listas para controlar columnas y su orden
             Dim columnasExcluidas As New HashSet(Of String) From {"id_lista", "Modificacion", "Dias_respuesta"}
@@ -248,6 +251,13 @@ Partial Public Class frmMainValida
             excelApp.Visible = True
 
         Catch ex As Exception
+            If excelLibro IsNot Nothing Then excelLibro.Close(False)
+            If excelApp IsNot Nothing Then excelApp.Quit()
+            MessageBox.Show(ex.Message)
+        Finally
+            If excelHoja IsNot Nothing Then Marshal.ReleaseComObject(excelHoja)
+            If excelLibro IsNot Nothing Then Marshal.ReleaseComObject(excelLibro)
+            If excelApp IsNot Nothing Then Marshal.ReleaseComObject(excelApp)
         End Try
     End Sub
 
@@ -299,10 +309,11 @@ Partial Public Class frmMainValida
             ' there.
             Dim hti As DataGridView.HitTestInfo = dgvPartidas.HitTest(e.X, e.Y)
             If hti.RowIndex >= 0 Then
-                ' Selection is reset to the clicked row so that only it is selected while the menu
-                ' is open.
+                ' Selection is reset to the clicked row so that only it is selected, and current,
+                ' while the menu is open.
                 dgvPartidas.ClearSelection()
                 dgvPartidas.Rows(hti.RowIndex).Selected = True
+                dgvPartidas.CurrentCell = dgvPartidas.Rows(hti.RowIndex).Cells(hti.ColumnIndex)
 
                 ' Mostrar el menú contextual
                 contextMenu.Show(dgvPartidas, e.Location)
@@ -320,7 +331,7 @@ Partial Public Class frmMainValida
             ' the setting must end in one.
             Dim FilePath As String = ConfigurationManager.AppSettings("FilePath")
             ' Verificar si la celda no está vacía y ejecutar el archivo
-            If Not String.IsNullOrEmpty(NombrearchivoRuta) Then
+            If Not IsDBNull(NombrearchivoRuta) AndAlso Not String.IsNullOrEmpty(NombrearchivoRuta) Then
                 ' Opens the file with the program Windows associates with its type.
                 Process.Start(FilePath & NombrearchivoRuta)
             End If
