@@ -295,7 +295,8 @@ Partial Public Class frmMainValida
             excelApp.Visible = True
 
         Catch ex As Exception
-            ' No se muestra ningún MessageBox, se ignora el error
+            ' Se informa el error al usuario
+            MessageBox.Show("Error al exportar a Excel: " & ex.Message, "Exportar", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
@@ -342,8 +343,8 @@ Partial Public Class frmMainValida
         End If
     End Sub
     ''' <summary>
-    ''' A right click first selects only the row under the pointer, so the context menu acts on that
-    ''' row. Clicks on headers or empty area (RowIndex -1) show no menu.
+    ''' A right click first selects only the row under the pointer and makes it current, so the
+    ''' context menu acts on that row. Clicks on headers or empty area (RowIndex -1) show no menu.
     ''' </summary>
     Private Sub dgvPartidas_MouseDown(sender As Object, e As MouseEventArgs) Handles dgvPartidas.MouseDown
         ' Verificar si se hizo clic en el botón derecho
@@ -352,6 +353,7 @@ Partial Public Class frmMainValida
             If ht.RowIndex >= 0 Then
                 dgvPartidas.ClearSelection()
                 dgvPartidas.Rows(ht.RowIndex).Selected = True
+                dgvPartidas.CurrentCell = dgvPartidas.Rows(ht.RowIndex).Cells(ht.ColumnIndex)
                 contextMenu.Show(dgvPartidas, e.Location)
 
             End If
@@ -366,7 +368,7 @@ Partial Public Class frmMainValida
             ' must fit the configured base, for example base "D:\files\" with stored "req\a.pdf".
             Dim basePath As String = ConfigurationManager.AppSettings("FilePath")
 
-            If Not String.IsNullOrEmpty(rutaArchivo) Then
+            If Not IsDBNull(rutaArchivo) AndAlso Not String.IsNullOrEmpty(rutaArchivo) Then
                 ' Abrir el archivo con la aplicación predeterminada
                 Process.Start(basePath & rutaArchivo)
             End If
