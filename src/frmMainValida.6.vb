@@ -234,6 +234,7 @@ Partial Public Class frmMainValida
         dgvPartidas.Columns("id_prioridad").Visible = False
 
         ' A new menu replaces the previous one each time the grid is reformatted.
+        If contextMenu IsNot Nothing Then contextMenu.Dispose()
         contextMenu = New ContextMenuStrip()
         contextMenu.Items.Add("Recepcion", Nothing, AddressOf Reception)
         contextMenu.Items.Add("Editar requisicion", Nothing, AddressOf EditRequi)
@@ -274,10 +275,12 @@ Partial Public Class frmMainValida
                 Dim idPrioridadActual As Object = dgvPartidas.CurrentRow.Cells("id_prioridad").Value
                 Dim nuevaPrioridad As Integer
                 ' Priority toggles between 1 and 2.
-                If idPrioridadActual = 1 Then
+                If Convert.ToString(idPrioridadActual) = "1" Then
                     nuevaPrioridad = 2
-                ElseIf idPrioridadActual = 2 Then
+                ElseIf Convert.ToString(idPrioridadActual) = "2" Then
                     nuevaPrioridad = 1
+                Else
+                    Exit Sub
                 End If
 
                 Dim idPartida As Object = dgvPartidas.CurrentRow.Cells("id_partida").Value
@@ -336,12 +339,12 @@ Partial Public Class frmMainValida
                 ' Status values below 5 are rejected. The message treats 5 and above as in
                 ' transit.
                 If resStatus < 5 Then
-                    MessageBox.Show("La lista tiene que estar en transito", "Error", MessageBoxButton.YesNo, MessageBoxImage.Hand)
+                    MessageBox.Show("La lista tiene que estar en transito", "Error", MessageBoxButton.OK, MessageBoxImage.Hand)
                     Exit Sub
                 End If
 
                 If resRecibido <= 0 Then
-                    MessageBox.Show("Tienes que haber recibido al menos un articulo.", "Error", MessageBoxButton.YesNo, MessageBoxImage.Hand)
+                    MessageBox.Show("Tienes que haber recibido al menos un articulo.", "Error", MessageBoxButton.OK, MessageBoxImage.Hand)
                     Exit Sub
                 End If
 
