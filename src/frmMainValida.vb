@@ -286,7 +286,8 @@ Partial Public Class frmMainValida
         dgvPartidas.Columns("Modificacion").Visible = False
         dgvPartidas.Columns("id_prioridad").Visible = False
         dgvPartidas.Columns("IsRevision").Visible = False
-        ' A new menu is built on each call and replaces the previous one.
+        ' A new menu is built on each call and replaces the previous one, which is disposed.
+        If contextMenu IsNot Nothing Then contextMenu.Dispose()
         contextMenu = New ContextMenuStrip
         contextMenu.Items.Add("Recepcion", Nothing, AddressOf Reception)
         contextMenu.Items.Add("Editar requisicion", Nothing, AddressOf EditRequi)
@@ -328,12 +329,14 @@ Partial Public Class frmMainValida
                 ' La fila se seleccionó en el DataGridView
                 Dim prioridadActual As Object = dgvPartidas.CurrentRow.Cells("id_prioridad").Value
                 Dim nuevaPrioridad As Integer
-                ' Toggles between 1 and 2. Any other value, including an empty cell, leaves
-                ' nuevaPrioridad at 0, and 0 is what gets written.
-                If prioridadActual = 1 Then
+                ' Toggles between 1 and 2. Any other value, including an empty cell, changes
+                ' nothing.
+                If Convert.ToString(prioridadActual) = "1" Then
                     nuevaPrioridad = 2
-                ElseIf prioridadActual = 2 Then
+                ElseIf Convert.ToString(prioridadActual) = "2" Then
                     nuevaPrioridad = 1
+                Else
+                    Exit Sub
                 End If
                 Dim idPartida As Object = dgvPartidas.CurrentRow.Cells("id_partida").Value
                 Dim consulta = "
@@ -390,13 +393,11 @@ Partial Public Class frmMainValida
                 End Using
                 ' Only lines with status 5 or higher may have their pending quantity cancelled.
                 If (statusPartida < 5) Then
-                    ' Both buttons just close the box. The answer is not read and the method
-                    ' returns either way.
-                    MessageBox.Show("La lista tiene que estar en transito", "Error", MessageBoxButton.YesNo, MessageBoxImage.Error)
+                    MessageBox.Show("La lista tiene que estar en transito", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                     Return
                 End If
                 If (cantidadRecibida <= 0) Then
-                    MessageBox.Show("Tienes que haber recibido al menos un articulo.", "Error", MessageBoxButton.YesNo, MessageBoxImage.Error)
+                    MessageBox.Show("Tienes que haber recibido al menos un articulo.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                     Return
                 End If
                 ' This must run before the stored procedure, so the procedure computes from the
