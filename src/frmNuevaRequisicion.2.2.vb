@@ -35,8 +35,8 @@ Partial Public Class frmNuevaRequisicion
     End Sub
 
     Private Sub abrir_requisicion()
-        ' Expects conexion to be open already. Errors are only shown to the user, so the next
-        ' steps still run.
+        ' Expects conexion to be open already. Errors are shown to the user and then passed on
+        ' to the caller, so the next steps do not run.
         Try
             ' 1. Insertar datos en la tabla REQUISICION
             Using cmdInsert As New SqlClient.SqlCommand("INSERT INTO REQUISICION (id_usuario, status_requi, terminado) VALUES (@usuarioID, @statusRequi, @terminado)", conexion)
@@ -48,6 +48,7 @@ Partial Public Class frmNuevaRequisicion
 
         Catch ex As Exception
             MessageBox.Show("Error al insertar datos: " & ex.Message)
+            Throw
         End Try
     End Sub
 
@@ -85,7 +86,7 @@ Partial Public Class frmNuevaRequisicion
                         ' gives "C:\firmas\f12.png".
                         Dim nombreArchivoFirma As String = String.Format("{0}{1}", ConfigurationManager.AppSettings("FilePath"), reader(0).ToString())
 
-                        If Not String.IsNullOrEmpty(nombreArchivoFirma) Then
+                        If Not String.IsNullOrEmpty(reader(0).ToString()) AndAlso (nombreArchivoFirma.Contains("http") OrElse System.IO.File.Exists(nombreArchivoFirma)) Then
                             ' ImageLocation makes the PictureBox load the image from this path.
                             pctFirmaSolic.ImageLocation = nombreArchivoFirma
 
