@@ -34,6 +34,7 @@ Partial Public Class frmNuevaRequisicion
         If Not rs("CoordinadorAutorizante") Is DBNull.Value Then
             IdCoordinador = rs("CoordinadorAutorizante")
         End If
+        rs.Close()
 
         Dim isAutorized As Boolean
 
@@ -191,7 +192,7 @@ Partial Public Class frmNuevaRequisicion
             objrProducto.Read()
 
             ' One HTML line per item: quantity, product name, then the motive in grey.
-            xMaterial_solicitado = xMaterial_solicitado & "<b>" & " <font color= " & Chr(34) & "#FDA856" & Chr(34) & "> ●  " & objDr_Correo(0) & " " & objrProducto(0) & " <font color= " & Chr(34) & "#666666" & Chr(34) & ">" & ", para / motivo: " & "</b>" & objDr_Correo(2) & "</font>" & "<br>"
+            xMaterial_solicitado = xMaterial_solicitado & "<b>" & " <font color= " & Chr(34) & "#FDA856" & Chr(34) & "> ●  " & objDr_Correo(0) & " " & If(objrProducto.HasRows, objrProducto(0), "") & " <font color= " & Chr(34) & "#666666" & Chr(34) & ">" & ", para / motivo: " & "</b>" & objDr_Correo(2) & "</font>" & "<br>"
 
             objrProducto.Close()
 
@@ -439,7 +440,12 @@ Partial Public Class frmNuevaRequisicion
             GroupBox1.Dispose()
         End If
 
-        abrir_requisicion()
+        Try
+            abrir_requisicion()
+        Catch
+            Close() ' without the new row, the folio below would be the user's previous requisition
+            Return
+        End Try
         formato_DgvDetalle()
         formato_DgvArchivo()
         obtener_folioRequi()
