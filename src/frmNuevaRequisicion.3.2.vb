@@ -86,17 +86,17 @@ Partial Public Class frmNuevaRequisicion
             End Using
 
 
-            ' One row per attached file is stored before any upload, so a failed upload leaves its
-            ' row in place and only shows a message.
+            ' One row per attached file is stored before any upload; a failed upload removes its
+            ' row again and shows a message.
             Dim sqlCommandInsertFiles As String = "INSERT INTO Archivos_RequisicionDetalle (id_detalle, nombre_archivo, ruta_archivo) VALUES (@IdDetalle, @NombreArchivo, @RutaArchivo)"
 
             Dim rutaArchivo As String = ""
 
             For Each archivo As FileData In selectedFiles
                 ' The stored path and the FTP target in the next loop must be built the same way
-                ' so the row points to the uploaded file. Paths depend only on the file name, so
-                ' two files with the same name share one remote path.
-                rutaArchivo = "/Requisiciones/FOTOS PRODUCTOS/" & String.Format("{0}", archivo.FileName)
+                ' so the row points to the uploaded file. The item id prefixes the file name, so
+                ' photos of different items do not share a remote path.
+                rutaArchivo = "/Requisiciones/FOTOS PRODUCTOS/" & String.Format("{0}_{1}", idinsertado, archivo.FileName)
                 Using comando As New SqlCommand(sqlCommandInsertFiles, conexion)
 
                     comando.Parameters.AddWithValue("@IdDetalle", idinsertado)
@@ -110,7 +110,7 @@ Partial Public Class frmNuevaRequisicion
 
             For Each archivo As FileData In selectedFiles
 
-                rutaArchivo = "/Requisiciones/FOTOS PRODUCTOS/" & archivo.FileName
+                rutaArchivo = "/Requisiciones/FOTOS PRODUCTOS/" & idinsertado & "_" & archivo.FileName
 
                 ' Each upload has its own Try so one failure does not stop the remaining files.
                 Try
@@ -119,6 +119,11 @@ Partial Public Class frmNuevaRequisicion
                     ftpHelper.SaveFile(archivo.FilePath, System.Configuration.ConfigurationManager.AppSettings("FTPHost") & rutaArchivo)
 
                 Catch ex As Exception
+                    Using comando As New SqlCommand("DELETE FROM Archivos_RequisicionDetalle WHERE id_detalle = @IdDetalle AND ruta_archivo = @RutaArchivo", conexion)
+                        comando.Parameters.AddWithValue("@IdDetalle", idinsertado)
+                        comando.Parameters.AddWithValue("@RutaArchivo", rutaArchivo)
+                        comando.ExecuteNonQuery()
+                    End Using
                     System.Windows.MessageBox.Show("Ocurrió un error al guardar el archivo, favor de intentarlo mas tarde.")
                 End Try
             Next
@@ -228,8 +233,8 @@ Partial Public Class frmNuevaRequisicion
         Try
 
 
-            ' With no current row this throws and the empty Catch swallows it, so nothing is
-            ' deleted and no message appears.
+            ' With no current row this throws and the Catch shows the error, so nothing is
+            ' deleted.
             Dim id_RequisicionDetalle = dgv_Detalle.CurrentRow.Cells("ID").Value
             Dim cmd As New SqlCommand("DELETE from requisicion_detalle where id_detalle = @id_detalle ", conexion)
             cmd.Parameters.AddWithValue("@id_detalle", id_RequisicionDetalle)
@@ -239,6 +244,7 @@ Partial Public Class frmNuevaRequisicion
             reader.Close()
 
         Catch ex As Exception
+            System.Windows.MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -248,14 +254,15 @@ Partial Public Class frmNuevaRequisicion
         Try
 
 
-            ' Same rule as above: with no current row, nothing is deleted and nothing is reported.
+            ' Same rule as above: with no current row, nothing is deleted and the error is shown.
             Dim id_RequisicionDetalle = dgv_Detalle.CurrentRow.Cells("ID").Value
-            Dim cmd As New SqlCommand("DELETE from fechas_requisicion where id_detalle = @id_detalle ", conexion)
+            Dim cmd As New SqlCommand("DELETE from fechas_requisicion where id_requiDetalle = @id_detalle ", conexion)
             cmd.Parameters.AddWithValue("@id_detalle", id_RequisicionDetalle)
             Dim reader As SqlDataReader = cmd.ExecuteReader
             reader.Close()
 
         Catch ex As Exception
+            System.Windows.MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -271,9 +278,9 @@ Partial Public Class frmNuevaRequisicion
         If OpenFileDialog1.ShowDialog = DialogResult.OK Then
             Dim fechaActual As String = Format(Date.Today, "ddMMyy")
             Dim extension As String = Path.GetExtension(OpenFileDialog1.FileName)
-            ' The comparison is case-sensitive, so a file ending in ".PDF" gets the wrong-format
-            ' message even though the dialog lists it.
-            If extension = ".pdf" Then
+            ' The comparison ignores case, so a file ending in ".PDF" is accepted, as the dialog
+            ' lists it.
+            If String.Equals(extension, ".pdf", StringComparison.OrdinalIgnoreCase) Then
                 'Realiza tu proceso
                 Dim ml As Integer = DateTime.Now.Millisecond And Integer.MaxValue
 
@@ -283,7 +290,7 @@ Partial Public Class frmNuevaRequisicion
                 rutaCarpetaFinal = ConfigurationManager.AppSettings("FilePath")
 
 
-                ' An upload failure only shows a message; the Archivos row below is still
+                ' An upload failure shows a message and the Archivos row below is not
                 ' inserted.
                 Try
 
@@ -292,6 +299,7 @@ Partial Public Class frmNuevaRequisicion
 
                 Catch ex As Exception
                     System.Windows.MessageBox.Show("Ocurrio un error al guardar el archivo, favor de intentarlo mas tarde.")
+                    Exit Sub
 
                 End Try
 
@@ -372,8 +380,16 @@ Partial Public Class frmNuevaRequisicion
             actualizarRequisicion.Parameters.AddWithValue("@Observacion", txtObservaciones.Text)
 
         End If
-        ' Each statement commits on its own, with no transaction and no Try here. If a later step
-        ' throws, the header update stays and the exception reaches the caller.
+        ' The header, item and date writes run in one transaction. If a step throws, the writes
+        ' already run are rolled back and the exception reaches the caller.
+        ' Its own connection: with MARS, SQL Server refuses a transaction while any reader is still open
+        ' on the shared conexion.
+        Using conexionGuardar As New SqlConnection(ConfigurationManager.ConnectionStrings("REQUISDb").ConnectionString)
+        conexionGuardar.Open()
+        Dim transaccion As SqlTransaction = conexionGuardar.BeginTransaction()
+        Try
+        actualizarRequisicion.Connection = conexionGuardar
+        actualizarRequisicion.Transaction = transaccion
         actualizarRequisicion.ExecuteNonQuery()
 
 
@@ -390,6 +406,8 @@ Partial Public Class frmNuevaRequisicion
         actualizarRequiDetalle.Parameters.AddWithValue("@id_prioridad", cbPrioridad.SelectedValue)
         actualizarRequiDetalle.Parameters.AddWithValue("@id_requi", lblFolio.Text)
         ' Every item of the requisition moves to status 3 together with the header.
+        actualizarRequiDetalle.Connection = conexionGuardar
+        actualizarRequiDetalle.Transaction = transaccion
         actualizarRequiDetalle.ExecuteNonQuery()
 
         'INSERTA EN FECHAS_REQUISICION
@@ -400,6 +418,8 @@ Partial Public Class frmNuevaRequisicion
         insertFechasRequisicion.Parameters.AddWithValue("@fecha", horaActualRequisicion)
         ' This row carries the requisition id and all three dates; the per-item rows below carry
         ' only the item id and two dates.
+        insertFechasRequisicion.Connection = conexionGuardar
+        insertFechasRequisicion.Transaction = transaccion
         insertFechasRequisicion.ExecuteNonQuery()
 
         For Each filaDetalle As DataGridViewRow In dgv_Detalle.Rows
@@ -411,9 +431,17 @@ Partial Public Class frmNuevaRequisicion
             insertFechasRequisicion = New SqlCommand("INSERT INTO fechas_requisicion (id_requiDetalle, fecha_emision, fecha_revision ) VALUES (@id_requiDetalle, @fecha,  @fecha)", conexion)
             insertFechasRequisicion.Parameters.AddWithValue("@id_requiDetalle", idRequiDetalle)
             insertFechasRequisicion.Parameters.AddWithValue("@fecha", horaActualRequisicion)
+            insertFechasRequisicion.Connection = conexionGuardar
+            insertFechasRequisicion.Transaction = transaccion
             insertFechasRequisicion.ExecuteNonQuery()
 
         Next
+        transaccion.Commit()
+        Catch
+            transaccion.Rollback()
+            Throw
+        End Try
+        End Using
 
         ' This runs before the form closes. A send failure only shows a message, but a failed
         ' lookup inside throws and leaves the form open.
@@ -549,9 +577,9 @@ Partial Public Class frmNuevaRequisicion
                     Dim motivo As String = reader("motivo")
 
                     ' This also runs while the detail reader is open, so it depends on
-                    ' MultipleActiveResultSets too. The INNER JOIN leaves products without a unit
-                    ' out of the email table, while the grid's LEFT JOIN keeps them.
-                    Using sqlCommandProductoNombre As New SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos INNER JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", conexion)
+                    ' MultipleActiveResultSets too. The LEFT JOIN keeps products without a unit in
+                    ' the email table, as the grid does.
+                    Using sqlCommandProductoNombre As New SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos LEFT JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", conexion)
                         sqlCommandProductoNombre.Parameters.AddWithValue("@idProducto", idProducto)
                         Using readerProducto = sqlCommandProductoNombre.ExecuteReader()
                             If readerProducto.Read Then
@@ -593,6 +621,9 @@ Partial Public Class frmNuevaRequisicion
             System.Windows.MessageBox.Show("Su mensaje de correo ha sido enviado.", "Correo enviado", MessageBoxButton.OK)
         Catch ex As Exception
             System.Windows.MessageBox.Show($"Error al enviar el correo: {ex.Message}", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+        Finally
+            mailMessageUsuario.Dispose()
+            clienteSmtp.Dispose()
         End Try
 
     End Sub
