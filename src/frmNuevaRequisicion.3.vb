@@ -116,7 +116,7 @@ Partial Public Class frmNuevaRequisicion
         Dim idRequi As String = lblFolio.Text
 
         ' The INNER JOIN returns no row when the user has no CoordinadorAutorizante.
-        ' coordinadorCorreo then stays Nothing, and To.Add below throws outside the Try.
+        ' coordinadorCorreo then stays Nothing, and no mail is prepared.
         Using cmd As New SqlClient.SqlCommand("SELECT U2.correo, U2.nombre_completo,  " & _
                                             "UC2.correo as correo2, UC2.nombre_completo as nombre_completo2, " & _
                                             "nombre_departamento, NombreUsuario = U.nombre_completo " & _
@@ -191,8 +191,8 @@ Partial Public Class frmNuevaRequisicion
 
                     ' This second reader runs on conexion while lector is still open, which
                     ' SqlClient allows only when the connection has MultipleActiveResultSets
-                    ' enabled. Products with no matching unidades row are left out of the table.
-                    Using cmdProductos As New SqlClient.SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos INNER JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", conexion)
+                    ' enabled. Products with no matching unidades row stay in the table.
+                    Using cmdProductos As New SqlClient.SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos LEFT JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", conexion)
 
                         cmdProductos.Parameters.AddWithValue("@idProducto", producto)
 
@@ -232,6 +232,7 @@ Partial Public Class frmNuevaRequisicion
             .Body = strHtml
             .IsBodyHtml = True
             .Priority = MailPriority.Normal
+            If String.IsNullOrEmpty(coordinadorCorreo) Then Exit Sub
             .To.Add(coordinadorCorreo)
             If Not String.IsNullOrEmpty(coordinadorCorreo2) Then
                 .CC.Add(coordinadorCorreo2) ' Agregar destinatario condicionalmente
@@ -335,7 +336,7 @@ Partial Public Class frmNuevaRequisicion
                     Dim unidadTipo As String
                     Dim prodDescripcion As String
 
-                    Using cmd3 As New SqlClient.SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos INNER JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", conexion)
+                    Using cmd3 As New SqlClient.SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos LEFT JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", conexion)
 
                         cmd3.Parameters.AddWithValue("@idProducto", producto)
 
@@ -373,7 +374,8 @@ Partial Public Class frmNuevaRequisicion
             .IsBodyHtml = True
             .Priority = MailPriority.Normal
             ' If the user has no id_autorizante1, the INNER JOIN returns no row and
-            ' correoDestinatario1 is Nothing when it is added here.
+            ' correoDestinatario1 is Nothing, and no mail is prepared.
+            If String.IsNullOrEmpty(correoDestinatario1) Then Exit Sub
             .To.Add(correoDestinatario1)
 
             If Not String.IsNullOrEmpty(correoDestinatario2) Then
@@ -540,9 +542,12 @@ Partial Public Class frmNuevaRequisicion
         cmd1.Parameters.AddWithValue("@usuarioID", usuarioID)
         Dim reader1 As SqlClient.SqlDataReader = cmd1.ExecuteReader()
 
-        ' Read is not checked. If the current user has no row, Item throws before any mail is
+        ' If the current user has no row or no address, the reader is closed and no mail is
         ' built.
-        reader1.Read()
+        If Not reader1.Read() OrElse String.IsNullOrEmpty(reader1.Item(0).ToString()) Then
+            reader1.Close()
+            Exit Sub
+        End If
         correoEmisor = reader1.Item(0)
         nombreEmisor = reader1.Item(1)
         reader1.Close()
@@ -552,14 +557,14 @@ Partial Public Class frmNuevaRequisicion
         MsgBox("correo emisor " + correoEmisor)
         MsgBox("nombre emisor " + nombreEmisor)
 
-        ' This message goes out on port 25 without SSL, and its sender is the user's own address.
+        ' This message goes out on port 587 with SSL, and its sender is the user's own address.
         Dim sc As New System.Net.Mail.SmtpClient()
         Dim m As New System.Net.Mail.MailMessage()
         With sc
-            .Port = 25
+            .Port = 587
             .Host = "mail.empresa.example"
             .Credentials = New System.Net.NetworkCredential("requisiciones@empresa", "<SMTP_PASSWORD>")
-            .EnableSsl = False
+            .EnableSsl = True
 
         End With
 
@@ -661,16 +666,22 @@ Partial Public Class frmNuevaRequisicion
             Dim cmd As New SqlClient.SqlCommand("SELECT prod_stock, id_unidad FROM productos where id_producto = @idProducto", conexion)
             cmd.Parameters.AddWithValue("@idProducto", dato)
             Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
-            ' Read is not checked here. A missing product makes Item throw, and the Catch leaves
-            ' "0 disponibles".
-            dr.Read()
+            ' A missing product closes the reader and leaves "0 disponibles".
+            If Not dr.Read() Then
+                dr.Close()
+                Return
+            End If
             uni = dr.Item(1)
 
             ' The unit lookup uses conexion1 because dr is still open on conexion.
             Dim cmd1 As New SqlClient.SqlCommand("select unidad_tipo from unidades where id_unidad = @idUnidad", conexion1)
             cmd1.Parameters.AddWithValue("@idUnidad", uni)
             Dim dr1 As SqlClient.SqlDataReader = cmd1.ExecuteReader
-            dr1.Read()
+            If Not dr1.Read() Then
+                dr1.Close()
+                dr.Close()
+                Return
+            End If
 
             ' Same text as the selection handler but with two spaces, for example "15  KG
             ' disponibles".
