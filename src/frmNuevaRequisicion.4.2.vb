@@ -34,6 +34,7 @@ Partial Public Class frmNuevaRequisicion
         If Not readerItemConsult.Item("CoordinadorAutorizante") Is DBNull.Value Then
             coordinadorID_UserLogued = readerItemConsult.Item("CoordinadorAutorizante")
         End If
+        readerItemConsult.Close()
 
         Dim isCoordinadorAutorizante As Boolean
         ' An Integer compared with Nothing is compared with 0. A NULL or zero coordinator counts
@@ -416,7 +417,12 @@ Partial Public Class frmNuevaRequisicion
 
         ' The order matters: the unit combo must be filled before llenar_segmentoNegocioAgro reads
         ' it.
-        abrir_requisicion()
+        Try
+            abrir_requisicion()
+        Catch
+            Close() ' without the new row, the folio below would be the user's previous requisition
+            Return
+        End Try
         formato_DgvDetalle()
         formato_DgvArchivo()
 
