@@ -173,12 +173,11 @@ Partial Public Class frmNuevaRequisicion
                     Dim motivo As String = readerProductos("motivo")
 
                     ' Obtener el nombre del producto
-                    Using comProducto As New SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos INNER JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", Modulo.conexion)
+                    Using comProducto As New SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos LEFT JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", Modulo.conexion1)
                         comProducto.Parameters.AddWithValue("@idProducto", idProducto)
 
                         Using readerProducto As SqlDataReader = comProducto.ExecuteReader
-                            ' The INNER JOIN with unidades drops a product whose unit has no row,
-                            ' so that line is left out of the table.
+                            ' The LEFT JOIN with unidades keeps a product whose unit has no row.
                             If readerProducto.Read Then
                                 Dim nombreProducto As String = readerProducto("prod_nombre").ToString()
                                 Dim unidadProducto As String = readerProducto("UNIDAD_TIPO").ToString()
@@ -214,6 +213,7 @@ Partial Public Class frmNuevaRequisicion
 
         Dim emailMessage = message
 
+        If String.IsNullOrEmpty(CorreoCoordinador) Then Return
         emailMessage.To.Add(CorreoCoordinador)
 
         ' Agregar CorreoCoordinador2 al mensaje solo si no es nulo o vacio
@@ -261,7 +261,7 @@ Partial Public Class frmNuevaRequisicion
         Dim folio As String = lblFolio.Text
 
         ' The INNER JOIN on id_autorizante1 means a user without a first authorizer yields no row.
-        ' CorreoAuxiliar then stays Nothing and To.Add throws.
+        ' CorreoAuxiliar then stays Nothing and nothing is queued.
         Dim cmdCorreoAutorizantes As New SqlCommand("SELECT U2.correo, U2.nombre_completo, nombre_departamento, correo2 = U3.correo, nombre2 = U3.nombre_completo, NombreUsuario = U.nombre_completo FROM Usuarios U INNER JOIN Usuarios U2 ON U2.id_usuario = U.id_autorizante1 LEFT JOIN Usuarios U3 ON U3.id_usuario = u.id_autorizante2 LEFT JOIN departamento ON U.id_departamento = departamento.id_departamento WHERE U.id_usuario = @usuarioID", Modulo.conexion)
 
         Using cmdCorreoAutorizantes
@@ -326,7 +326,7 @@ Partial Public Class frmNuevaRequisicion
                     Dim motivo As String = readerProductos("motivo")
 
                     ' Obtener el nombre del producto
-                    Using comProducto As New SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos INNER JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", Modulo.conexion)
+                    Using comProducto As New SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos LEFT JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", Modulo.conexion1)
                         comProducto.Parameters.AddWithValue("@idProducto", idProducto)
 
                         Using readerProducto As SqlDataReader = comProducto.ExecuteReader
@@ -365,6 +365,7 @@ Partial Public Class frmNuevaRequisicion
 
         Dim emailMessage = message
 
+        If String.IsNullOrEmpty(CorreoAuxiliar) Then Return
         emailMessage.To.Add(CorreoAuxiliar)
 
         ' Verificar y agregar CorreoCoordinador2 solo si no es nulo o vacío
@@ -471,10 +472,8 @@ Partial Public Class frmNuevaRequisicion
             e.Handled = True
         Else
             If Char.IsPunctuation(e.KeyChar) Then
-                ' IndexOf returns 0 for a dot in the first position, which does not block another
-                ' one. Any punctuation, not only ".", passes while no dot sits after the first
-                ' character.
-                If sender.Text.IndexOf(".") > 0 Then
+                ' Only a single "." passes; other punctuation, or a second dot, is blocked.
+                If e.KeyChar <> "."c Or sender.Text.IndexOf(".") >= 0 Then
                     e.Handled = True
 
                 Else
@@ -505,7 +504,7 @@ Partial Public Class frmNuevaRequisicion
     End Sub
 
     ''' <summary>
-    ''' Sends a fixed test message directly through SmtpClient on port 25 without SSL. The
+    ''' Sends a fixed test message directly through SmtpClient on port 587 with SSL. The
     ''' requisition notifications only go through the queue.
     ''' </summary>
     Private Sub Button7_Click(sender As Object, e As EventArgs)
@@ -551,10 +550,10 @@ Partial Public Class frmNuevaRequisicion
         Dim mail As New MailMessage()
 
         With sMail
-            .Port = 25
+            .Port = 587
             .Host = "mail.zalriro.example"
             .Credentials = New NetworkCredential("requisiciones@zalriro.example", "<SMTP_PASSWORD>")
-            .EnableSsl = False
+            .EnableSsl = True
         End With
 
         With mail
@@ -651,7 +650,7 @@ Partial Public Class frmNuevaRequisicion
             id_producto = cmbDescripcionProducto.SelectedValue
             Dim cmd3 As SqlCommand = New SqlCommand("SELECT prod_stock, id_unidad FROM productos where id_producto = @idProducto", Modulo.conexion)
             cmd3.Parameters.AddWithValue("@idProducto", id_producto)
-            Dim dr3 As SqlDataReader = cmd3.ExecuteReader
+            Using dr3 As SqlDataReader = cmd3.ExecuteReader
             ' The result of Read is not checked. With no row, dr3(1) throws and the empty Catch
             ' keeps "0 disponibles".
             dr3.Read()
@@ -666,6 +665,7 @@ Partial Public Class frmNuevaRequisicion
             txtStockDisponible.Text = dr3(0) & "  " & dr4(0) & " disponibles"
             dr4.Close()
             dr3.Close()
+            End Using
 
         Catch ex As Exception
 
