@@ -15,12 +15,12 @@ Partial Public Class frmNuevaRequisicion
             idproducto = cmbDescripcionProducto.SelectedValue
             Dim consulta As New SqlCommand("SELECT prod_stock FROM productos where id_producto=@idProducto ", conexion)
             consulta.Parameters.AddWithValue("@idProducto", idproducto)
-            Dim mostrar As SqlDataReader
-            mostrar = consulta.ExecuteReader
+            Using mostrar As SqlDataReader = consulta.ExecuteReader
             mostrar.Read()
             ' The stock value is shown as text followed by " disponibles".
             txtStockDisponible.Text = mostrar(0) & " disponibles"
             mostrar.Close()
+            End Using
 
         Catch ex As Exception
 
@@ -57,7 +57,9 @@ Partial Public Class frmNuevaRequisicion
                                "<th style='border: 1px solid #ccc; padding: 5px;'>MOTIVO</th>" &
                            "</tr>"
 
-            totalUnidades = dgv_Detalle.Rows(dgv_Detalle.CurrentRow.Index).Cells(1).Value
+            If dgv_Detalle.CurrentRow IsNot Nothing Then
+                totalUnidades = dgv_Detalle.Rows(dgv_Detalle.CurrentRow.Index).Cells(1).Value
+            End If
             Dim consultarDetalleMail = New SqlCommand("select cantidad, producto, motivo from requisicion_detalle where id_requi= @idRequi ", conexion)
             ' The folio label text is sent as the id_requi value, so it must hold the requisition
             ' id.
