@@ -80,9 +80,9 @@ Partial Public Class frmNuevaRequisicion
             Dim RutaArchivo2 As String = ""
 
             For Each file In selectedFiles
-                ' The server path uses only the file name, so two photos with the same name map to
-                ' the same path.
-                RutaArchivo2 = "/Requisiciones/FOTOS PRODUCTOS/" & $"{file.FileName}"
+                ' The server path prefixes the file name with the line id, so photos of different
+                ' lines do not share a path.
+                RutaArchivo2 = "/Requisiciones/FOTOS PRODUCTOS/" & $"{idRequiDetalle}_{file.FileName}"
                 Using command2 As New SqlCommand(insertQuery2, conexion)
                     command2.Parameters.AddWithValue("@IdDetalle", idRequiDetalle)
                     command2.Parameters.AddWithValue("@NombreArchivo", file.FileName)
@@ -92,14 +92,19 @@ Partial Public Class frmNuevaRequisicion
             Next
 
             ' Uploads run only after every Archivos_RequisicionDetalle row is written. A failed
-            ' upload is reported, the loop moves to the next file, and that file's row stays in
-            ' the table.
+            ' upload is reported, the loop moves to the next file, and that file's row is removed
+            ' from the table.
             For Each file In selectedFiles
-                RutaArchivo2 = "/Requisiciones/FOTOS PRODUCTOS/" & file.FileName
+                RutaArchivo2 = "/Requisiciones/FOTOS PRODUCTOS/" & idRequiDetalle & "_" & file.FileName
                 Try
                     Dim ftp As New FTP_Helper
                     ftp.SaveFile(file.FilePath, ConfigurationManager.AppSettings("FTPHost") & RutaArchivo2)
                 Catch ex As Exception
+                    Using command3 As New SqlCommand("DELETE FROM Archivos_RequisicionDetalle WHERE id_detalle = @IdDetalle AND ruta_archivo = @RutaArchivo", conexion)
+                        command3.Parameters.AddWithValue("@IdDetalle", idRequiDetalle)
+                        command3.Parameters.AddWithValue("@RutaArchivo", RutaArchivo2)
+                        command3.ExecuteNonQuery()
+                    End Using
                     MessageBox.Show("Ocurrió un error al guardar el archivo, favor de intentarlo mas tarde.")
                 End Try
             Next
@@ -202,28 +207,29 @@ Partial Public Class frmNuevaRequisicion
     Private Sub eliminar_detalle()
         Try
             ' CurrentRow is Nothing when no row is selected. That exception, like any database
-            ' error here, is swallowed with no message, and the grid row is not removed.
+            ' error here, is shown as a message, and the grid row is not removed.
             Dim index = dgv_Detalle.CurrentRow.Cells("ID").Value
             Dim eliminar_partida As New SqlCommand("DELETE from requisicion_detalle where id_detalle = @IdDetalle", conexion)
             eliminar_partida.Parameters.AddWithValue("@IdDetalle", index)
             Dim ExecuteEliminar As SqlDataReader = eliminar_partida.ExecuteReader
             ExecuteEliminar.Close()
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         End Try
     End Sub
 
     Private Sub eliminar_fechas()
         Try
-            ' Same silent handling as eliminar_detalle: a missing selection or failed delete shows
-            ' nothing.
+            ' Same handling as eliminar_detalle: a missing selection or failed delete is shown.
+            ' The line's dates row is keyed by id_requiDetalle, as guardar writes it.
             Dim index = dgv_Detalle.CurrentRow.Cells("ID").Value
-            Dim eliminar_partida As New SqlCommand("DELETE from fechas_requisicion where id_detalle = @IdDetalle", conexion)
+            Dim eliminar_partida As New SqlCommand("DELETE from fechas_requisicion where id_requiDetalle = @IdDetalle", conexion)
             eliminar_partida.Parameters.AddWithValue("@IdDetalle", index)
             Dim ExecuteEliminar As SqlDataReader = eliminar_partida.ExecuteReader
             ExecuteEliminar.Close()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -261,6 +267,7 @@ Partial Public Class frmNuevaRequisicion
                     ftp.SaveFile(OpenFileDialog1.FileName, ConfigurationManager.AppSettings("FTPHost") & larutilla)
                 Catch ex As Exception
                     MessageBox.Show("Ocurrio un error al guardar el archivo, favor de intentarlo mas tarde.")
+                    Exit Sub
                 End Try
 
                 'INSERTAR ARCHIVO EN BASE DE DATOS
@@ -268,8 +275,8 @@ Partial Public Class frmNuevaRequisicion
                 insertarArchivo.Parameters.AddWithValue("@NombreArchivo", nombreArchivo)
                 insertarArchivo.Parameters.AddWithValue("@RutaArchivo", larutilla)
                 insertarArchivo.Parameters.AddWithValue("@IdRequi", idRequi)
-                ' Runs even when the upload above failed, so the Archivos row can point to a file
-                ' that was never stored.
+                ' Runs only when the upload above succeeded, so the Archivos row points to a stored
+                ' file.
                 insertarArchivo.ExecuteNonQuery()
                 MsgBox(ConfigurationManager.AppSettings("FilePath") & larutilla)
             Else
@@ -282,8 +289,8 @@ Partial Public Class frmNuevaRequisicion
 
 
     ''' <summary>
-    ''' Each command commits on its own, with no transaction and no Try. If a later step throws, the
-    ''' header and line updates already run stay saved.
+    ''' The header, line and date writes run in one transaction. If a step throws, the writes
+    ''' already run are rolled back.
     ''' </summary>
     Private Sub guardar_requisicionDirectaCompras()
 
@@ -330,6 +337,14 @@ Partial Public Class frmNuevaRequisicion
             actualizarRequi.Parameters.AddWithValue("@Observacion", txtObservaciones.Text)
 
         End If
+        ' Its own connection: with MARS, SQL Server refuses a transaction while any reader is still open
+        ' on the shared conexion.
+        Using conexionGuardar As New SqlConnection(ConfigurationManager.ConnectionStrings("REQUISDb").ConnectionString)
+        conexionGuardar.Open()
+        Dim transaccion As SqlTransaction = conexionGuardar.BeginTransaction()
+        Try
+        actualizarRequi.Connection = conexionGuardar
+        actualizarRequi.Transaction = transaccion
         actualizarRequi.ExecuteNonQuery()
 
         'ACTUALIZAR REQUISICION DETALLE
@@ -341,6 +356,8 @@ Partial Public Class frmNuevaRequisicion
         WHERE id_requi = @Folio ", conexion)
         actualizarRequiDetalle.Parameters.AddWithValue("@IdPrioridad", cbPrioridad.SelectedValue)
         actualizarRequiDetalle.Parameters.AddWithValue("@Folio", lblFolio.Text)
+        actualizarRequiDetalle.Connection = conexionGuardar
+        actualizarRequiDetalle.Transaction = transaccion
         actualizarRequiDetalle.ExecuteNonQuery()
 
         'INSERTAR EN FECHA REQUISICION
@@ -348,6 +365,8 @@ Partial Public Class frmNuevaRequisicion
         VALUES (@Folio, @Fecha, @Fecha, @Fecha)", conexion)
         InsertarFechaRequi.Parameters.AddWithValue("@Folio", lblFolio.Text)
         InsertarFechaRequi.Parameters.AddWithValue("@Fecha", fecha1)
+        InsertarFechaRequi.Connection = conexionGuardar
+        InsertarFechaRequi.Transaction = transaccion
         InsertarFechaRequi.ExecuteNonQuery()
 
 
@@ -359,8 +378,16 @@ Partial Public Class frmNuevaRequisicion
             Dim InsertarFechaRequiDetalle As New SqlCommand("INSERT INTO fechas_requisicion (id_requiDetalle, fecha_emision, fecha_revision ) VALUES (@IdDetalle, @Fecha, @Fecha)", conexion)
             InsertarFechaRequiDetalle.Parameters.AddWithValue("@IdDetalle", idDetalle)
             InsertarFechaRequiDetalle.Parameters.AddWithValue("@Fecha", fecha1)
+            InsertarFechaRequiDetalle.Connection = conexionGuardar
+            InsertarFechaRequiDetalle.Transaction = transaccion
             InsertarFechaRequiDetalle.ExecuteNonQuery()
         Next
+        transaccion.Commit()
+        Catch
+            transaccion.Rollback()
+            Throw
+        End Try
+        End Using
 
         ' The email goes out only after every write has succeeded. A send failure is shown inside
         ' enviarCorreo_autorizacion and does not stop the form closing below.
@@ -479,7 +506,7 @@ Partial Public Class frmNuevaRequisicion
                     Dim motivo As String = readerDetalle("motivo")
 
                     ' Ejecutar la consulta para obtener el nombre del producto y su tipo
-                    Using commandProducto As New SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos INNER JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", conexion)
+                    Using commandProducto As New SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos LEFT JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", conexion)
                         commandProducto.Parameters.AddWithValue("@idProducto", idProducto)
 
                         Using readerProducto As SqlDataReader = commandProducto.ExecuteReader()
@@ -536,6 +563,9 @@ Partial Public Class frmNuevaRequisicion
             MessageBox.Show("Su mensaje de correo ha sido enviado.", "Correo enviado", MessageBoxButton.OK)
         Catch ex As Exception
             MessageBox.Show($"Error al enviar el correo: {ex.Message}", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+        Finally
+            correoAutorizo.Dispose()
+            smtpClient.Dispose()
         End Try
 
     End Sub
