@@ -155,7 +155,7 @@ Public Class frmRecepcionPedido
         Dim CmdDetallesAbiertas As SqlClient.SqlCommand
         CmdDetallesAbiertas = New SqlClient.SqlCommand("select id_detalle, cantidad, producto, precio_unitario, cantidad_recibida from requisicion_detalle where id_listaCompra= @idListaCompra ", conexion)
         CmdDetallesAbiertas.Parameters.AddWithValue("@idListaCompra", IId_ListaCompra)
-        Dim DtrDetallesAbiertas As SqlClient.SqlDataReader = CmdDetallesAbiertas.ExecuteReader()
+        Using DtrDetallesAbiertas As SqlClient.SqlDataReader = CmdDetallesAbiertas.ExecuteReader()
         While DtrDetallesAbiertas.Read
             partidaId = DtrDetallesAbiertas.Item(0)
             cantidadSolicitud = DtrDetallesAbiertas.Item(1)
@@ -170,7 +170,7 @@ Public Class frmRecepcionPedido
             ' This reader opens while DtrDetallesAbiertas is still reading on the same connection.
             ' SqlClient allows that only with MultipleActiveResultSets in the connection string,
             ' and the same holds for the copies of this loop below.
-            Dim dtr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+            Using dtr As SqlClient.SqlDataReader = cmd.ExecuteReader()
             ' Read's result is not checked, so a product id with no productos/unidades match
             ' throws on Item(0).
             dtr.Read()
@@ -185,9 +185,9 @@ Public Class frmRecepcionPedido
             ' zeros: 1234.5 shows as $1,234.5 and 0 as just $. The last value lands in the button
             ' column, whose caption overrides it.
             DgvDetalle.Rows.Add(False, partidaId, cantidadEntrega & "/" & cantidadSolicitud, producto, unidad, imagenRuta, Format(precioUnitario, "$###,###,###.##"), imagenRuta)
-            dtr.Close()
+            End Using
         End While
-        DtrDetallesAbiertas.Close()
+        End Using
     End Sub
     ''' <summary>
     ''' Loads only the list IId_ListaCompraRecepcion. IId_ListaCompra is zeroed first and stays 0
@@ -209,7 +209,7 @@ Public Class frmRecepcionPedido
             Dim cmdListaCompra As SqlClient.SqlCommand
             cmdListaCompra = New SqlClient.SqlCommand("select id_ListaCompra, monto_total, estatus, PORCENTAJE FROM ListaCompra where id_ListaCompra= @idListaCompraRecepcion", conexion)
             cmdListaCompra.Parameters.AddWithValue("@idListaCompraRecepcion", IId_ListaCompraRecepcion)
-            Dim DtrListaCompra As SqlClient.SqlDataReader = cmdListaCompra.ExecuteReader()
+            Using DtrListaCompra As SqlClient.SqlDataReader = cmdListaCompra.ExecuteReader()
             While DtrListaCompra.Read
                 IId_ListaCompra = DtrListaCompra.Item(0)
                 ImporteFactura = DtrListaCompra.Item(1)
@@ -227,7 +227,7 @@ Public Class frmRecepcionPedido
                 Dim cmd As SqlClient.SqlCommand
                 cmd = New SqlClient.SqlCommand("select ProviderName, fecha_entrega from archivos ARCH INNER JOIN [BD_RenveMex].[dbo].[UTIL_Provider] AS PROV ON ARCH.ID_PROVEEDOR=PROV.Provider_ID  where ID_LISTACOMPRA= @idListaCompra and opc_principal=1 AND id_tipoArchivo=1", conexion)
                 cmd.Parameters.AddWithValue("@idListaCompra", IId_ListaCompra)
-                Dim dtr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                Using dtr As SqlClient.SqlDataReader = cmd.ExecuteReader()
                 ' Provider and due date come from the list's principal type-1 file. With several
                 ' rows the last one read wins; with none the defaults stay.
                 While dtr.Read()
@@ -240,7 +240,7 @@ Public Class frmRecepcionPedido
                     NombreProveedor = dtr.Item(0)
 
                 End While
-                dtr.Close()
+                End Using
 
                 contador += 1
                 If estad = "COMPLETA" Then
@@ -256,7 +256,7 @@ Public Class frmRecepcionPedido
                 ImporteFactura = 0
                 FechaEntrega = "NO ASIGNADO"
             End While
-            DtrListaCompra.Close()
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -282,7 +282,7 @@ Public Class frmRecepcionPedido
         Dim cmd As SqlClient.SqlCommand
         cmd = New SqlClient.SqlCommand("select id_archivo, id_tipoArchivo, nombre_archivo, ruta_archivo, id_proveedor, importe, id_ListaCompra from Archivos where id_requi= @idRequi and id_tipoArchivo='2'", conexion)
         cmd.Parameters.AddWithValue("@idRequi", idRequi)
-        Dim dtr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+        Using dtr As SqlClient.SqlDataReader = cmd.ExecuteReader()
         While dtr.Read()
             contador = dtr.Item(0)
             IDTipoArchivo = dtr.Item(1)
@@ -295,22 +295,22 @@ Public Class frmRecepcionPedido
             Dim cmd2 As SqlClient.SqlCommand
             cmd2 = New SqlClient.SqlCommand("select ProviderName from [BD_RenveMex].[dbo].[UTIL_Provider] where Provider_ID= @idProveedor", conexion)
             cmd2.Parameters.AddWithValue("@idProveedor", IDProveedor)
-            Dim dtr2 As SqlClient.SqlDataReader = cmd2.ExecuteReader()
+            Using dtr2 As SqlClient.SqlDataReader = cmd2.ExecuteReader()
             dtr2.Read()
             NomProveedor = dtr2.Item(0)
-            dtr2.Close()
+            End Using
 
             Dim cmd3 As SqlClient.SqlCommand
             cmd3 = New SqlClient.SqlCommand("select tipo_archivo from TipoArchivo where id_tipoARchivo=@idTipoArchivo", conexion)
             cmd3.Parameters.AddWithValue("@idTipoArchivo", IDTipoArchivo)
-            Dim dtr3 As SqlClient.SqlDataReader = cmd3.ExecuteReader()
+            Using dtr3 As SqlClient.SqlDataReader = cmd3.ExecuteReader()
             dtr3.Read()
             TipoArchivo = dtr3.Item(0)
-            dtr3.Close()
+            End Using
 
-            dgv_Archivos.Rows.Add(contador, TipoArchivo, NomArchivo, NomProveedor, NombreFactura, Format(Importe, "$ ###,###,###.##"), IDListaCompra)
+            dgv_Archivos.Rows.Add(contador, TipoArchivo, NomArchivo, "0", Format(Importe, "$ ###,###,###.##"), NombreFactura)
         End While
-        dtr.Close()
+        End Using
     End Sub
 
     ''' <summary>
@@ -491,7 +491,7 @@ Public Class frmRecepcionPedido
             Dim CmdDetallesAbiertas As SqlClient.SqlCommand
             CmdDetallesAbiertas = New SqlClient.SqlCommand("select id_detalle, cantidad, producto, precio_unitario, cantidad_recibida from requisicion_detalle where id_listaCompra= @idListaCompra ", conexion)
             CmdDetallesAbiertas.Parameters.AddWithValue("@idListaCompra", IId_ListaCompra)
-            Dim DtrDetallesAbiertas As SqlClient.SqlDataReader = CmdDetallesAbiertas.ExecuteReader()
+            Using DtrDetallesAbiertas As SqlClient.SqlDataReader = CmdDetallesAbiertas.ExecuteReader()
             While DtrDetallesAbiertas.Read
                 partidaId = DtrDetallesAbiertas.Item(0)
                 cantidadSolicitud = DtrDetallesAbiertas.Item(1)
@@ -501,7 +501,7 @@ Public Class frmRecepcionPedido
                 Dim cmd As SqlClient.SqlCommand
                 cmd = New SqlClient.SqlCommand("Select prod_nombre, UNIDAD_TIPO, prod_foto from productos INNER JOIN unidades  ON  productos.id_unidad=unidades.id_unidad where id_producto=@idProducto", conexion)
                 cmd.Parameters.AddWithValue("@idProducto", idRequiDetalle)
-                Dim dtr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                Using dtr As SqlClient.SqlDataReader = cmd.ExecuteReader()
                 dtr.Read()
                 producto = dtr.Item(0)
                 unidad = dtr.Item(1)
@@ -511,9 +511,9 @@ Public Class frmRecepcionPedido
                 End If
 
                 DgvDetalle.Rows.Add(False, partidaId, cantidadEntrega & "/" & cantidadSolicitud, producto, unidad, imagenRuta, Format(precioUnitario, "$###,###,###.##"), imagenRuta)
-                dtr.Close()
+                End Using
             End While
-            DtrDetallesAbiertas.Close()
+            End Using
             ' Unlike validarEntregaCompleta there is no estatus filter, so a closed list at 100
             ' also disables Button3. Nothing in this method re-enables it.
             Dim sqlSelect = "SELECT porcentaje FROM ListaCompra WHERE id_ListaCompra = @id_ListaCompra"
@@ -583,7 +583,7 @@ Public Class frmRecepcionPedido
             Dim CmdDetallesAbiertas As SqlClient.SqlCommand
             CmdDetallesAbiertas = New SqlClient.SqlCommand("select id_detalle, cantidad, producto, precio_unitario, cantidad_recibida from requisicion_detalle where id_listaCompra= @idListaCompra ", conexion)
             CmdDetallesAbiertas.Parameters.AddWithValue("@idListaCompra", IId_ListaCompra)
-            Dim DtrDetallesAbiertas As SqlClient.SqlDataReader = CmdDetallesAbiertas.ExecuteReader()
+            Using DtrDetallesAbiertas As SqlClient.SqlDataReader = CmdDetallesAbiertas.ExecuteReader()
             While DtrDetallesAbiertas.Read
 
                 partidaId = DtrDetallesAbiertas.Item(0)
@@ -595,7 +595,7 @@ Public Class frmRecepcionPedido
                 Dim cmd As SqlClient.SqlCommand
                 cmd = New SqlClient.SqlCommand("Select prod_nombre, UNIDAD_TIPO, prod_foto from productos INNER JOIN unidades  ON  productos.id_unidad=unidades.id_unidad where id_producto=@idProducto", conexion)
                 cmd.Parameters.AddWithValue("@idProducto", idRequiDetalle)
-                Dim dtr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                Using dtr As SqlClient.SqlDataReader = cmd.ExecuteReader()
                 dtr.Read()
                 producto = dtr.Item(0)
                 unidad = dtr.Item(1)
@@ -603,9 +603,9 @@ Public Class frmRecepcionPedido
 
                 DgvDetalle.Rows.Add(False, partidaId, cantidadEntrega & "/" & cantidadSolicitud, producto, unidad, imagenRuta, Format(precioUnitario, "$###,###,###.##"), imagenRuta)
 
-                dtr.Close()
+                End Using
             End While
-            DtrDetallesAbiertas.Close()
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -621,7 +621,7 @@ Public Class frmRecepcionPedido
             Return
         End If
 
-        Dim row = dgvListaCompra.CurrentRow
+        Dim row = dgvListaCompra.Rows(e.RowIndex)
 
         If row.IsNewRow Then Return
 
@@ -644,19 +644,21 @@ Public Class frmRecepcionPedido
             ' 45% gives 90 px. Negative values fall into the Else branch.
             Bounds.Width = Bounds.Width * Val / 100
             If Bounds.Width > 0 Then
-                ' The colour is picked from the bar's pixel width, not from the percentage. At
-                ' 80%, a 150-px cell (120 px) draws green, but a 100-px cell (80 px) draws red.
-                Dim lgb = New LinearGradientBrush(Bounds, Color.WhiteSmoke, If(Bounds.Width < 90, Color.Red, Color.Green), 90!)
-                e.Graphics.FillRectangle(Brushes.WhiteSmoke, e.CellBounds)
-                e.Graphics.FillRectangle(lgb, Bounds)
+                ' The colour is picked from the percentage: below 90% draws red, otherwise green,
+                ' whatever the cell width.
+                Using lgb = New LinearGradientBrush(Bounds, Color.WhiteSmoke, If(Val < 90, Color.Red, Color.Green), 90!)
+                    e.Graphics.FillRectangle(Brushes.WhiteSmoke, e.CellBounds)
+                    e.Graphics.FillRectangle(lgb, Bounds)
+                End Using
 
             Else
                 ' LinearGradientBrush throws on a zero-width rectangle, so 0% or less draws a 1-px
                 ' red sliver instead.
                 Bounds.Width = 1
-                Dim lgb = New LinearGradientBrush(Bounds, Color.WhiteSmoke, If(Bounds.Width < 90, Color.Red, Color.Green), 90!)
-                e.Graphics.FillRectangle(Brushes.WhiteSmoke, e.CellBounds)
-                e.Graphics.FillRectangle(lgb, Bounds)
+                Using lgb = New LinearGradientBrush(Bounds, Color.WhiteSmoke, If(Bounds.Width < 90, Color.Red, Color.Green), 90!)
+                    e.Graphics.FillRectangle(Brushes.WhiteSmoke, e.CellBounds)
+                    e.Graphics.FillRectangle(lgb, Bounds)
+                End Using
 
             End If
 
@@ -838,7 +840,7 @@ Public Class frmRecepcionPedido
             cmdBorrar.ExecuteNonQuery()
 
             'BORRAR ARCHIVO
-            rutaArchivo = dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells(4).Value
+            rutaArchivo = dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells("RUTA").Value
             If IO.File.Exists(rutaArchivo) Then
                 ' Borrar el archivo
                 System.IO.File.Delete(rutaArchivo)
