@@ -172,6 +172,7 @@ Partial Public Class frmRecepcionPedido
         ' The outer reader stays open while comando2 runs on the same connection for each line.
         ' SqlClient allows this only when the connection has multiple active result sets enabled.
         Resultado = comando.ExecuteReader()
+        Using Resultado
 
         While Resultado.Read()
             i_iddetalle = Resultado(0)
@@ -188,6 +189,7 @@ Partial Public Class frmRecepcionPedido
             comando2.Parameters.AddWithValue("@id_producto", i_producto)
             Dim Resultado2 As SqlClient.SqlDataReader
             Resultado2 = comando2.ExecuteReader()
+            Using Resultado2
 
             ' The INNER JOIN means a product with no matching unit row returns no row here, and
             ' the column reads below then throw, ending the load.
@@ -203,8 +205,10 @@ Partial Public Class frmRecepcionPedido
             ' whose cells still show 'Insertar'.
             DgvDetalle.Rows.Add(False, i_iddetalle, i_cant_recibida & "/" & i_cantidad, S_NombreProducto, S_UnidadManejo, S_NombreImagen, Format(i_precio_unitario, "$###,###,###.##"), S_NombreImagen)
             Resultado2.Close()
+            End Using
         End While
         Resultado.Close()
+        End Using
 
 
     End Sub
@@ -239,6 +243,7 @@ Partial Public Class frmRecepcionPedido
             Dim Resultado2 As SqlClient.SqlDataReader
 
             Resultado2 = comando2.ExecuteReader()
+            Using Resultado2
             While Resultado2.Read()
                 IId_ListaCompra = Resultado2(0)
                 dmontoTotal = Resultado2(1)
@@ -265,6 +270,7 @@ Partial Public Class frmRecepcionPedido
                 comando3.Parameters.AddWithValue("@id_ListaCompra", IId_ListaCompra)
                 Dim resultado3 As SqlClient.SqlDataReader
                 resultado3 = comando3.ExecuteReader()
+                Using resultado3
                 While resultado3.Read()
                     proveedor = resultado3(0)
                     fechaEntrega = resultado3(1)
@@ -273,6 +279,7 @@ Partial Public Class frmRecepcionPedido
                     fechaEstimada = DateDiff(DateInterval.Day, Today(), resultado3(1))
                 End While
                 resultado3.Close()
+                End Using
 
                 Icontador = Icontador + 1
                 ' A completed order shows this text instead of a day count.
@@ -289,6 +296,7 @@ Partial Public Class frmRecepcionPedido
                 fechaEntrega = "NO ASIGNADO"
             End While
             Resultado2.Close()
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -317,6 +325,7 @@ Partial Public Class frmRecepcionPedido
         comando.Parameters.AddWithValue("@id_requi", idRequi)
         Dim Resultado As SqlClient.SqlDataReader
         Resultado = comando.ExecuteReader()
+        Using Resultado
 
         While Resultado.Read()
 
@@ -332,26 +341,31 @@ Partial Public Class frmRecepcionPedido
             comando2.Parameters.AddWithValue("@Provider_ID", Id_proveedor)
             Dim Resultado2 As SqlClient.SqlDataReader
             Resultado2 = comando2.ExecuteReader()
+            Using Resultado2
 
             Resultado2.Read()
             s_NombreProveedor = Resultado2(0)
             Resultado2.Close()
+            End Using
 
             comando2 = New SqlClient.SqlCommand("select tipo_archivo from TipoArchivo where id_tipoARchivo=@id_tipoArchivo", conexion)
             comando2.Parameters.AddWithValue("@id_tipoArchivo", id_tipoRchivo)
             Resultado2 = comando2.ExecuteReader()
+            Using Resultado2
 
             Resultado2.Read()
             stipoArchivo = Resultado2(0)
             Resultado2.Close()
+            End Using
 
             ' Values go in by position. Here the provider name lands in the CANTIDAD column and
-            ' the path lands in column 4, which is the cell Button5_Click reads as the path to
-            ' delete.
-            dgv_Archivos.Rows.Add(Iid_Archivo, stipoArchivo, sNombreArchivo, s_NombreProveedor, s_rutaArchivo, Format(d_importe, "$ ###,###,###.##"), i_ListaCompra)
+            ' the path lands in the RUTA column, which is the cell Button5_Click reads as the path
+            ' to delete.
+            dgv_Archivos.Rows.Add(Iid_Archivo, stipoArchivo, sNombreArchivo, s_NombreProveedor, Format(d_importe, "$ ###,###,###.##"), s_rutaArchivo)
         End While
 
         Resultado.Close()
+        End Using
 
 
     End Sub
@@ -599,6 +613,7 @@ Partial Public Class frmRecepcionPedido
 
             Dim Resultado As SqlClient.SqlDataReader
             Resultado = comando.ExecuteReader()
+            Using Resultado
 
             While Resultado.Read()
                 iddetalle = Resultado(0)
@@ -615,6 +630,7 @@ Partial Public Class frmRecepcionPedido
 
                 Dim Resultado2 As SqlClient.SqlDataReader
                 Resultado2 = comando2.ExecuteReader()
+                Using Resultado2
 
                 Resultado2.Read()
                 nombreProducto = Resultado2(0)
@@ -625,8 +641,10 @@ Partial Public Class frmRecepcionPedido
                 End If
                 DgvDetalle.Rows.Add(False, iddetalle, cant_recibida & "/" & cantidad, nombreProducto, unidadManejo, nombreImagen, Format(precio_unitario, "$###,###,###.##"), nombreImagen)
                 Resultado2.Close()
+                End Using
             End While
             Resultado.Close()
+            End Using
 
             ' This read has no estatus filter, unlike validarEntregaCompleta, so a closed order at
             ' 100 also disables Button3 here.
@@ -722,6 +740,7 @@ Partial Public Class frmRecepcionPedido
 
             Dim Resultado As SqlClient.SqlDataReader
             Resultado = comando.ExecuteReader()
+            Using Resultado
 
             While Resultado.Read()
                 iddetalle = Resultado(0)
@@ -738,6 +757,7 @@ Partial Public Class frmRecepcionPedido
 
                 Dim Resultado2 As SqlClient.SqlDataReader
                 Resultado2 = comando2.ExecuteReader()
+                Using Resultado2
 
                 Resultado2.Read()
                 nombreProducto = Resultado2(0)
@@ -745,8 +765,10 @@ Partial Public Class frmRecepcionPedido
                 nombreImagen = ConfigurationManager.AppSettings("FilePath") & Resultado2(2)
                 DgvDetalle.Rows.Add(False, iddetalle, cant_recibida & "/" & cantidad, nombreProducto, unidadManejo, nombreImagen, Format(precio_unitario, "$###,###,###.##"), nombreImagen)
                 Resultado2.Close()
+                End Using
             End While
             Resultado.Close()
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -761,7 +783,7 @@ Partial Public Class frmRecepcionPedido
     Private Sub dgvListaCompra_CellPainting(sender As Object, e As DataGridViewCellPaintingEventArgs) Handles dgvListaCompra.CellPainting
         If e.RowIndex < 0 Then Return
         If e.ColumnIndex < 0 Then Return
-        Dim row As DataGridViewRow = dgvListaCompra.CurrentRow
+        Dim row As DataGridViewRow = dgvListaCompra.Rows(e.RowIndex)
         If row.IsNewRow Then Return
 
         If dgvListaCompra.Columns(e.ColumnIndex).Name = "pct" Then
@@ -777,10 +799,9 @@ Partial Public Class frmRecepcionPedido
             rect.Width = (rect.Width * scale) / 100
             Dim br As LinearGradientBrush
             If rect.Width > 0 Then
-                ' The end color depends on the bar's pixel width, not on the percentage. The
-                ' 90-pixel bar above ends green, while 40 percent of the same cell (80 pixels)
-                ' ends red. The same percentage can change color when the column is resized.
-                br = New LinearGradientBrush(rect, Color.WhiteSmoke, If(rect.Width < 90, Color.Red, Color.Green), 90.0F)
+                ' The end color depends on the percentage: below 90 percent the bar ends red,
+                ' otherwise green, whatever the column width.
+                br = New LinearGradientBrush(rect, Color.WhiteSmoke, If(scale < 90, Color.Red, Color.Green), 90.0F)
                 e.Graphics.FillRectangle(Brushes.WhiteSmoke, e.CellBounds)
                 e.Graphics.FillRectangle(br, rect)
             Else
@@ -791,6 +812,7 @@ Partial Public Class frmRecepcionPedido
                 e.Graphics.FillRectangle(Brushes.WhiteSmoke, e.CellBounds)
                 e.Graphics.FillRectangle(br, rect)
             End If
+            br.Dispose()
             ' CInt uses banker's rounding, so 45.5 shows as 46 and 44.5 as 44.
             e.Graphics.DrawString(CInt(scale).ToString() + "%", Me.Font, Brushes.Black, e.CellBounds, m_sf)
 
@@ -1014,10 +1036,9 @@ Partial Public Class frmRecepcionPedido
             Dim ComandoEliminar As New SqlClient.SqlCommand("delete archivos WHERE id_archivo = @id_archivo ", conexion)
             ComandoEliminar.Parameters.AddWithValue("@id_archivo", i_idArchivo)
             ComandoEliminar.ExecuteNonQuery()
-            ' Cell 4 is read as the path. cargar_dgvArchivos puts the file path there, while
-            ' llenar_ArchivosAdjuntos puts the amount there. A path that does not exist on disk is
-            ' skipped without a message.
-            s_rutaArchivo = dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells(4).Value
+            ' The path is read from the 'RUTA' cell, where both loaders put it. A path that does not
+            ' exist on disk is skipped without a message.
+            s_rutaArchivo = dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells("RUTA").Value
             If System.IO.File.Exists(s_rutaArchivo) Then
                 ' Eliminar el archivo
                 System.IO.File.Delete(s_rutaArchivo)
@@ -1224,6 +1245,7 @@ Partial Public Class frmRecepcionPedido
             Dim materialCount As Integer = 0
             Dim partidasCount As Integer = 0
 
+            Using Resultado
             If Resultado.Read() Then
                 ' Inicializar variables con los valores obtenidos de la consulta
                 If Not IsDBNull(Resultado("IsCompraSyncContpaq")) Then
@@ -1236,6 +1258,7 @@ Partial Public Class frmRecepcionPedido
                     partidasCount = Convert.ToInt32(Resultado("PartidasCount"))
                 End If
             End If
+            End Using
 
             ' Verificar si no se ha sincronizado con Contpaq y si el material corresponde a las partidas
             If Not isCompraSyncContpaq And (materialCount - partidasCount) = 0 Then
