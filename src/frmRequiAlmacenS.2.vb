@@ -33,9 +33,12 @@ Public Class frmRequiAlmacenS
             ' This reader opens while dr is still open on the same connection, which SqlClient
             ' allows only when MultipleActiveResultSets is enabled.
             dr2 = comando2.ExecuteReader
-            dr2.Read()
-            'Agregar estos valores al grid
-            dgv_Detalle.Rows.Add(dr(0), dr(1), dr2(0), dr(3), ConfigurationManager.AppSettings("FilePath") & dr2(1))
+            If dr2.Read() Then
+                'Agregar estos valores al grid
+                dgv_Detalle.Rows.Add(dr(0), dr(1), dr2(0), dr(3), ConfigurationManager.AppSettings("FilePath") & dr2(1))
+            Else
+                dgv_Detalle.Rows.Add(dr(0), dr(1), "", dr(3))
+            End If
             dr2.Close()
 
         End While
@@ -83,25 +86,31 @@ Public Class frmRequiAlmacenS
         Try
             Dim comando3 As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             comando3.Parameters.AddWithValue("@idRequi", CStr(idRequi))
-            Dim dr3 As SqlDataReader = comando3.ExecuteReader
-            dr3.Read()
+            Using dr3 As SqlDataReader = comando3.ExecuteReader
+            If dr3.Read() Then
             If Not dr3.IsDBNull(0) AndAlso Not String.IsNullOrWhiteSpace(dr3(0)) Then
                 pctFirmaAutori.ImageLocation = ConfigurationManager.AppSettings("FilePath") & dr3(0)
             End If
 
             txtAutorizante.Text = dr3(1)
             lblAutoriza.Text = dr3(1)
+            End If
             dr3.Close()
+            End Using
 
             Dim comando4 As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_validacion = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             comando4.Parameters.AddWithValue("@idRequi", CStr(idRequi))
-            Dim dr4 As SqlDataReader = comando4.ExecuteReader
+            Using dr4 As SqlDataReader = comando4.ExecuteReader
 
-            dr4.Read()
-            pctFirmaCompra.ImageLocation = $"{ConfigurationManager.AppSettings("FilePath")}{dr4(0).ToString()}"
+            If dr4.Read() Then
+            If Not dr4.IsDBNull(0) AndAlso Not String.IsNullOrWhiteSpace(dr4(0)) Then
+                pctFirmaCompra.ImageLocation = $"{ConfigurationManager.AppSettings("FilePath")}{dr4(0).ToString()}"
+            End If
             txtValida.Text = dr4(1)
             lblCompras.Text = dr4(1)
+            End If
             dr4.Close()
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
