@@ -38,7 +38,7 @@ Public Class frmRequiAlmacenS
         cmd.Parameters.AddWithValue("@idRequi", idRequi)
 
         Dim cmdPro As SqlCommand
-        Dim dr = cmd.ExecuteReader()
+        Using dr As SqlDataReader = cmd.ExecuteReader()
         Dim drPro As SqlDataReader
 
 
@@ -50,15 +50,19 @@ Public Class frmRequiAlmacenS
             cmdPro = New SqlCommand("Select prod_nombre, prod_foto from productos where id_producto=@idProducto", conexion)
             cmdPro.Parameters.AddWithValue("@idProducto", dr(2))
             drPro = cmdPro.ExecuteReader()
-            drPro.Read()
+            Using drPro
+            If drPro.Read() Then
 
             ' The PRODUCTO cell gets prod_nombre from productos, not the raw producto value from
             ' requisicion_detalle.
             dgv_Detalle.Rows.Add(dr(0), dr(1), drPro(0), dr(3), ConfigurationManager.AppSettings("FilePath") & drPro(1))
-            drPro.Close()
+            Else
+                dgv_Detalle.Rows.Add(dr(0), dr(1), "", dr(3))
+            End If
+            End Using
         End While
 
-        dr.Close()
+        End Using
 
     End Sub
 
@@ -108,8 +112,8 @@ Public Class frmRequiAlmacenS
         Try
             Dim cmdAutoriza As SqlCommand = New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             cmdAutoriza.Parameters.AddWithValue("@idRequi", idRequi)
-            Dim drAutoriza As SqlDataReader = cmdAutoriza.ExecuteReader
-            drAutoriza.Read()
+            Using drAutoriza As SqlDataReader = cmdAutoriza.ExecuteReader
+            If drAutoriza.Read() Then
 
             ' Same null and blank check as the requester's signature; when it fails,
             ' pctFirmaAutori is left untouched.
@@ -121,19 +125,23 @@ Public Class frmRequiAlmacenS
 
             txtAutorizante.Text = drAutoriza(1)
             lblAutoriza.Text = drAutoriza(1)
+            End If
 
-            drAutoriza.Close()
+            End Using
 
             'VALIDACION COMPRAS
             Dim cmdCompra As SqlCommand = New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_validacion = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             cmdCompra.Parameters.AddWithValue("@idRequi", idRequi)
-            Dim dr As SqlDataReader = cmdCompra.ExecuteReader
-            dr.Read()
-            pctFirmaCompra.ImageLocation = $"{ConfigurationManager.AppSettings("FilePath")}{dr(0).ToString}"
+            Using dr As SqlDataReader = cmdCompra.ExecuteReader
+            If dr.Read() Then
+            If Not dr.IsDBNull(0) AndAlso Not String.IsNullOrWhiteSpace(dr(0)) Then
+                pctFirmaCompra.ImageLocation = $"{ConfigurationManager.AppSettings("FilePath")}{dr(0).ToString}"
+            End If
             txtValida.Text = dr(1)
             lblCompras.Text = dr(1)
+            End If
 
-            dr.Close()
+            End Using
 
 
         Catch ex As Exception
