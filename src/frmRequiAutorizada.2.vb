@@ -31,7 +31,7 @@ Public Class frmRequiAutorizada
             Dim dr2 As SqlDataReader
             dr2 = tomarnombre.ExecuteReader
             dr2.Read()
-            dgv_Detalle.Rows.Add(dr(0), dr(1), dr2(0), dr(3))
+            dgv_Detalle.Rows.Add(dr(0), dr(1), If(dr2.HasRows, dr2(0), DBNull.Value), dr(3))
             dr2.Close()
         End While
         dr.Close()
@@ -42,7 +42,7 @@ Public Class frmRequiAutorizada
     ''' </summary>
     Private Sub CARGAR_REQUISICION()
         '--------- CARGA LOS DATOS GENERALES DE LA REQUISICION
-        Dim REQUISICION_DETALLE As New SqlCommand("select fecha_emision, observacion_solicita, id_usuario, observacion_autoriza, fecha_revision, monto_aprobado, fecha_autorizacion FROM REQUISICION INNER JOIN fechas_requisicion on requisicion.id_requi= fechas_requisicion.id_requi  WHERE requisicion.id_requi=@idRequi ", conexion)
+        Dim REQUISICION_DETALLE As New SqlCommand("select fecha_emision, observacion_solicita, id_usuario, observacion_autoriza, fecha_revision, monto_aprobado, fecha_autorizacion FROM REQUISICION LEFT JOIN fechas_requisicion on requisicion.id_requi= fechas_requisicion.id_requi  WHERE requisicion.id_requi=@idRequi ", conexion)
         REQUISICION_DETALLE.Parameters.AddWithValue("@idRequi", idRequi)
         Dim dr As SqlDataReader = REQUISICION_DETALLE.ExecuteReader
         dr.Read()
@@ -56,14 +56,14 @@ Public Class frmRequiAutorizada
         If dr.Item(6) IsNot DBNull.Value Then
             lblFechaAutoriza.Text = Format(dr.Item(6), "dd/MM/yyyy HH:mm:ss")
         End If
-        txtObservacionesS.Text = dr.Item(1)
+        txtObservacionesS.Text = dr.Item(1).ToString()
         usuarioRequi = dr.Item(2)
         dr.Close()
         '------DATOS DEL USUARIO QUE LA REALIZO
         Dim USER_REQUI As New SqlCommand("SELECT NOMBRE_DEPARTAMENTO, FIRMA_USUARIO, nombre_completo FROM Usuarios INNER JOIN Departamento ON usuarios.id_departamento = Departamento.id_departamento where id_usuario=@idUsuario ", conexion)
         USER_REQUI.Parameters.AddWithValue("@idUsuario", usuarioRequi)
         Dim dr2 As SqlDataReader = USER_REQUI.ExecuteReader
-        dr2.Read()
+        If dr2.Read() Then
         lblDepartamento.Text = dr2.Item(0)
 
         If Not dr2.IsDBNull(1) AndAlso Not String.IsNullOrWhiteSpace(dr2.Item(1)) Then
@@ -75,9 +75,11 @@ Public Class frmRequiAutorizada
 
 
         lblSolicita.Text = dr2.Item(2)
+        End If
         dr2.Close()
     End Sub
     Private Sub obtener_FirmaAutorizante()
+        Dim dr As SqlDataReader = Nothing
         Try
             ''----FIRMA USUARIO---'
             Dim FIRMA_USER As New SqlCommand("SELECT  U.FIRMA_USUARIO, U.nombre_completo, UC.firma_usuario, UC.nombre_completo FROM requisicion R
@@ -85,7 +87,7 @@ Public Class frmRequiAutorizada
                                             LEFT JOIN Usuarios UC ON UC.id_usuario = R.IdUserAuthCompras  WHERE id_requi=@idRequi", conexion)
             FIRMA_USER.Parameters.AddWithValue("@idRequi", idRequi)
 
-            Dim dr As SqlDataReader = FIRMA_USER.ExecuteReader
+            dr = FIRMA_USER.ExecuteReader
 
             dr.Read()
 
@@ -108,6 +110,7 @@ Public Class frmRequiAutorizada
             ''----FIRMA USUARIO---'
             dr.Close()
         Catch ex As Exception
+            If dr IsNot Nothing Then dr.Close()
             MessageBox.Show(ex.Message)
         End Try
 
