@@ -33,9 +33,9 @@ Public Class frmRequiAutorizadaV
         dr.Close()
     End Sub
     Private Sub CARGAR_REQUISICION()
+        Dim dr As SqlDataReader = Nothing
         Try
             Dim comando As SqlCommand
-            Dim dr As SqlDataReader
 
             lblFechaSolic.Text = "PENDIENTE"
             lblFechaRevi.Text = "PENDIENTE"
@@ -62,7 +62,7 @@ Public Class frmRequiAutorizadaV
                 lblFechaAutoriza.Text = Format(dr(8), "dd/MM/yyyy HH:mm:ss")
             End If
             'SOLICITANTE 
-            txtObservacionesS.Text = dr(1)
+            txtObservacionesS.Text = dr(1).ToString()
             usuarioRequi = dr(2)
             'MONTO ESTIMADO 
             lblMontoEstimado.Text = Format(dr(5), "$ ###,###")
@@ -84,6 +84,8 @@ Public Class frmRequiAutorizadaV
             dr.Close()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
         End Try
     End Sub
 
@@ -100,9 +102,9 @@ Public Class frmRequiAutorizadaV
     End Sub
 
     Private Sub obtener_FirmaAutorizante()
+        Dim dr As SqlDataReader = Nothing
         Try
             Dim comando As SqlCommand
-            Dim dr As SqlDataReader
             'de donde obtengo la firma del autorizante
             comando = New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             comando.Parameters.AddWithValue("@idRequi", idRequi)
@@ -118,6 +120,8 @@ Public Class frmRequiAutorizadaV
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
         End Try
     End Sub
 
@@ -193,7 +197,7 @@ Public Class frmRequiAutorizadaV
     End Sub
 
     Private Sub dgv_Archivos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
-        If dgv_Archivos.RowCount Then
+        If e.RowIndex >= 0 AndAlso dgv_Archivos.RowCount > 0 Then
             Process.Start(dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells(2).Value)
         End If
     End Sub
