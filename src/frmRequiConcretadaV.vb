@@ -24,6 +24,7 @@ Public Class frmRequiConcretadaV
         reader.Close()
     End Sub
     Private Sub CARGAR_REQUISICION()
+        Dim reader As SqlClient.SqlDataReader = Nothing
         Try
             lblFechaSolic.Text = "-"
             lblFechaRevi.Text = "-"
@@ -33,7 +34,7 @@ Public Class frmRequiConcretadaV
             ' id_proveedor has no match, so no row is read.
             Dim cmd As New SqlClient.SqlCommand("select fecha_solicita, observacion_solicita, id_usuario, observacion_autoriza, fecha_revision, monto_aprobado, ProviderName, requisicion.id_proveedor, fecha_autorizacion, fecha_validacion FROM REQUISICION INNER JOIN [BD_RenveMex].[dbo].[UTIL_Provider] pr ON requisicion.id_proveedor = pr.Provider_ID WHERE ID_REQUI=@id_requi ", conexion)
             cmd.Parameters.AddWithValue("@id_requi", idRequi)
-            Dim reader As SqlClient.SqlDataReader = cmd.ExecuteReader
+            reader = cmd.ExecuteReader
 
             ' With no row, the first reader(...) throws; the Catch shows the message and the dates
             ' keep the "-" set above.
@@ -51,7 +52,7 @@ Public Class frmRequiConcretadaV
                 lblFechaCompras.Text = Format(reader(9), "dd/MM/yyyy HH:mm:ss")
             End If
 
-            txtObservacionesS.Text = reader(1)
+            txtObservacionesS.Text = reader(1).ToString()
             ' This must be set before cmd2 below, which looks up the requester by it.
             usuarioRequi = reader(2)
             ' For example, 12500 shows as "$ 12,500" where the culture groups with commas;
@@ -73,13 +74,17 @@ Public Class frmRequiConcretadaV
             reader2.Close()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
         End Try
     End Sub
     Private Sub obtener_FirmaAutorizante()
+        Dim reader As SqlClient.SqlDataReader = Nothing
+        Dim reader1 As SqlClient.SqlDataReader = Nothing
         Try
             Dim cmd As New SqlClient.SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@id_requi ", conexion)
             cmd.Parameters.AddWithValue("@id_requi", idRequi)
-            Dim reader As SqlClient.SqlDataReader = cmd.ExecuteReader
+            reader = cmd.ExecuteReader
 
             reader.Read()
             lblAutoriza.Text = reader(1)
@@ -87,13 +92,16 @@ Public Class frmRequiConcretadaV
 
             Dim cmd1 As New SqlClient.SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_validacion = usuarios.id_usuario where id_REQUI=@id_requi ", conexion)
             cmd1.Parameters.AddWithValue("@id_requi", idRequi)
-            Dim reader1 As SqlClient.SqlDataReader = cmd1.ExecuteReader
+            reader1 = cmd1.ExecuteReader
 
             reader1.Read()
             lblCompras.Text = reader1(1)
             reader1.Close()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+            If reader1 IsNot Nothing AndAlso Not reader1.IsClosed Then reader1.Close()
         End Try
     End Sub
     Private Sub cargar_fechas()
@@ -101,10 +109,11 @@ Public Class frmRequiConcretadaV
         cmd.Parameters.AddWithValue("@id_requi", idRequi)
         Dim reader As SqlClient.SqlDataReader = cmd.ExecuteReader
 
-        reader.Read()
-        lblEntregaEstimada.Text = reader(0)
-        lblFechaEntrega.Text = reader(1)
-        lblFechaValidacionPedido.Text = reader(3)
+        If reader.Read() Then
+            If reader(0) IsNot DBNull.Value Then lblEntregaEstimada.Text = reader(0)
+            If reader(1) IsNot DBNull.Value Then lblFechaEntrega.Text = reader(1)
+            If reader(3) IsNot DBNull.Value Then lblFechaValidacionPedido.Text = reader(3)
+        End If
         reader.Close()
     End Sub
     ''' <summary>
