@@ -27,12 +27,13 @@ Public Class frmRequiConcretadas
             getProduct.Parameters.AddWithValue("@id_producto", drDgvDetalle(2))
             Dim drgetProduct As SqlDataReader = getProduct.ExecuteReader
             drgetProduct.Read()
-            dgv_Detalle.Rows.Add(New Object() {drDgvDetalle(0), drDgvDetalle(1), drgetProduct(0), drDgvDetalle(3), drDgvDetalle(4)})
+            dgv_Detalle.Rows.Add(New Object() {drDgvDetalle(0), drDgvDetalle(1), If(drgetProduct.HasRows, drgetProduct(0), DBNull.Value), drDgvDetalle(3), drDgvDetalle(4)})
             drgetProduct.Close()
         Loop
         drDgvDetalle.Close()
     End Sub
     Private Sub CARGAR_REQUISICION()
+        Dim drRequi As SqlDataReader = Nothing
         Try
 
             '''' limpiar labels de fechas
@@ -43,7 +44,7 @@ Public Class frmRequiConcretadas
 
             Dim cmRequi As New SqlCommand("select fecha_solicita, observacion_solicita, id_usuario, observacion_autoriza, fecha_revision, monto_aprobado, ProviderName, requisicion.id_proveedor, fecha_autorizacion, fecha_validacion FROM REQUISICION INNER JOIN [BD_AgroExport].[dbo].[UTIL_Provider] pr ON requisicion.Provider_ID = pr.id_proveedor WHERE ID_REQUI=@id_requi ", conexion)
             cmRequi.Parameters.AddWithValue("@id_requi", idRequi)
-            Dim drRequi As SqlDataReader = cmRequi.ExecuteReader
+            drRequi = cmRequi.ExecuteReader
             drRequi.Read()
             ''''obtener fechas 
             If drRequi(0) IsNot DBNull.Value Then lblFechaSolic.Text = Format(drRequi(0), "dd/MM/yyyy HH:mm:ss")
@@ -51,7 +52,7 @@ Public Class frmRequiConcretadas
             If drRequi(8) IsNot DBNull.Value Then lblFechaAutoriza.Text = Format(drRequi(8), "dd/MM/yyyy HH:mm:ss")
             If drRequi(9) IsNot DBNull.Value Then lblFechaCompras.Text = Format(drRequi(9), "dd/MM/yyyy HH:mm:ss")
             '''' obtener los demas valores
-            txtObservacionesS.Text = drRequi(1)
+            txtObservacionesS.Text = drRequi(1).ToString()
             usuarioRequi = drRequi(2)
             lblMontoEstimado.Text = Format(drRequi(5), "$ ###,###")
             lblProveedor.Text = drRequi(6)
@@ -70,6 +71,7 @@ Public Class frmRequiConcretadas
             drDepartamento.Close()
 
         Catch ex As Exception
+            If drRequi IsNot Nothing AndAlso Not drRequi.IsClosed Then drRequi.Close()
             MessageBox.Show(ex.Message)
         End Try
 
@@ -84,6 +86,7 @@ Public Class frmRequiConcretadas
         drDgvArchivos.Close()
     End Sub
     Private Sub obtener_FirmaAutorizante()
+        Dim drvalidante As SqlDataReader = Nothing
         Try
             '''obtener datos del autorizante y su firma
             Dim cmAutorizante As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@id_requi ", conexion)
@@ -98,7 +101,7 @@ Public Class frmRequiConcretadas
             '''' obtener datos  y firma del validante
             Dim cmValidante As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_validacion = usuarios.id_usuario where id_REQUI=@id_requi ", conexion)
             cmValidante.Parameters.AddWithValue("@id_requi", idRequi)
-            Dim drvalidante As SqlDataReader = cmValidante.ExecuteReader
+            drvalidante = cmValidante.ExecuteReader
             drvalidante.Read()
             If Not drvalidante.IsDBNull(0) AndAlso Not String.IsNullOrWhiteSpace(drvalidante(0)) Then pctFirmaCompra.ImageLocation = ConfigurationManager.AppSettings("FilePath") & drvalidante(0)
             txtValida.Text = drvalidante(1)
@@ -107,6 +110,7 @@ Public Class frmRequiConcretadas
             drvalidante.Close()
 
         Catch ex As Exception
+            If drvalidante IsNot Nothing AndAlso Not drvalidante.IsClosed Then drvalidante.Close()
             MessageBox.Show(ex.Message)
         End Try
 
@@ -115,10 +119,11 @@ Public Class frmRequiConcretadas
         Dim cmFechas As New SqlCommand("select entrega_estimada, fecha_recepcion, FECHA_ENTREGA, FECHA_CONCRETADA from fechas_requisicion where id_requi=@id_requi", conexion)
         cmFechas.Parameters.AddWithValue("@id_requi", idRequi)
         Dim drFechas As SqlDataReader = cmFechas.ExecuteReader
-        drFechas.Read()
-        lblEntregaEstimada.Text = drFechas(0)
-        lblFechaEntrega.Text = drFechas(1)
-        lblFechaPedido.Text = drFechas(3)
+        If drFechas.Read() Then
+            If drFechas(0) IsNot DBNull.Value Then lblEntregaEstimada.Text = drFechas(0)
+            If drFechas(1) IsNot DBNull.Value Then lblFechaEntrega.Text = drFechas(1)
+            If drFechas(3) IsNot DBNull.Value Then lblFechaPedido.Text = drFechas(3)
+        End If
         drFechas.Close()
     End Sub
     Private Sub frmRequiConcretadas_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -142,7 +147,7 @@ Public Class frmRequiConcretadas
     End Sub
 
     Private Sub dgv_Archivos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
-        If dgv_Archivos.RowCount <> Nothing Then
+        If e.RowIndex >= 0 AndAlso dgv_Archivos.RowCount <> Nothing Then
             Process.Start(dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells(2).Value)
         End If
     End Sub
