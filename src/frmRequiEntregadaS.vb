@@ -64,9 +64,8 @@ Public Class frmRequiEntregadaS
 
             ' Only the first matching product row is read, and its name replaces the raw producto
             ' value in the PRODUCTO column.
-            leerD.Read()
-
-            dgv_Detalle.Rows.Add(leer(0), leer(1), leerD(0), leer(3), leer(4))
+            ' A line with no matching product keeps the raw producto value.
+            dgv_Detalle.Rows.Add(leer(0), leer(1), If(leerD.Read(), leerD(0), leer(2)), leer(3), leer(4))
             leerD.Close()
         End While
 
@@ -118,7 +117,7 @@ Public Class frmRequiEntregadaS
 
 
 
-            txtObservacionesS.Text = leer(1)
+            txtObservacionesS.Text = leer(1).ToString()
             ' usuarioRequi drives the user query below, which is why the header must be read
             ' first.
             usuarioRequi = leer(2)
@@ -157,6 +156,7 @@ Public Class frmRequiEntregadaS
 
 
         Catch ex As Exception
+            If leer IsNot Nothing Then leer.Close()
             MessageBox.Show(ex.Message)
         End Try
     End Sub
@@ -229,6 +229,7 @@ Public Class frmRequiEntregadaS
 
             leer.Close()
         Catch ex As Exception
+            If leer IsNot Nothing Then leer.Close()
             MessageBox.Show(ex.Message)
         End Try
 
@@ -251,9 +252,9 @@ Public Class frmRequiEntregadaS
 
 
         ' Values are assigned as read, without the date format used in CARGAR_REQUISICION.
-        lblEntregaEstimada.Text = leer(0)
-        lblFechaEntrega.Text = leer(1)
-        lblFechaSolicitante.Text = leer(2)
+        lblEntregaEstimada.Text = If(leer.IsDBNull(0), "-", leer(0))
+        lblFechaEntrega.Text = If(leer.IsDBNull(1), "-", leer(1))
+        lblFechaSolicitante.Text = If(leer.IsDBNull(2), "-", leer(2))
 
 
         leer.Close()
@@ -305,7 +306,7 @@ Public Class frmRequiEntregadaS
     ''' RowCount check skips an empty grid.
     ''' </summary>
     Private Sub dgv_Archivos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
-        If dgv_Archivos.RowCount <> 0 Then
+        If e.RowIndex >= 0 AndAlso dgv_Archivos.RowCount <> 0 Then
             Process.Start(dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells(2).Value)
 
         End If
