@@ -53,6 +53,7 @@ Public Class frmRequiEntregadaV
             Dim comando_copiaE As New SqlCommand("select fecha_solicita, observacion_solicita, id_usuario, observacion_autoriza, fecha_revision, monto_aprobado, ProviderName, requisicion.id_proveedor, fecha_autorizacion, fecha_validacion FROM REQUISICION INNER JOIN [BD_RenveMex].[dbo].[UTIL_Provider] pr ON requisicion.id_proveedor = pr.Provider_ID WHERE ID_REQUI=@idRequi ", conexion)
             comando_copiaE.Parameters.AddWithValue("@idRequi", CStr(idRequi))
             Dim reader_copiaE As SqlDataReader = comando_copiaE.ExecuteReader
+            Try
             reader_copiaE.Read()
             ' A null date leaves the "-" set just above. A date that is present is shown as
             ' day/month/year with a 24-hour time.
@@ -60,23 +61,28 @@ Public Class frmRequiEntregadaV
             If reader_copiaE(4) IsNot DBNull.Value Then lblFechaRevi.Text = Format(reader_copiaE(4), "dd/MM/yyyy HH:mm:ss")
             If reader_copiaE(8) IsNot DBNull.Value Then lblFechaAutoriza.Text = Format(reader_copiaE(8), "dd/MM/yyyy HH:mm:ss")
             If reader_copiaE(9) IsNot DBNull.Value Then lblFechaCompras.Text = Format(reader_copiaE(9), "dd/MM/yyyy HH:mm:ss")
-            txtObservacionesS.Text = reader_copiaE(1)
+            txtObservacionesS.Text = reader_copiaE(1).ToString()
             usuarioRequi = reader_copiaE(2)
             ' For example, 12500.5 becomes "$ 12,501" with the current culture's group separator.
             ' A zero amount gives "$ " because "#" prints no digits for zero.
             lblMontoEstimado.Text = Format(reader_copiaE(5), "$ ###,###")
             lblProveedor.Text = reader_copiaE(6)
             idProveedor = reader_copiaE(7)
+            Finally
             reader_copiaE.Close()
+            End Try
             ' The department shown in the header is the requester's department, looked up through
             ' usuarioRequi, which must be set above before this query runs.
             Dim comando2 As New SqlCommand("SELECT NOMBRE_DEPARTAMENTO, FIRMA_USUARIO, nombre_completo FROM Usuarios INNER JOIN Departamento ON usuarios.id_departamento = Departamento.id_departamento where id_usuario=@idUsuario ", conexion)
             comando2.Parameters.AddWithValue("@idUsuario", CStr(usuarioRequi))
             Dim reader2 As SqlDataReader = comando2.ExecuteReader
+            Try
             reader2.Read()
             lblDepartamento.Text = reader2(0)
             lblSolicita.Text = reader2(2)
+            Finally
             reader2.Close()
+            End Try
 
 
         Catch ex As Exception
@@ -96,16 +102,22 @@ Public Class frmRequiEntregadaV
             Dim comando As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             comando.Parameters.AddWithValue("@idRequi", CStr(idRequi))
             Dim reader As SqlDataReader = comando.ExecuteReader
+            Try
             reader.Read()
             lblAutoriza.Text = reader(1)
+            Finally
             reader.Close()
+            End Try
 
             Dim comando2 As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_validacion = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             comando2.Parameters.AddWithValue("@idRequi", CStr(idRequi))
             Dim reader2 As SqlDataReader = comando2.ExecuteReader
+            Try
             reader2.Read()
             lblCompras.Text = reader2(1)
+            Finally
             reader2.Close()
+            End Try
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -113,17 +125,17 @@ Public Class frmRequiEntregadaV
     End Sub
 
     ''' <summary>
-    ''' This method catches no errors, unlike the two above. A missing fechas_requisicion row or a
-    ''' null field raises an exception out of the Load handler.
+    ''' This method catches no errors, unlike the two above. A missing fechas_requisicion row
+    ''' raises an exception out of the Load handler; a null date shows as "-".
     ''' </summary>
     Private Sub cargar_fechas()
         Dim comando4 As New SqlCommand("select entrega_estimada, fecha_recepcion, fecha_entrega from fechas_requisicion where id_requi=@idRequi", conexion)
         comando4.Parameters.AddWithValue("@idRequi", CStr(idRequi))
         Dim reader4 As SqlDataReader = comando4.ExecuteReader
         reader4.Read()
-        lblEntregaEstimada.Text = reader4(0)
-        lblFechaEntrega.Text = reader4(1)
-        lblFechaSolicitante.Text = reader4(2)
+        lblEntregaEstimada.Text = If(reader4.IsDBNull(0), "-", reader4(0))
+        lblFechaEntrega.Text = If(reader4.IsDBNull(1), "-", reader4(1))
+        lblFechaSolicitante.Text = If(reader4.IsDBNull(2), "-", reader4(2))
 
         reader4.Close()
     End Sub
