@@ -51,8 +51,11 @@ Public Class frmRequiEspera
         CMD.Parameters.AddWithValue("@idRequi", idRequi)
         Dim READ As SqlDataReader = CMD.ExecuteReader
         ' The inner joins yield a row only when the requisition has both a dates row and a
-        ' business unit. Every Item read below expects that row.
-        READ.Read()
+        ' business unit. Without that row nothing below is read.
+        If Not READ.Read() Then
+            READ.Close()
+            Return
+        End If
         If Not (READ.Item(0) Is DBNull.Value) Then
             lblFechaSolic.Text = Format(READ.Item(0), "dd/MM/yyyy HH:mm:ss")
         End If
@@ -63,7 +66,7 @@ Public Class frmRequiEspera
         If Not (READ.Item(4) Is DBNull.Value) Then
             lblUnidadNegocio.Text = READ.Item(7)
         End If
-        txtObservacionesS.Text = READ.Item(1)
+        txtObservacionesS.Text = READ.Item(1).ToString()
         ' This must be read before CMD2 below, which looks up the requester's department and
         ' signature by this id.
         usuarioRequi = READ.Item(2)
@@ -102,15 +105,17 @@ Public Class frmRequiEspera
 
         ' SQLRead3 stays open until after READ2 is used, so two readers share the connection here.
         Dim READ2 As SqlDataReader = CMD2.ExecuteReader
-        READ2.Read()
-
-        lblDepartamento.Text = SQLRead3.Item(0)
-        If READ2.IsDBNull(1) = False AndAlso Not String.IsNullOrWhiteSpace(READ2.Item(1)) Then
-            pctFirmaSolic.ImageLocation = ConfigurationManager.AppSettings("FilePath") & READ2.Item(1)
+        If READ2.Read() Then
+            lblDepartamento.Text = READ2.Item(0)
+            If READ2.IsDBNull(1) = False AndAlso Not String.IsNullOrWhiteSpace(READ2.Item(1)) Then
+                pctFirmaSolic.ImageLocation = ConfigurationManager.AppSettings("FilePath") & READ2.Item(1)
+            End If
+            txtSolicitante.Text = READ2.Item(2).ToString.ToUpper()
         End If
-        txtSolicitante.Text = READ2.Item(2).ToString.ToUpper()
         ' lblSolicita shows the user in IDUserCreated, not the one in id_usuario.
-        lblSolicita.Text = coordinadorSolicito.ToUpper()
+        If coordinadorSolicito IsNot Nothing Then
+            lblSolicita.Text = coordinadorSolicito.ToUpper()
+        End If
 
         ' Without a coordinator name, the label falls back to the name of the user in id_usuario
         ' from column 1.
@@ -157,6 +162,7 @@ Public Class frmRequiEspera
         If Not (SQLRead3.Item(2) Is DBNull.Value) Then
             nombreCoordinador2 = SQLRead3.Item(2)
         End If
+        SQLRead3.Close()
 
         ' Signing is allowed when the creator has no first coordinator, since a null or missing
         ' value leaves 0. It is also allowed when the current user is either of the creator's
@@ -293,7 +299,9 @@ Public Class frmRequiEspera
         message.IsBodyHtml = True
         message.Priority = MailPriority.Normal
         With message
-            .To.Add(correoUsuario)
+            If Not String.IsNullOrEmpty(correoUsuario) Then
+                .To.Add(correoUsuario)
+            End If
 
             If Not String.IsNullOrEmpty(correo2) Then
                 .To.Add(correo2)
@@ -306,6 +314,9 @@ Public Class frmRequiEspera
             MessageBox.Show("Su mensaje de correo ha sido enviado.", "Correo enviado", MessageBoxButtons.OK)
         Catch ex As Exception
             MessageBox.Show($"Error al enviar el correo: {ex.Message}", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            message.Dispose()
+            smtp.Dispose()
         End Try
     End Sub
 
@@ -377,6 +388,7 @@ Public Class frmRequiEspera
             status = reader.Item(0)
             IdCreador = reader.Item(1)
         End If
+        reader.Close()
 
         ' The creator can never reject their own requisition.
         If IdCreador = usuarioID Then
