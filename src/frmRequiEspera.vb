@@ -71,7 +71,10 @@ Public Class frmRequiEspera
         instruccion.Parameters.AddWithValue("@idRequi", idRequi)
         datos = instruccion.ExecuteReader
         'Datos Procesados
-        datos.Read()
+        If Not datos.Read() Then
+            datos.Close()
+            Return
+        End If
 
         If datos(0) IsNot DBNull.Value Then
             lblFechaSolic.Text = Format(datos(0), "dd/MM/yyyy HH:mm:ss")
@@ -84,7 +87,7 @@ Public Class frmRequiEspera
             lblUnidadNegocio.Text = datos(7)
         End If
 
-        txtObservacionesS.Text = datos(1)
+        txtObservacionesS.Text = datos(1).ToString
         ' usuarioRequi keeps the requisition's id_usuario. The department and signature query
         ' below uses it after this reader is closed.
         usuarioRequi = datos(2)
@@ -128,18 +131,19 @@ Public Class frmRequiEspera
         instruccionImagen.Parameters.AddWithValue("@idUsuario", usuarioRequi)
         usuario = instruccionImagen.ExecuteReader
 
-        usuario.Read()
-        lblDepartamento.Text = usuario(0).ToString
-        ' AndAlso stops at the DBNull test, so the whitespace check never receives a null
-        ' signature path. With no signature the picture box stays empty.
-        If usuario.IsDBNull(1) = False AndAlso Not String.IsNullOrWhiteSpace(usuario(1)) Then
-            pctFirmaSolic.ImageLocation = ConfigurationManager.AppSettings("FilePath") & usuario(1)
+        If usuario.Read() Then
+            lblDepartamento.Text = usuario(0).ToString
+            ' AndAlso stops at the DBNull test, so the whitespace check never receives a null
+            ' signature path. With no signature the picture box stays empty.
+            If usuario.IsDBNull(1) = False AndAlso Not String.IsNullOrWhiteSpace(usuario(1)) Then
+                pctFirmaSolic.ImageLocation = ConfigurationManager.AppSettings("FilePath") & usuario(1)
+            End If
+            txtSolicitante.Text = usuario(2).ToString.ToUpper
         End If
-        txtSolicitante.Text = usuario(2).ToString.ToUpper
         ' "Creada por" shows the IDUserCreated name, while the signature caption above shows the
         ' id_usuario user. Signing replaces id_usuario, so after signing the caption names the
         ' signer.
-        lblSolicita.Text = solicitante.ToUpper
+        If solicitante IsNot Nothing Then lblSolicita.Text = solicitante.ToUpper
         ' With no UserCordinador set, the coordinator label falls back to the id_usuario user's
         ' name. That name is read from usuarios, which is why that reader is closed only after
         ' this point.
@@ -200,6 +204,7 @@ Public Class frmRequiEspera
         If autorizante(2) IsNot DBNull.Value Then
             idAutorizante2 = autorizante(2)
         End If
+        autorizante.Close()
 
         ' Anyone may sign when the creator has no first coordinator. Otherwise usuarioID must
         ' equal one of the two. For example, with coordinators 12 and 0, user 12 signs and user 7
@@ -326,8 +331,10 @@ Public Class frmRequiEspera
             .IsBodyHtml = True,
             .Priority = MailPriority.Normal
         }
-        mensajeCorreo.To.Add(emailJefe)
-        ' The second approver is added only when an address exists; the first is always added.
+        If Not String.IsNullOrEmpty(emailJefe) Then
+            mensajeCorreo.To.Add(emailJefe)
+        End If
+        ' Each approver is added only when an address exists.
         If Not String.IsNullOrEmpty(correo2) Then
             mensajeCorreo.To.Add(correo2)
         End If
@@ -339,6 +346,9 @@ Public Class frmRequiEspera
             MessageBox.Show("Su mensaje de correo ha sido enviado.", "Correo enviado", MessageBoxButtons.OK)
         Catch ex As Exception
             MessageBox.Show($"Error al enviar el correo: {ex.Message}", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            mensajeCorreo.Dispose()
+            clienteSmtp.Dispose()
         End Try
     End Sub
 
@@ -416,6 +426,7 @@ Public Class frmRequiEspera
             statusRequi = datos(0)
             idUserRequi = datos(1)
         End If
+        datos.Close()
 
         ' The creator can never reject their own requisition, whatever its status.
         If idUserRequi = usuarioID Then
