@@ -44,10 +44,10 @@ Public Class frmRequiRevision
             cmd2.Parameters.AddWithValue("@idProducto", leer(2))
             Dim leer2 As SqlDataReader
             leer2 = cmd2.ExecuteReader
-            ' If no product matches, reading leer2(0) throws and the grid stops loading.
+            ' If no product matches, the name is left blank.
             leer2.Read()
 
-            dgv_Detalle.Rows.Add(leer(0), leer(1), leer2(0), leer(3))
+            dgv_Detalle.Rows.Add(leer(0), leer(1), If(leer2.HasRows, leer2(0), DBNull.Value), leer(3))
             leer2.Close()
 
         End While
@@ -61,17 +61,17 @@ Public Class frmRequiRevision
         lblFechaAutoriza.Text = "-"
 
         ' Only one row is expected per id_requi. A NULL observacion_solicita or monto_aprobado
-        ' cannot be assigned to Text and throws.
+        ' is shown as empty text.
         Dim cmd1 As New SqlCommand("select observacion_solicita, id_usuario, observacion_autoriza, monto_aprobado FROM REQUISICION WHERE ID_REQUI=@idRequi ", conexion)
         cmd1.Parameters.AddWithValue("@idRequi", idRequi)
         Dim leer1 As SqlDataReader = cmd1.ExecuteReader
 
         leer1.Read()
-        txtObservacionesS.Text = leer1(0)
+        txtObservacionesS.Text = leer1(0).ToString()
         ' usuarioRequi must be set here before autorizar_requisicion uses it for the requester
         ' name.
         usuarioRequi = leer1(1)
-        lblMontoEstimado.Text = leer1(3)
+        lblMontoEstimado.Text = leer1(3).ToString()
 
         leer1.Close()
 
@@ -79,7 +79,7 @@ Public Class frmRequiRevision
         cmd.Parameters.AddWithValue("@usuarioRequi", usuarioRequi)
         Dim leer As SqlDataReader = cmd.ExecuteReader
 
-        leer.Read()
+        If leer.Read() Then
         lblDepartamento.Text = leer(0)
 
         If Not leer.IsDBNull(1) AndAlso Not String.IsNullOrWhiteSpace(leer(1)) Then
@@ -91,6 +91,7 @@ Public Class frmRequiRevision
 
         txtSolicitante.Text = leer(2)
         lblSolicita.Text = leer(2)
+        End If
 
         leer.Close()
 
@@ -110,24 +111,6 @@ Public Class frmRequiRevision
         ' The same text timestamp goes into both fecha_autorizacion and fecha_revision. Because it
         ' is sent as a string, SQL Server converts it using the session's date format.
         Dim fechaAutoriza As String = Date.Now.ToString("dd/MM/yyyy HH:mm:ss")
-
-        ' Status 3 is written to the header here and to every detail line below. They stay
-        ' consistent only if all three updates succeed.
-        Using updateRequi As New SqlCommand("UPDATE REQUISICION SET OBSERVACION_AUTORIZA='NA', status_requi=3, check_autoriza='1', check_valida='0' WHERE id_requi = @idRequi", conexion)
-            updateRequi.Parameters.AddWithValue("@idRequi", idRequi)
-            updateRequi.ExecuteNonQuery()
-        End Using
-
-        Using updateFechasRequi As New SqlCommand("UPDATE fechas_requisicion SET fecha_autorizacion=@fechaAutorizacion, fecha_revision=@fechaAutorizacion WHERE id_requi = @idRequi", conexion)
-            updateFechasRequi.Parameters.AddWithValue("@fechaAutorizacion", fechaAutoriza)
-            updateFechasRequi.Parameters.AddWithValue("@idRequi", idRequi)
-            updateFechasRequi.ExecuteNonQuery()
-        End Using
-
-        Using updatedDetalle As New SqlCommand("UPDATE requisicion_detalle SET status_partida=3 WHERE id_requi = @idRequi", conexion)
-            updatedDetalle.Parameters.AddWithValue("@idRequi", idRequi)
-            updatedDetalle.ExecuteNonQuery()
-        End Using
 
         Dim id_usuarioRequi As Integer = 0
         Dim id_unidadNegocio As Integer = 0
@@ -213,8 +196,8 @@ Public Class frmRequiRevision
                 While reader.Read()
                     Dim cantidad As Integer = CInt(reader("cantidad"))
                     Dim idProd As Integer = CInt(reader("producto"))
-                    ' CStr throws on a NULL motivo, which aborts the whole authorization after the
-                    ' updates have already been committed.
+                    ' CStr throws on a NULL motivo, which aborts the whole authorization before
+                    ' any update is made.
                     Dim motivo As String = CStr(reader("motivo"))
 
                     Dim nomProd As String = ""
@@ -267,6 +250,32 @@ Public Class frmRequiRevision
         Dim correoCompras As String = ConfigurationManager.AppSettings("EmailShopping")
         emailRequi.To.Add(correoCompras)
 
+        ' Status 3 is written to the header and to every detail line in one transaction, after the
+        ' mail has been built, so the three updates apply together or not at all.
+        Dim tranRequi As SqlTransaction = conexion.BeginTransaction()
+        Try
+            Using updateRequi As New SqlCommand("UPDATE REQUISICION SET OBSERVACION_AUTORIZA='NA', status_requi=3, check_autoriza='1', check_valida='0' WHERE id_requi = @idRequi", conexion, tranRequi)
+                updateRequi.Parameters.AddWithValue("@idRequi", idRequi)
+                updateRequi.ExecuteNonQuery()
+            End Using
+
+            Using updateFechasRequi As New SqlCommand("UPDATE fechas_requisicion SET fecha_autorizacion=@fechaAutorizacion, fecha_revision=@fechaAutorizacion WHERE id_requi = @idRequi", conexion, tranRequi)
+                updateFechasRequi.Parameters.AddWithValue("@fechaAutorizacion", fechaAutoriza)
+                updateFechasRequi.Parameters.AddWithValue("@idRequi", idRequi)
+                updateFechasRequi.ExecuteNonQuery()
+            End Using
+
+            Using updatedDetalle As New SqlCommand("UPDATE requisicion_detalle SET status_partida=3 WHERE id_requi = @idRequi", conexion, tranRequi)
+                updatedDetalle.Parameters.AddWithValue("@idRequi", idRequi)
+                updatedDetalle.ExecuteNonQuery()
+            End Using
+
+            tranRequi.Commit()
+        Catch
+            tranRequi.Rollback()
+            Throw
+        End Try
+
         ' Nothing is sent over SMTP here. The message is recorded through DbManager with status
         ' "Attempt", and the confirmation box appears once that insert succeeds.
         Try
@@ -274,6 +283,7 @@ Public Class frmRequiRevision
             db.InsertEmailFailed(correoCompras, $"Se ha autorizado una requisición con Folio: #{idRequi}", emailRequi.Body, "Attempt")
             MessageBox.Show("Su mensaje de correo ha sido enviado.", "Correo enviado", MessageBoxButtons.OK)
         Catch ex As Exception
+            MessageBox.Show("No se pudo registrar el correo: " & ex.Message, "Correo no enviado", MessageBoxButtons.OK)
             Dim db As New DbManager()
             db.InsertEmailFailed(correoCompras, $"Se ha autorizado una requisición con Folio: #{idRequi}", emailRequi.Body, "Attempt")
         End Try
@@ -301,11 +311,11 @@ Public Class frmRequiRevision
             ' throws, the message box shows the error, and txtAutoriza keeps "-".
             Dim cmd As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             cmd.Parameters.AddWithValue("@idRequi", idRequi)
-            Dim leer As SqlDataReader = cmd.ExecuteReader
-            leer.Read()
+            Using leer As SqlDataReader = cmd.ExecuteReader
+                leer.Read()
 
-            txtAutoriza.Text = leer(1)
-            leer.Close()
+                txtAutoriza.Text = leer(1)
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -414,7 +424,7 @@ Public Class frmRequiRevision
 
     Private Sub dgv_Archivos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
         ' Process.Start opens the stored path with the program associated with that file type.
-        If dgv_Archivos.RowCount <> 0 Then
+        If e.RowIndex >= 0 AndAlso dgv_Archivos.RowCount <> 0 Then
             Process.Start(dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells(2).Value)
         End If
     End Sub
