@@ -212,22 +212,27 @@ Public Class CatalogTests
         Assert.True(File.Exists(Raiz & CStr(Valor("SELECT prod_foto FROM productos WHERE id_producto = @p0", id))))
     End Sub
 
-    ' J53: the supplier list of "Proveedores"; "Eliminar" disables the supplier and the rebuilt list lacks it.
+    ' J53: the supplier list of "Proveedores"; "Eliminar" disables the supplier and the rebuilt list lacks it; the
+    ' same search then finds nothing and leaves the list empty, without an error.
     <Fact>
     Public Sub EliminarProveedorLoQuitaDeLaLista()
         Dim id = Proveedor("PROVEEDOR J53 ELIMINAR")
-        Dim quedan = -1
+        Dim quedan = -1, vacia = -1
         Using m = Principal(Of frmMainAlmacen)("almacen")
             Luego(Of frmBuscarProveedor)(Sub(f)
                                             Dim g = Control(Of DataGridView)(f, "dgv_BuscarProveedor")
                                             Escribir(Control(Of TextBox)(f, "txtBuscar"), "J53 ELIMINAR" & vbCr)
                                             ClicCelda(g, 0, Columna(g, "btnDelete"))
                                             quedan = g.Rows.Cast(Of DataGridViewRow).Count(Function(r) CInt(r.Cells("Provider_ID").Value) = id)
+                                            Escribir(Control(Of TextBox)(f, "txtBuscar"), vbCr)
+                                            vacia = g.Rows.Count
                                             f.Close()
                                         End Sub)
             Ejecutar(Sub() Clic(m, "btnProveedor"))
         End Using
         Assert.Equal(0, quedan)
+        Assert.Equal(0, vacia)
+        Assert.DoesNotContain(Mensajes, Function(t) t.StartsWith("Error al cargar"))
         Assert.True(CBool(Valor("SELECT IsDisabled FROM [BD_RenveMex].[dbo].[UTIL_Provider] WHERE Provider_ID = @p0", id)))
     End Sub
 

@@ -224,6 +224,23 @@ Public Class RequisitionTests
         End Using
     End Sub
 
+    ' J14 by a requester who has stored no signature yet: the PDF is still written.
+    <Fact>
+    Public Sub PrintWithoutSignatureWritesPdf()
+        Dim usuario = CInt(Valor("INSERT INTO Usuarios (nombre_usuario, [contraseña_usuario], nombre_completo, correo, IdTipoUsuario, id_departamento, id_unidadNegocio) VALUES ('almacen14', '1234', 'ALMACEN SIN FIRMA', 'almacen14@empresa.example', 4, 33, 1); SELECT SCOPE_IDENTITY()"))
+        Dim folio = Requisicion(usuario)
+        IO.Directory.CreateDirectory("C:\\requisitions")
+        Dim antes = IO.Directory.GetFiles("C:\\requisitions")
+        Using m = Principal(Of frmMainAlmacen)("almacen14")
+            Luego(Of frmRequisicionesS)(Sub(f)
+                                            ClicCelda(f.dgv_Requisiciones, Fila(f.dgv_Requisiciones, "ID", folio), 14)
+                                            f.Close()
+                                        End Sub)
+            Ejecutar(Sub() Clic(m, "Button3"))
+        End Using
+        Assert.Single(IO.Directory.GetFiles("C:\\requisitions").Except(antes))
+    End Sub
+
     ' J15 (almacen, Cambiar Firma): the drawn signature is stored as a PNG and named in USUARIOS.firma_usuario.
     <Fact>
     Public Sub SignatureIsDrawnAndStored()
