@@ -604,7 +604,7 @@ Public Class frmMainAlmacen
                 ' Formato_dgvPartidas. Adding, removing or reordering a column there means
                 ' changing this call in the same way. The Recepcion column comes last and gets no
                 ' value here, so it always shows its column text.
-                Dim i = dgvPartidas.Rows.Add("", tieneFactura, strstatus, unidadNegocio, Categoria, FolioOC, FolioPartida, OrdenCompra, fechaEntrega, CoordinadorSolicitante, solicitante, Area, Segmento, fecha_requicision, fecha_auth, Prioridad, Material, Descripcion, Cantidad, UM, CodigoProducto, CodigoContpaq, Proveedor, "NA", Fecha_EntregaProveedor, DiasRespuesta, id_lista, id_detalle, modificacion, IsCompraSyncContpaq, ordenServicio, consignado)
+                Dim i = dgvPartidas.Rows.Add("", tieneFactura, strstatus, unidadNegocio, Categoria, FolioOC, FolioPartida, OrdenCompra, fechaEntrega, solicitante, CoordinadorSolicitante, Area, Segmento, fecha_requicision, fecha_auth, Prioridad, Material, Descripcion, Cantidad, UM, CodigoProducto, CodigoContpaq, Proveedor, "NA", FechaEnvioProv, DiasRespuesta, id_lista, id_detalle, modificacion, IsCompraSyncContpaq, ordenServicio, consignado)
 
                 If isMaterialEmpaque Then
                     If Not IsCompraSyncContpaq Then
@@ -813,7 +813,7 @@ Public Class frmMainAlmacen
             For Each selectedRow As DataGridViewRow In dgvAlmacen.Rows
                 If Not selectedRow.Cells("id_partida") Is Nothing AndAlso CInt(selectedRow.Cells("id_partida").Value) = id_detalle Then
                     selectedRow.Selected = True
-                    dgvListas.FirstDisplayedScrollingRowIndex = selectedRow.Index
+                    dgvAlmacen.FirstDisplayedScrollingRowIndex = selectedRow.Index
                     Exit For
                 End If
             Next
@@ -823,6 +823,7 @@ Public Class frmMainAlmacen
     End Sub
     Private Sub dgvPartidas_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvPartidas.CellClick
 
+        If dgvPartidas.CurrentRow Is Nothing Then Exit Sub
         Dim estado As String = dgvPartidas.CurrentRow.Cells("Estatus").Value
         If dgvPartidas.RowCount > 0 Then
             ' idRequi is module-level. EditRequiMaterialEmpaque and the reception dialog read it,
@@ -1128,9 +1129,9 @@ Public Class frmMainAlmacen
             Dim resultado As Integer = Await Task.Run(Function() sincronizar())
 
             ' Actualiza el label con el resultado
-            LabelEspere.Text = "Operación Correcta"
-            ' The final message stays for 4 seconds without blocking the form. It appears whatever
-            ' the procedure returned; errors have already been shown by sincronizar.
+            LabelEspere.Text = If(resultado = 1, "Operación Correcta", "Error en la sincronización")
+            ' The final message stays for 4 seconds without blocking the form. Errors have already
+            ' been shown by sincronizar.
             Await Task.Delay(4000)
             ' ClientSize of the label is not restored; the text is only hidden.
             LabelEspere.Visible = False
@@ -1173,6 +1174,7 @@ Public Class frmMainAlmacen
                             _message = _dataTable.Rows(0)("SqlMessage").ToString()
                             MessageBox.Show(_message)
                         End If
+                        If Not _dataTable.Columns.Contains("Result") Then result = 1
                     Catch ex As SqlException
                         MessageBox.Show("SQL Error: " & ex.Message)
                     Catch ex As Exception
