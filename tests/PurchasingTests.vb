@@ -105,6 +105,19 @@ Public Class PurchasingTests
         Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM FailedEmails WHERE Subject = @p0", "REQ AUTORIZADA FOLIO #" & req)))
     End Sub
 
+    ' J20 with no date filter ticked: the notice mail is queued all the same.
+    <Fact>
+    Public Sub AutComprasTickWithoutDateFilterQueuesTheMail()
+        Dim req = Requisicion(verificada:=0)
+        Dim det = Linea(req, 3)
+        Using m = Principal(Of frmMainValida)("compras")
+            Control(Of CheckBox)(m, "chkEmision").Checked = False
+            Responder("Yes", "Los cambios se aplicarán a todas las partidas")
+            Ejecutar(Sub() ClicCelda(Grid(m), Fila(m, det), 0))
+        End Using
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM FailedEmails WHERE Subject = @p0", "REQ AUTORIZADA FOLIO #" & req)))
+    End Sub
+
     ' J21: "Lista compra" on a pending line, "Crear Lista", one product moved to the list and "Guardar Lista".
     <Fact>
     Public Sub ListaCompraButtonBuildsAPurchaseList()

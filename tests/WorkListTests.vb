@@ -66,6 +66,20 @@ Public Class WorkListTests
         End Using
     End Sub
 
+    ' J5 (compras): a click on a line with no purchase note and no revision reason (NULL) shows its data.
+    <Fact>
+    Public Sub PurchasingLineClickWithoutNotesShowsItsData()
+        Dim requi As Integer
+        Dim detalle = Linea(5, "PRUEBA J5 SIN NOTAS", requi)
+        Valor("UPDATE requisicion_detalle SET Descripcion = NULL, RevisionCommentary = NULL WHERE id_detalle = @p0", detalle)
+        Using m = Principal(Of frmMainValida)("compras")
+            Dim g = Control(Of DataGridView)(m, "dgvPartidas")
+            Ejecutar(Sub() ClicCelda(g, Ids(g).IndexOf(detalle), g.Columns("Estatus").Index))
+            Assert.Equal({detalle}, Ids(Control(Of DataGridView)(m, "dgvListas")))
+            Assert.Equal({detalle}, Ids(Control(Of DataGridView)(m, "dgvAlmacen")))
+        End Using
+    End Sub
+
     ' J6: "Exportar concentrado" writes the lines listed (here one, found by its folio) with the extra purchase columns.
     <Fact>
     Public Sub ExportWritesTheListedLines()
