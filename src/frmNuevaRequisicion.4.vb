@@ -19,10 +19,11 @@ Partial Public Class frmNuevaRequisicion
             ' swallowed, and the label keeps its previous text.
             Dim comando As SqlCommand = New SqlCommand("SELECT prod_stock FROM productos where id_producto=@idProducto ", conexion)
             comando.Parameters.AddWithValue("@idProducto", IDRPODUCTO)
-            Dim row As SqlDataReader = comando.ExecuteReader
+            Using row As SqlDataReader = comando.ExecuteReader
             row.Read()
             txtStockDisponible.Text = row(0) & " disponibles"
             row.Close()
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -51,8 +52,9 @@ Partial Public Class frmNuevaRequisicion
 
             Dim tables As String = "<table style='border-collapse: collapse; font-family: Arial, sans-serif; font-size: 12px;'><tr style='background-color: #eee;'><th style='border: 1px solid #ccc; padding: 5px;'>CANTIDAD</th><th style='border: 1px solid #ccc; padding: 5px;'>MATERIAL SOLICITADO</th><th style='border: 1px solid #ccc; padding: 5px;'>MOTIVO</th></tr>"
 
-            ' Requires a current row in dgv_Detalle, otherwise CurrentRow is Nothing.
-            cantidadListen = dgv_Detalle.Rows(Me.dgv_Detalle.CurrentRow.Index).Cells(1).Value
+            If dgv_Detalle.CurrentRow IsNot Nothing Then
+                cantidadListen = dgv_Detalle.Rows(Me.dgv_Detalle.CurrentRow.Index).Cells(1).Value
+            End If
 
             Dim sqlcomand As New SqlCommand("select cantidad, producto, motivo from requisicion_detalle where id_requi= @folio ", conexion)
             sqlcomand.Parameters.AddWithValue("@folio", lblFolio.Text)
