@@ -382,6 +382,7 @@ Public Class frmProductos
                     n.SaveFile(OpenFileDialog1.FileName, ConfigurationManager.AppSettings("FTPHost") & nombreStandar)
                 Catch ex As Exception
                     MessageBox.Show("Ocurrió un error al guardar el archivo, favor de intentarlo mas tarde.")
+                    Return
                 End Try
 
                 FotoArticulo.ImageLocation = filePath & nombreStandar
