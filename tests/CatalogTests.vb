@@ -76,14 +76,18 @@ Public Class CatalogTests
     End Sub
 
     ' J48: "NUEVO PRODUCTO" saves two products in a row, each with its photo over FTP, with consecutive codes of
-    ' the subcategory's key.
+    ' the subcategory's key. Each stock box has its own caption just above it.
     <Fact>
     Public Sub NuevoProductoGuardaDosConCodigosSeguidos()
         Dim cat = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA J48', 'TJA'); SELECT SCOPE_IDENTITY()"))
         Valor("INSERT INTO Producto_SubCategorias (Nombre, Descripcion, id_categoriaProducto, ClaveCompras) VALUES ('SUB J48', ' ', @p0, 'TJA-101-00000')", cat)
         Dim archivo = Png(Path.Combine(Path.GetTempPath(), "j48.png"))
+        Dim rotulos As New List(Of String)
         Using m = Principal(Of frmMainAlmacen)("almacen")
             Luego(Of frmProductos)(Sub(f)
+                                      For Each caja In {Control(Of TextBox)(f, "txtStockMin"), Control(Of TextBox)(f, "txtStockMax")}
+                                          rotulos.Add(f.Controls.OfType(Of Label).Where(Function(l) l.Top < caja.Top).OrderBy(Function(l) Math.Abs(l.Left - caja.Left) + caja.Top - l.Top).First().Text)
+                                      Next
                                       Control(Of ComboBox)(f, "chkCategories").SelectedValue = cat
                                       Clic(f, "Button2")
                                       For Each nombre In {"PRODUCTO J48 UNO", "PRODUCTO J48 DOS"}
@@ -95,6 +99,7 @@ Public Class CatalogTests
             ElegirArchivo(archivo)
             Ejecutar(Sub() Clic(m, "Button6"))
         End Using
+        Assert.Equal({"STOCK MIN", "STOCK MAX"}, rotulos)
         Assert.Equal("TJA-101-00001", Valor("SELECT prod_codigo FROM productos WHERE prod_nombre = 'PRODUCTO J48 UNO'"))
         Assert.Equal("TJA-101-00002", Valor("SELECT prod_codigo FROM productos WHERE prod_nombre = 'PRODUCTO J48 DOS'"))
         Assert.Equal(0, CInt(Valor("SELECT prod_nuevo FROM productos WHERE prod_nombre = 'PRODUCTO J48 DOS'")))
@@ -161,12 +166,13 @@ Public Class CatalogTests
     End Sub
 
     ' J51: the admin adds a subcategory (key TJD-101-00000) and moves it to another category through "Editar" (key
-    ' TJE-101-00000). CANCELAR closes the window and the panel opens the next one.
+    ' TJE-101-00000), then deletes it: the search no longer lists it. CANCELAR closes the window and the panel opens
+    ' the next one.
     <Fact>
     Public Sub SubcategoriaSeAgregaYCambiaDeCategoria()
         Dim a = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA J51 A', 'TJD'); SELECT SCOPE_IDENTITY()"))
         Dim b = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA J51 B', 'TJE'); SELECT SCOPE_IDENTITY()"))
-        Dim clave As Object = Nothing
+        Dim clave As Object = Nothing, quedan = -1
         Using m = Principal(Of frmPanelAdministrador)("admin")
             Luego(Of FrmSubCategorias)(Sub(f)
                                           Dim g = Control(Of DataGridView)(f, "dgvSimilares")
@@ -178,8 +184,13 @@ Public Class CatalogTests
                                           ClicCelda(g, 0, Columna(g, "Editar"))
                                           Control(Of ComboBox)(f, "cboCategoria").SelectedValue = b
                                           Clic(f, "Button1")
+                                          Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA J51")
+                                          ClicCelda(g, 0, Columna(g, "Eliminar"))
+                                          Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA J51")
+                                          quedan = g.Rows.Count
                                           Luego(f, Sub() Clic(f, "Button3"))
                                       End Sub)
+            Responder("Yes", "eliminar esta subcategoría")
             Ejecutar(Sub() Clic(m, "btnSubCategorias"))
             Cuando(Of frmCategorias)(Sub(c) c.Close())
             Ejecutar(Sub() Clic(m, "btnCategorias"))
@@ -187,6 +198,7 @@ Public Class CatalogTests
         Assert.Equal("TJD-101-00000", clave)
         Assert.Equal("TJE-101-00000", Valor("SELECT ClaveCompras FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA J51'"))
         Assert.Equal(b, CInt(Valor("SELECT id_categoriaProducto FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA J51'")))
+        Assert.Equal(0, quedan)
     End Sub
 
     ' J52: purchasing modifies a pending product ("PRODUCTOS NUEVOS"): it is validated and its photo still loads.
