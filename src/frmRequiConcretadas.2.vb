@@ -36,27 +36,27 @@ Public Class frmRequiConcretadas
         While results.Read()
 
             Dim cmdProductos As New SqlClient.SqlCommand("Select prod_nombre from productos where id_producto=@id_producto", conexion)
-            ' The producto column holds a product id, and the grid shows the matching name. The
-            ' Read result is not checked, so if no product matches, reading column 0 throws.
+            ' The producto column holds a product id, and the grid shows the matching name, left
+            ' blank when no product matches.
             cmdProductos.Parameters.AddWithValue("@id_producto", results(2).ToString())
             ' This opens a second reader while the outer one is still open on the same connection,
             ' so the connection must allow multiple active result sets.
             Dim resultsProductos As SqlClient.SqlDataReader = cmdProductos.ExecuteReader()
 
             resultsProductos.Read()
-            dgv_Detalle.Rows.Add(results(0), results(1), resultsProductos(0), results(3), results(4))
+            dgv_Detalle.Rows.Add(results(0), results(1), If(resultsProductos.HasRows, resultsProductos(0), DBNull.Value), results(3), results(4))
             resultsProductos.Close()
         End While
         results.Close()
     End Sub
     'Cargando datos en ventana
     Private Sub CARGAR_REQUISICION()
+        Dim results As SqlClient.SqlDataReader = Nothing
         Try
             ' Because of the inner join, a requisition with no matching provider returns no row.
             ' The reads below then throw, and the Catch shows the message.
             Dim comando As New SqlClient.SqlCommand("select fecha_solicita, observacion_solicita, id_usuario, observacion_autoriza, fecha_revision, monto_aprobado, ProviderName, requisicion.id_proveedor, fecha_autorizacion, fecha_validacion FROM REQUISICION INNER JOIN [BD_RenveMex].[dbo].[UTIL_Provider] pr ON requisicion.Provider_ID = pr.id_proveedor WHERE ID_REQUI=@id_requi ", conexion)
             comando.Parameters.AddWithValue("@id_requi", CStr(idRequi))
-            Dim results As SqlClient.SqlDataReader
 
             lblFechaSolic.Text = "-"    'Limpieza de la caja de texto fecha de solicitud
             lblFechaRevi.Text = "-"     'Limpiza de la caja de texto fecha de revision
@@ -76,8 +76,7 @@ Public Class frmRequiConcretadas
                 lblFechaCompras.Text = Format(results(9), "dd/MM/yyyy HH:mm:ss")
             End If
 
-            ' A DBNull here throws, and every field after it stays unloaded.
-            txtObservacionesS.Text = CStr(results(1)) 'Cargando en caja de texto el valor obtenido
+            txtObservacionesS.Text = results(1).ToString() 'Cargando en caja de texto el valor obtenido
             usuarioRequi = CInt(results(2)) 'Obteniendo el usuario que solicita la requisicion
             ' For example, 1234567.6 shows as "$ 1,234,568". A zero amount shows only "$ " because
             ' # suppresses zero digits.
@@ -103,6 +102,7 @@ Public Class frmRequiConcretadas
             lblSolicita.Text = resultsUsuarios(2)
             resultsUsuarios.Close()
         Catch ex As Exception
+            If results IsNot Nothing AndAlso Not results.IsClosed Then results.Close()
             MessageBox.Show(ex.Message)
         End Try
 
@@ -122,6 +122,7 @@ Public Class frmRequiConcretadas
     ''' skips the validator as well.
     ''' </summary>
     Private Sub obtener_FirmaAutorizante()
+        Dim results2 As SqlClient.SqlDataReader = Nothing
         Try
             Dim command As New SqlClient.SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@id_requi ", conexion)
             command.Parameters.AddWithValue("@id_requi", CStr(idRequi))
@@ -137,7 +138,6 @@ Public Class frmRequiConcretadas
 
             Dim command2 As New SqlClient.SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_validacion = usuarios.id_usuario where id_REQUI=@id_requi ", conexion)
             command2.Parameters.AddWithValue("@id_requi", CStr(idRequi))
-            Dim results2 As SqlClient.SqlDataReader
             results2 = command2.ExecuteReader()
             results2.Read()
             If Not results2.IsDBNull(0) AndAlso Not String.IsNullOrWhiteSpace(CStr(results2(0))) Then
@@ -147,6 +147,7 @@ Public Class frmRequiConcretadas
             lblCompras.Text = results2(1)
             results2.Close()
         Catch ex As Exception
+            If results2 IsNot Nothing AndAlso Not results2.IsClosed Then results2.Close()
             MessageBox.Show(ex.Message)
         End Try
 
@@ -157,12 +158,12 @@ Public Class frmRequiConcretadas
         comando.Parameters.AddWithValue("@id_requi", CStr(idRequi))
         Dim results As SqlClient.SqlDataReader
         results = comando.ExecuteReader()
-        results.Read()
-        ' These values are shown as stored. A missing row or a DBNull throws, and this method has
-        ' no handler of its own.
-        lblEntregaEstimada.Text = CStr(results(0))
-        lblFechaEntrega.Text = CStr(results(1))
-        lblFechaPedido.Text = CStr(results(3))
+        ' These values are shown as stored. A missing row or a NULL date leaves its label as it was.
+        If results.Read() Then
+            If results(0) IsNot DBNull.Value Then lblEntregaEstimada.Text = CStr(results(0))
+            If results(1) IsNot DBNull.Value Then lblFechaEntrega.Text = CStr(results(1))
+            If results(3) IsNot DBNull.Value Then lblFechaPedido.Text = CStr(results(3))
+        End If
         results.Close()
     End Sub
 #End Region
@@ -192,7 +193,7 @@ Public Class frmRequiConcretadas
     'Enlace a archivo adjunto
     Private Sub dgv_Archivos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
         ' With no rows, CurrentRow is Nothing, so this exit keeps the next line from failing.
-        If dgv_Archivos.RowCount = 0 Then Exit Sub
+        If e.RowIndex < 0 OrElse dgv_Archivos.RowCount = 0 Then Exit Sub
         ' Column 2 holds the stored file path, which is handed to the shell so it opens in the
         ' program registered for that file type.
         System.Diagnostics.Process.Start(dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells(2).Value)
