@@ -42,13 +42,14 @@ Public Class frmRequiEntregadaS
 
             ' The values must follow the column order set in formato_DgvDetalle, with the hidden
             ' ID first.
-            dgv_Detalle.Rows.Add(dtDetalle(0), dtDetalle(1), dtProducto(0), dtDetalle(3), dtDetalle(4))
+            dgv_Detalle.Rows.Add(dtDetalle(0), dtDetalle(1), If(dtProducto.HasRows, dtProducto(0), dtDetalle(2)), dtDetalle(3), dtDetalle(4))
 
             dtProducto.Close()
         Loop
         dtDetalle.Close()
     End Sub
     Private Sub CARGAR_REQUISICION()
+        Dim reader As SqlClient.SqlDataReader = Nothing
         Try
 
             ' These reset to "-" so that a NULL date shows a dash instead of a value left from
@@ -63,8 +64,6 @@ Public Class frmRequiEntregadaS
                                                 "INNER JOIN [BD_RenveMex].[dbo].[UTIL_Provider] pr ON requisicion.id_proveedor = pr.Provider_ID " &
                                                 "WHERE ID_REQUI=@id_requi ", conexion)
             cmd.Parameters.AddWithValue("@id_requi", idRequi)
-
-            Dim reader As SqlClient.SqlDataReader
 
             reader = cmd.ExecuteReader()
             reader.Read()
@@ -86,7 +85,7 @@ Public Class frmRequiEntregadaS
                 lblFechaCompras.Text = Format(reader(9), "dd/MM/yyyy HH:mm:ss")
             End If
 
-            txtObservacionesS.Text = reader(1)
+            txtObservacionesS.Text = reader(1).ToString()
             usuarioRequi = reader(2)
             ' Rounds to whole units and groups by culture, so 12345.6 shows as "$ 12,346". Zero
             ' shows as "$ " because "#" never prints a lone zero.
@@ -121,6 +120,7 @@ Public Class frmRequiEntregadaS
 
 
         Catch ex As Exception
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
             MessageBox.Show(ex.Message)
         End Try
     End Sub
@@ -141,11 +141,10 @@ Public Class frmRequiEntregadaS
     ''' no row until its user id is set on the requisition.
     ''' </summary>
     Private Sub obtener_FirmaAutorizante()
+        Dim reader2, areader As SqlClient.SqlDataReader
         Try
             Dim cmd2 As New SqlClient.SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@id_requi ", conexion)
             cmd2.Parameters.AddWithValue("@id_requi", idRequi)
-            Dim reader2 As SqlClient.SqlDataReader
-
             reader2 = cmd2.ExecuteReader()
             reader2.Read()
 
@@ -161,8 +160,6 @@ Public Class frmRequiEntregadaS
 
             Dim ccmd As New SqlClient.SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_validacion = usuarios.id_usuario where id_REQUI=@id_requi ", conexion)
             ccmd.Parameters.AddWithValue("@id_requi", idRequi)
-            Dim areader As SqlClient.SqlDataReader
-
             areader = ccmd.ExecuteReader()
             areader.Read()
 
@@ -177,14 +174,16 @@ Public Class frmRequiEntregadaS
             areader.Close()
 
         Catch ex As Exception
+            If reader2 IsNot Nothing Then reader2.Close()
+            If areader IsNot Nothing Then areader.Close()
             MessageBox.Show(ex.Message)
         End Try
 
     End Sub
 
     ''' <summary>
-    ''' There is no Try here. The requisition needs a fechas_requisicion row with all three values
-    ''' non-NULL, or the error leaves Load.
+    ''' There is no Try here. The requisition needs a fechas_requisicion row, or the error leaves
+    ''' Load; a NULL date shows as "-".
     ''' </summary>
     Private Sub cargar_fechas()
         Dim cmd As New SqlClient.SqlCommand("select entrega_estimada, fecha_recepcion, fecha_entrega from fechas_requisicion where id_requi=@id_requi", conexion)
@@ -194,9 +193,9 @@ Public Class frmRequiEntregadaS
 
         reader = cmd.ExecuteReader()
         reader.Read()
-        lblEntregaEstimada.Text = reader.Item(0)
-        lblFechaEntrega.Text = reader.Item(1)
-        lblFechaSolicitante.Text = reader.Item(2)
+        lblEntregaEstimada.Text = If(reader.IsDBNull(0), "-", reader.Item(0))
+        lblFechaEntrega.Text = If(reader.IsDBNull(1), "-", reader.Item(1))
+        lblFechaSolicitante.Text = If(reader.IsDBNull(2), "-", reader.Item(2))
 
         reader.Close()
 
@@ -248,7 +247,7 @@ Public Class frmRequiEntregadaS
 
     Private Sub dgv_Archivos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
         ' An empty grid has no CurrentRow, so the row count is checked first.
-        If dgv_Archivos.RowCount <> 0 Then
+        If e.RowIndex >= 0 AndAlso dgv_Archivos.RowCount <> 0 Then
             ' Cells(2) is the "Ruta" column. Process.Start opens the path with the program
             ' associated with the file.
             Process.Start(dgv_Archivos.Rows.Item(dgv_Archivos.CurrentRow.Index).Cells(2).Value)
