@@ -44,7 +44,7 @@ Public Class frmRequiEntregadaV
 
             Dim SqlComando As New SqlCommand("select fecha_solicita, observacion_solicita, id_usuario, observacion_autoriza, fecha_revision, monto_aprobado, ProviderName, requisicion.id_proveedor, fecha_autorizacion, fecha_validacion FROM REQUISICION INNER JOIN [BD_RenveMex].[dbo].[UTIL_Provider] pr ON requisicion.id_proveedor = pr.Provider_ID WHERE ID_REQUI=@idRequi ", conexion)
             SqlComando.Parameters.AddWithValue("@idRequi", CStr(idRequi))
-            Dim SQLreader As SqlDataReader = SqlComando.ExecuteReader
+            Using SQLreader As SqlDataReader = SqlComando.ExecuteReader
             ' The result of Read is not checked. If no row comes back, including when the provider
             ' is missing from the join, the first field access throws, the catch shows the message
             ' and the date labels keep "-".
@@ -67,7 +67,7 @@ Public Class frmRequiEntregadaV
             End If
 
             'observaciones del solicitante
-            txtObservacionesS.Text = SQLreader(1)
+            txtObservacionesS.Text = SQLreader(1).ToString()
             usuarioRequi = SQLreader(2)
             ' Example: 1234567.8 shows "$ 1,234,568". Decimals are rounded away, zero shows just
             ' "$ ", and the group separator follows the current culture.
@@ -77,15 +77,15 @@ Public Class frmRequiEntregadaV
 
             ' Each reader is closed before the next ExecuteReader, since one connection cannot run
             ' a second command while a reader is still open on it.
-            SQLreader.Close()
+            End Using
 
             Dim SQLComando2 As New SqlCommand("SELECT NOMBRE_DEPARTAMENTO, FIRMA_USUARIO, nombre_completo FROM Usuarios INNER JOIN Departamento ON usuarios.id_departamento = Departamento.id_departamento where id_usuario=@usuarioRequi ", conexion)
             SQLComando2.Parameters.AddWithValue("@usuarioRequi", CStr(usuarioRequi))
-            Dim SQLreader2 As SqlDataReader = SQLComando2.ExecuteReader
+            Using SQLreader2 As SqlDataReader = SQLComando2.ExecuteReader
             SQLreader2.Read()
             lblDepartamento.Text = SQLreader2(0)
             lblSolicita.Text = SQLreader2(2)
-            SQLreader2.Close()
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -105,19 +105,19 @@ Public Class frmRequiEntregadaV
             'cargar las firmas
             Dim SQLComando4 As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             SQLComando4.Parameters.AddWithValue("@idRequi", CStr(idRequi))
-            Dim SQLreader4 As SqlDataReader = SQLComando4.ExecuteReader
+            Using SQLreader4 As SqlDataReader = SQLComando4.ExecuteReader
             ' If the authorizer lookup finds no row, the exception also skips the validator lookup
             ' below, so both names stay "-".
             SQLreader4.Read()
             lblAutoriza.Text = SQLreader4(1)
-            SQLreader4.Close()
+            End Using
 
             Dim SQLComando3 As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_validacion = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             SQLComando3.Parameters.AddWithValue("@idRequi", CStr(idRequi))
-            Dim SQLreader3 As SqlDataReader = SQLComando3.ExecuteReader
+            Using SQLreader3 As SqlDataReader = SQLComando3.ExecuteReader
             SQLreader3.Read()
             lblCompras.Text = SQLreader3(1)
-            SQLreader3.Close()
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -132,11 +132,11 @@ Public Class frmRequiEntregadaV
         Dim SQLreader6 As SqlDataReader = SQLComando6.ExecuteReader
         SQLreader6.Read()
 
-        ' These values are shown in their default string form, not dd/MM/yyyy. A NULL value or a
-        ' missing row throws, and this method has no Try of its own.
-        lblEntregaEstimada.Text = SQLreader6(0)
-        lblFechaEntrega.Text = SQLreader6(1)
-        lblFechaSolicitante.Text = SQLreader6(2)
+        ' These values are shown in their default string form, not dd/MM/yyyy, and a NULL one as
+        ' "-". A missing row throws, and this method has no Try of its own.
+        lblEntregaEstimada.Text = If(SQLreader6.IsDBNull(0), "-", SQLreader6(0))
+        lblFechaEntrega.Text = If(SQLreader6.IsDBNull(1), "-", SQLreader6(1))
+        lblFechaSolicitante.Text = If(SQLreader6.IsDBNull(2), "-", SQLreader6(2))
 
         SQLreader6.Close()
 
