@@ -36,10 +36,10 @@ Public Class frmRequiRevision
             CMD2.Parameters.AddWithValue("@idProducto", dataR(2))
             Dim dataR2 As SqlDataReader = CMD2.ExecuteReader
             ' The producto column holds a product id. If no product matches, Read returns False
-            ' and dataR2(0) throws.
+            ' and the name is left blank.
             dataR2.Read()
             ' The hidden IDPRODUCTO column is left empty.
-            dgv_Detalle.Rows.Add(dataR(0), dataR(1), dataR2(0), dataR(3))
+            dgv_Detalle.Rows.Add(dataR(0), dataR(1), If(dataR2.HasRows, dataR2(0), DBNull.Value), dataR(3))
             dataR2.Close()
         Loop
         dataR.Close()
@@ -53,16 +53,16 @@ Public Class frmRequiRevision
         comando.Parameters.AddWithValue("@idRequi", idRequi)
         Dim dataR As SqlDataReader = comando.ExecuteReader
         dataR.Read()
-        txtObservacionesS.Text = dataR(0)
+        txtObservacionesS.Text = dataR(0).ToString()
         ' usuarioRequi is kept in a field because autorizar_requisicion reads it later.
         usuarioRequi = dataR(1)
-        lblMontoEstimado.Text = dataR(3)
+        lblMontoEstimado.Text = dataR(3).ToString()
         dataR.Close()
 
         Dim cmd As New SqlCommand("SELECT NOMBRE_DEPARTAMENTO, FIRMA_USUARIO, nombre_completo FROM Usuarios INNER JOIN Departamento ON usuarios.id_departamento = Departamento.id_departamento where id_usuario=@usuarioRequi ", conexion)
         cmd.Parameters.AddWithValue("@usuarioRequi", usuarioRequi)
         Dim dataR2 As SqlDataReader = cmd.ExecuteReader
-        dataR2.Read()
+        If dataR2.Read() Then
         lblDepartamento.Text = dataR2(0)
         ' The signature image path is the FilePath app setting plus the stored file name. It is
         ' only set when the name is not null or blank, so the picture stays empty otherwise.
@@ -70,6 +70,7 @@ Public Class frmRequiRevision
         ' The same name fills both the signature caption and the header label.
         txtSolicitante.Text = dataR2(2)
         lblSolicita.Text = dataR2(2)
+        End If
         dataR2.Close()
     End Sub
 
@@ -85,25 +86,6 @@ Public Class frmRequiRevision
         ' One text timestamp is written to both fecha_autorizacion and fecha_revision; SQL Server
         ' parses it using the session date format, so dd/MM/yyyy must match that setting.
         Dim fechaAutorizacion = DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss")
-        '
-        'Se actualiza el status de la requisición
-        Using cmd As New SqlClient.SqlCommand("UPDATE REQUISICION SET OBSERVACION_AUTORIZA='NA', status_requi=3, check_autoriza='1', check_valida='0' WHERE id_requi = @idRequi", conexion)
-            cmd.Parameters.AddWithValue("@idRequi", idRequi)
-            cmd.ExecuteNonQuery()
-        End Using
-        '
-        'Se actualisan las fechas de autorización y revisión
-        Using cmd As New SqlClient.SqlCommand("UPDATE fechas_requisicion SET fecha_autorizacion=@fechaAutorizacion, fecha_revision=@fechaAutorizacion WHERE id_requi = @idRequi", conexion)
-            cmd.Parameters.AddWithValue("@fechaAutorizacion", fechaAutorizacion)
-            cmd.Parameters.AddWithValue("@idRequi", idRequi)
-            cmd.ExecuteNonQuery()
-        End Using
-        '
-        'Se actualisa el status de las partidas de la requisición
-        Using cmd As New SqlClient.SqlCommand("UPDATE requisicion_detalle SET status_partida=3 WHERE id_requi = @idRequi", conexion)
-            cmd.Parameters.AddWithValue("@idRequi", idRequi)
-            cmd.ExecuteNonQuery()
-        End Using
         '
         'Se obtiene el ID del solicitante de la requisición y el ID de la unidad de negocio
         Dim idUsuarioRequi = 0
@@ -253,6 +235,25 @@ Public Class frmRequiRevision
         'Se optiene el email de la persona que validó (compras)
         Dim fromEmail As String = ConfigurationManager.AppSettings("EmailShopping")
         mail.To.Add(fromEmail)
+        '
+        'Se actualiza el status de la requisición
+        Using cmd As New SqlClient.SqlCommand("UPDATE REQUISICION SET OBSERVACION_AUTORIZA='NA', status_requi=3, check_autoriza='1', check_valida='0' WHERE id_requi = @idRequi", conexion)
+            cmd.Parameters.AddWithValue("@idRequi", idRequi)
+            cmd.ExecuteNonQuery()
+        End Using
+        '
+        'Se actualisan las fechas de autorización y revisión
+        Using cmd As New SqlClient.SqlCommand("UPDATE fechas_requisicion SET fecha_autorizacion=@fechaAutorizacion, fecha_revision=@fechaAutorizacion WHERE id_requi = @idRequi", conexion)
+            cmd.Parameters.AddWithValue("@fechaAutorizacion", fechaAutorizacion)
+            cmd.Parameters.AddWithValue("@idRequi", idRequi)
+            cmd.ExecuteNonQuery()
+        End Using
+        '
+        'Se actualisa el status de las partidas de la requisición
+        Using cmd As New SqlClient.SqlCommand("UPDATE requisicion_detalle SET status_partida=3 WHERE id_requi = @idRequi", conexion)
+            cmd.Parameters.AddWithValue("@idRequi", idRequi)
+            cmd.ExecuteNonQuery()
+        End Using
 
         ' The notification is queued here, not sent: the try path stores recipient, subject and
         ' HTML body through InsertEmailFailed with status "Attempt", and the catch path stores the
@@ -262,6 +263,7 @@ Public Class frmRequiRevision
             db.InsertEmailFailed(fromEmail, $"Se ha autorizado una requisición con Folio: #{idRequi}", mail.Body, "Attempt")
             MessageBox.Show("Su mensaje de correo ha sido enviado.", "Correo enviado", MessageBoxButtons.OK)
         Catch ex As Exception
+            MessageBox.Show("No se pudo registrar el correo: " & ex.Message, "Correo no enviado", MessageBoxButtons.OK)
             Dim db As New DbManager()
             db.InsertEmailFailed(fromEmail, $"Se ha autorizado una requisición con Folio: #{idRequi}", mail.Body, "Attempt")
         End Try
@@ -283,10 +285,10 @@ Public Class frmRequiRevision
         Try
             Dim comando As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             comando.Parameters.AddWithValue("@idRequi", idRequi)
-            Dim dataR As SqlDataReader = comando.ExecuteReader()
+            Using dataR As SqlDataReader = comando.ExecuteReader()
             dataR.Read()
             txtAutoriza.Text = dataR(1)
-            dataR.Close()
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -371,7 +373,7 @@ Public Class frmRequiRevision
 
         ' This guard stops the lookup on an empty grid. Process.Start then opens the stored path
         ' with the application associated with its file type.
-        If dgv_Archivos.RowCount <> 0 Then
+        If e.RowIndex >= 0 AndAlso dgv_Archivos.RowCount <> 0 Then
             Process.Start(dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells(2).Value)
         End If
     End Sub
