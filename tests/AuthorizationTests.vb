@@ -173,4 +173,68 @@ Public Class AuthorizationTests
         End Using
         Assert.Equal({d & " SOLICITA PRUEBA", c & " SOLICITA PRUEBA"}, vistas)
     End Sub
+
+    ' J17: a requisition returned for revision with no observation or amount recorded opens in frmRequiRevision, and
+    ' "Firmar y Autorizar" authorizes it.
+    <Fact>
+    Public Sub AuthorizesARevisionWithoutObservationOrAmount()
+        Dim a = Requisicion(2)
+        Valor("UPDATE requisicion SET observacion_solicita = NULL, monto_aprobado = NULL WHERE id_requi = @p0", a)
+        Dim revision As Form = Nothing
+        Using m = Principal(Of frmMainAutoriza)("autoriza")
+            Cuando(Of frmRequisicionesA)(Sub(f)
+                                             Dim g = Control(Of DataGridView)(f, "dgv_Requisiciones")
+                                             Luego(f, Sub()
+                                                          ClicCelda(g, Fila(g, a), 7)
+                                                          f.Close()
+                                                      End Sub)
+                                         End Sub)
+            Cuando(Of frmRequiRevision)(Sub(f)
+                                            revision = f
+                                            Luego(f, Sub() Clic(f, "Button2"))
+                                        End Sub)
+            Responder("OK", "autorizar")
+            Try
+                Ejecutar(Sub() Clic(m, "btnAutorizar"))
+            Finally
+                revision?.Dispose()
+            End Try
+        End Using
+        Assert.Equal(3, CInt(Valor("SELECT status_requi FROM requisicion WHERE id_requi = @p0 AND check_autoriza = 1", a)))
+        Assert.Equal(3, CInt(Valor("SELECT status_partida FROM requisicion_detalle WHERE id_requi = @p0", a)))
+    End Sub
+
+    ' J19: an authorized requisition whose line names a product no longer in the catalog still opens read only in
+    ' frmRequiAutorizada, the line without a name.
+    <Fact>
+    Public Sub ViewsAnAuthorizedRequisitionWithAMissingProduct()
+        Dim c = Requisicion(3)
+        Valor("UPDATE requisicion_detalle SET producto = 999999 WHERE id_requi = @p0", c)
+        Dim lineas As New List(Of Object)
+        Dim vista As Form = Nothing
+        Using m = Principal(Of frmMainAutoriza)("autoriza")
+            Cuando(Of frmRequisicionesA)(Sub(f)
+                                             Dim g = Control(Of DataGridView)(f, "dgv_Requisiciones")
+                                             Elegir(Control(Of ComboBox)(f, "cmbFiltro"), 3)
+                                             Luego(f, Sub()
+                                                          ClicCelda(g, Fila(g, c), 7)
+                                                          f.Close()
+                                                      End Sub)
+                                         End Sub)
+            Cuando(Of frmRequiAutorizada)(Sub(f)
+                                              vista = f
+                                              For Each r As DataGridViewRow In Control(Of DataGridView)(f, "dgv_Detalle").Rows
+                                                  lineas.Add(r.Cells(2).Value)
+                                              Next
+                                              Luego(f, Sub() Clic(f, "Button1"))
+                                          End Sub)
+            Try
+                Ejecutar(Sub() Clic(m, "btnAutorizar"))
+            Finally
+                vista?.Dispose()
+            End Try
+        End Using
+        Assert.Equal(1, lineas.Count)
+        Assert.True(IsDBNull(lineas(0)))
+    End Sub
 End Class
