@@ -204,14 +204,14 @@ Public Class frmCapturaObservacion
         message.Priority = MailPriority.Normal
         Dim mailMessage As MailMessage = message
 
-        'Direccionamiento a quien aprueba el metodo o area primaria
-        mailMessage.To.Add(correo)
-        If Not String.IsNullOrEmpty(correo_autorizante) Then
-            mailMessage.CC.Add(correo_autorizante)
-        End If
-
         ' Insert email obj to Database
         Try
+            'Direccionamiento a quien aprueba el metodo o area primaria
+            mailMessage.To.Add(correo)
+            If Not String.IsNullOrEmpty(correo_autorizante) Then
+                mailMessage.CC.Add(correo_autorizante)
+            End If
+
             ' Nothing is sent through smtp here. Each recipient gets one record with status
             ' "Attempt", and the confirmation box is shown once those records are written.
             Dim dbManager As New DbManager()
