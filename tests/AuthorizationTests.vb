@@ -136,6 +136,36 @@ Public Class AuthorizationTests
         Assert.Equal(1, CInt(Valor("SELECT status_requi FROM requisicion WHERE id_requi = @p0", b)))
     End Sub
 
+    ' J17's RECHAZAR for a requester without a mail address: the rejection is stored and the detail closes.
+    <Fact>
+    Public Sub RejectsARequisitionOfARequesterWithoutMail()
+        Dim a = Requisicion(1)
+        Dim firmar As Form = Nothing
+        Valor("UPDATE Usuarios SET correo = NULL WHERE id_usuario = 1")
+        Try
+            Using m = Principal(Of frmMainAutoriza)("autoriza")
+                Luego(Of frmRequisicionesA)(Sub(f)
+                                                Dim g = Control(Of DataGridView)(f, "dgv_Requisiciones")
+                                                ClicCelda(g, Fila(g, a), 7)
+                                                f.Close()
+                                            End Sub)
+                Cuando(Of frmFirmarRequisicion)(Sub(f)
+                                                    firmar = f
+                                                    Luego(f, Sub() Clic(f, "Button1"))
+                                                End Sub)
+                Luego(Of frmCapturaObservacion)(Sub(f)
+                                                    Control(Of TextBox)(f, "TextBox1").Text = "SIN CORREO"
+                                                    Clic(f, "Button1")
+                                                End Sub)
+                Ejecutar(Sub() Clic(m, "btnAutorizar"))
+            End Using
+        Finally
+            firmar?.Dispose()
+            Valor("UPDATE Usuarios SET correo = 'solicita@empresa.example' WHERE id_usuario = 1")
+        End Try
+        Assert.Equal(2, CInt(Valor("SELECT status_requi FROM requisicion WHERE id_requi = @p0 AND observacion_autoriza = 'SIN CORREO'", a)))
+    End Sub
+
     ' J19: with AUTORIZADA chosen the queue lists what autoriza authorized; VER shows a validated requisition
     ' (frmRequiValidadaA) and an authorized one (frmRequiAutorizada) read only.
     <Fact>
