@@ -107,4 +107,21 @@ Public Class WarehouseJobsTests
         Recepcion(folio, Sub(f) ClicCelda(f.dgvListaCompra, 0, 10))
         Assert.Equal(folio & " CAJA DE CARTON AGUACATE 3.00 PRIMERA ENTREGA", fila)
     End Sub
+
+    ' J40 with a delivered line deleted since: its delivery shows no product, not the one listed before it.
+    <Fact>
+    Public Sub DeliveryHistoryShowsNoProductForADeletedLine()
+        Dim folio = RequisicionDeEmpaque(10, 10)
+        For n = 0 To 1
+            Valor("INSERT INTO HistorialEntrega (id_DetalleRequsicion, id_lista, historial_Cantidad, Comentarios) VALUES (@p0, @p1, 3, 'ENTREGA')", Linea(folio, n, "id_detalle"), Lista(folio))
+        Next
+        Valor("DELETE FROM requisicion_detalle WHERE id_detalle = @p0", Linea(folio, 1, "id_detalle"))
+        Dim productos As New List(Of String)
+        Luego(Of frmHistorialEntregas)(Sub(f)
+                                           productos.AddRange(f.dgv_historialEntrega.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(5).Value)))
+                                           Clic(f, "Button1")
+                                       End Sub)
+        Recepcion(folio, Sub(f) ClicCelda(f.dgvListaCompra, 0, 10))
+        Assert.Equal({"CAJA DE CARTON AGUACATE", ""}, productos)
+    End Sub
 End Class
