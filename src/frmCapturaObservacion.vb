@@ -204,19 +204,25 @@ Public Class frmCapturaObservacion
         message.Priority = MailPriority.Normal
         Dim mailMessage As MailMessage = message
 
+        'Direccionamiento a quien aprueba el metodo o area primaria
+        ' An empty or malformed requester address cannot take the mail: the requester is left out
+        ' and nothing is queued for that address, since the rejection above is already stored.
+        Try
+            mailMessage.To.Add(correo)
+        Catch ex As Exception
+            correo = String.Empty
+        End Try
+        If Not String.IsNullOrEmpty(correo_autorizante) Then
+            mailMessage.CC.Add(correo_autorizante)
+        End If
+
         ' Insert email obj to Database
         Try
-            'Direccionamiento a quien aprueba el metodo o area primaria
-            mailMessage.To.Add(correo)
-            If Not String.IsNullOrEmpty(correo_autorizante) Then
-                mailMessage.CC.Add(correo_autorizante)
-            End If
-
             ' Nothing is sent through smtp here. Each recipient gets one record with status
             ' "Attempt", and the confirmation box is shown once those records are written.
             Dim dbManager As New DbManager()
             ' Insert email obj to Database
-            dbManager.InsertEmailFailed(correo, subject, mailMessage.Body, "Attempt")
+            If Not String.IsNullOrEmpty(correo) Then dbManager.InsertEmailFailed(correo, subject, mailMessage.Body, "Attempt")
             If Not String.IsNullOrEmpty(correo_autorizante) Then
                 dbManager.InsertEmailFailed(correo_autorizante, subject, mailMessage.Body, "Attempt")
             End If
@@ -228,7 +234,7 @@ Public Class frmCapturaObservacion
             ' as the status. An exception thrown here leaves the handler.
             Dim dbManager As New DbManager()
             ' Insert email failed to Database
-            dbManager.InsertEmailFailed(correo, subject, mailMessage.Body, ex.Message)
+            If Not String.IsNullOrEmpty(correo) Then dbManager.InsertEmailFailed(correo, subject, mailMessage.Body, ex.Message)
             If Not String.IsNullOrEmpty(correo_autorizante) Then
                 dbManager.InsertEmailFailed(correo_autorizante, subject, mailMessage.Body, ex.Message)
             End If
