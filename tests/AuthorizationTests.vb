@@ -164,6 +164,7 @@ Public Class AuthorizationTests
             Valor("UPDATE Usuarios SET correo = 'solicita@empresa.example' WHERE id_usuario = 1")
         End Try
         Assert.Equal(2, CInt(Valor("SELECT status_requi FROM requisicion WHERE id_requi = @p0 AND observacion_autoriza = 'SIN CORREO'", a)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM FailedEmails WHERE EmailAddress = ''")))
     End Sub
 
     ' J19: with AUTORIZADA chosen the queue lists what autoriza authorized; VER shows a validated requisition
