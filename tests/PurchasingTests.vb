@@ -312,6 +312,20 @@ Public Class PurchasingTests
         Assert.Equal(3, CInt(Dato("requisicion_detalle", "producto", "id_detalle", det)))
     End Sub
 
+    ' J29 on a line whose product has no photo nor subcategory (NULLs): the dialog loads and changes it too.
+    <Fact>
+    Public Sub CambiarArticuloOfAProductWithoutPhoto()
+        Dim det = Linea(Requisicion(), 3, producto:=Producto("ARTICULO SIN FOTO"))
+        Using m = Principal(Of frmMainValida)("compras")
+            Luego(Of frmChangePartidaProduct)(Sub(f)
+                                                      Control(Of ComboBox)(f, "cboProducts").SelectedValue = 3
+                                                      Clic(f, "Button5")
+                                                  End Sub)
+            Ejecutar(Sub() Menu(m, det, "Cambiar articulo"))
+        End Using
+        Assert.Equal(3, CInt(Dato("requisicion_detalle", "producto", "id_detalle", det)))
+    End Sub
+
     ' J30: "Historial articulo" lists every request of the line's product.
     <Fact>
     Public Sub HistorialArticuloListsEveryRequestOfTheProduct()
@@ -406,16 +420,20 @@ Public Class PurchasingTests
     End Sub
 
     ' J37: from a line in the warehouse, frmRecepcionPedido's "Nueva orden de compra de materiales pendientes"
-    ' with the short line ticked: the missing quantity goes to a new list in quotation.
+    ' with the short line ticked: the missing quantity goes to a new list in quotation; the invoice files reload
+    ' with their path under RUTA.
     <Fact>
     Public Sub MissingMaterialGoesToANewList()
         Dim req = Requisicion(4)
         Dim lista = PurchasingTests.Lista(req, 5)
         Dim det = Linea(req, 6, lista, cantidad:=10, recibida:=4)
+        Valor("INSERT INTO archivos (nombre_archivo, ruta_archivo, id_requi, id_ListaCompra, id_tipoArchivo, opc_principal, id_proveedor, importe) VALUES ('FAC.pdf', '/FAC.pdf', @p0, @p1, 2, 0, 1, 100)", req, lista)
+        Dim ruta As Object = Nothing
         Using m = Principal(Of frmMainValida)("compras")
             Luego(Of frmRecepcionPedido)(Sub(f)
                                                  ClicCelda(Control(Of DataGridView)(f, "DgvDetalle"), 0, 0)
                                                  Pulsar(f, "Button3")
+                                                 ruta = f.dgv_Archivos.Rows(0).Cells("RUTA").Value   ' the invoice files, reloaded
                                                  Clic(f, "Button1")
                                              End Sub)
             Ejecutar(Sub() ClicCelda(Grid(m), Fila(m, det), 3))
@@ -425,5 +443,6 @@ Public Class PurchasingTests
         Dim nueva = CInt(Valor("SELECT MAX(id_ListaCompra) FROM ListaCompra WHERE id_requisicion = @p0", req))
         Assert.NotEqual(lista, nueva)
         Assert.Equal(6D, CDec(Valor("SELECT cantidad FROM requisicion_detalle WHERE id_ListaCompra = @p0 AND status_partida = 4", nueva)))
+        Assert.Equal(Configuration.ConfigurationManager.AppSettings("FilePath") & "/FAC.pdf", ruta)
     End Sub
 End Class
