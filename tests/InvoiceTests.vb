@@ -110,22 +110,28 @@ Public Class InvoiceTests
         End Using
     End Sub
 
-    ' J45 (TRM warehouse, "Lista de Facturas"): every supplier invoice, narrowed by the search box.
+    ' J45 (TRM warehouse, "Lista de Facturas"): every supplier invoice, narrowed by the search box, which keeps the
+    ' grid's columns as they were.
     <Fact>
     Public Sub InvoiceListSearchesInvoices()
         Dim folioFactura As String = Nothing
         Factura(folioFactura)
         Dim folios As New List(Of String)
+        Dim vistas As New List(Of String)   ' the grid's visible columns, before and after the search
+        Dim columnas = Function(g As DataGridView) String.Join(" ", g.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.Name))
         Luego(Of frmInsertarFactura_v2)(Sub(f)
+                                            vistas.Add(columnas(f.dgv_Facturas))
                                             f.txtBuscar.Text = folioFactura
                                             Intro(f.txtBuscar)
                                             folios.AddRange(f.dgv_Facturas.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Folio").Value)))
+                                            vistas.Add(columnas(f.dgv_Facturas))
                                             f.Close()
                                         End Sub)
         Using m = Principal(Of frmMainAlmacen)(AlmacenTrm())
             Ejecutar(Sub() Clic(m, "btListaFacturas"))
         End Using
         Assert.Equal({folioFactura}, folios)
+        Assert.Equal(vistas(0), vistas(1))
     End Sub
 
     ' J46 (Lista de Facturas, "Asociar", a service order picked, "Asociar"): the invoice becomes a delivered
