@@ -141,7 +141,7 @@ Public Class frmRequiRevisionS
             ' read. With no rows it keeps the value set by llenar_segmentoNegocioAgro.
             idSegmentoNegocioSelected = dts(4)
 
-            dgv_Detalle.Rows.Add(dts(0), dts(1), dtsSecond(0), dtsSecond(1), dts(3), segmentoNegocio, dtsSecond(2))
+            dgv_Detalle.Rows.Add(dts(0), dts(1), If(dtsSecond.HasRows, dtsSecond(0), DBNull.Value), If(dtsSecond.HasRows, dtsSecond(1), DBNull.Value), dts(3), segmentoNegocio, If(dtsSecond.HasRows, dtsSecond(2), DBNull.Value))
 
             dtsSecond.Close()
 

@@ -493,8 +493,8 @@ Public Class frmRequisicionesS
     ''' <summary>
     ''' For each detail line, a second reader is opened on the same connection while the outer one
     ''' is still open. SqlClient allows this only when the connection enables
-    ''' MultipleActiveResultSets. Each detail line must point to an existing product, because dr2 is
-    ''' used without checking what Read returned.
+    ''' MultipleActiveResultSets. A line whose product no longer exists shows no name
+    ''' and no photo.
     ''' </summary>
     Private Sub cargar_dgvDetalle()
         Dim detalle As Integer
@@ -509,7 +509,7 @@ Public Class frmRequisicionesS
             Dim dr2 As SqlClient.SqlDataReader = cmd.ExecuteReader
             dr2.Read()
             ' The hidden IDPRODUCTO column receives prod_foto.
-            dgv_Detalle.Rows.Add(dr(0), dr(1), dr2(0), dr(3), dr2(1))
+            dgv_Detalle.Rows.Add(dr(0), dr(1), If(dr2.HasRows, dr2(0), DBNull.Value), dr(3), If(dr2.HasRows, dr2(1), DBNull.Value))
             dr2.Close()
         End While
         dr.Close()
@@ -704,7 +704,7 @@ Public Class frmRequisicionesS
 
                         ' Each product becomes one HTML line with quantity, product name and
                         ' motive, ending in <br>.
-                        message = message + "<b> <font color= ""#FDA856""> ●  " & dr2(0) & " " & dr3(0) & " <font color= ""#666666"">" & ", para / motivo: " & "</b>" & dr2(2) & "</font>" & "<br>"
+                        message = message + "<b> <font color= ""#FDA856""> ●  " & dr2(0) & " " & If(dr3.HasRows, dr3(0), "") & " <font color= ""#666666"">" & ", para / motivo: " & "</b>" & dr2(2) & "</font>" & "<br>"
                     End While
                     dr2.Close()
 
