@@ -188,6 +188,9 @@ Public Class FrmSubCategorias
             ' Control characters such as Backspace still pass through.
             e.Handled = True
         End If
+        ' KeyPress fires before the typed character reaches the box, so the search is queued to
+        ' run after this key has been applied to the text.
+        BeginInvoke(New MethodInvoker(AddressOf mostrartabla))
     End Sub
 
     '---------SOLO SE ACEPTAN LETRAS, NÚMEROS Y GIONES MEDIOS
@@ -199,7 +202,6 @@ Public Class FrmSubCategorias
     End Sub
 
     Private Sub txtNombre_TextChanged(sender As Object, e As EventArgs) Handles txtNombre.TextChanged
-        mostrartabla()
     End Sub
 
     ''' <summary>
