@@ -307,6 +307,26 @@ Public Class dashboardViewModel
         Dim selectedSegmentoNegocioId As Integer?
         Dim selectedStatusId As Integer?
 
+        Try
+
+            ' Filter lists load only while the unit list is empty, so later calls reuse them. If
+            ' the unit query returns no rows, the next call tries again.
+            If _unidadesNegocio Is Nothing Or _unidadesNegocio.Count = 0 Then
+                _unidadesNegocio = _db.GetUnidadNegocio()
+                _segmentosNegocio = _db.GetSegmentoNegocio()
+                _statusRequis = _db.GetStatusRequis()
+                _statusRequis = _statusRequis.OrderBy(Function(r) r.id_status).ToList()
+                _segmentosNegocio = _segmentosNegocio.OrderBy(Function(r) r.id_UnidadNegocio).ToList()
+                ' Segments must already be loaded here, because setting the unit runs the setter
+                ' that filters _segmentosNegocio. A failure in this block only shows the message
+                ' and keeps whatever lists were loaded before.
+                SelectedUnidadNegocio = _unidadesNegocio.Where(Function(u) u.id_unidadNegocio = 1).FirstOrDefault()
+            End If
+
+        Catch ex As Exception
+            MessageBox.Show("Ocurrio un error al obtener listas de filtro.")
+        End Try
+
         If SelectedUnidadNegocio IsNot Nothing Then
             selectedUnidadNegocioId = SelectedUnidadNegocio.id_unidadNegocio
         End If
@@ -322,9 +342,8 @@ Public Class dashboardViewModel
             selectedStatusId = listStatus.FirstOrDefault()
         End If
 
-        ' On the first call the filter lists are not loaded yet, so SelectedUnidadNegocio is still
-        ' Nothing and every query runs with a null unit id. Once the default unit is chosen further
-        ' down, the queries run again with it.
+        ' On the first call the filter lists loaded above have chosen the default unit, so the
+        ' queries run with it.
         _db.GetRequisByDpt(StartDate, EndDate, segmentoList, listStatus, selectedUnidadNegocioId)
         If _db._result Then
             _requisDepartmentList = _db.ConvertRequisDepartmentToList(_db._dataTable)
@@ -346,38 +365,16 @@ Public Class dashboardViewModel
             _requisDepartmentCost = _db.ConvertRequisCostList(_db._dataTable)
         End If
 
-        Try
-
-            ' Filter lists load only while the unit list is empty, so later calls reuse them. If
-            ' the unit query returns no rows, the next call tries again.
-            If _unidadesNegocio Is Nothing Or _unidadesNegocio.Count = 0 Then
-                _unidadesNegocio = _db.GetUnidadNegocio()
-                _segmentosNegocio = _db.GetSegmentoNegocio()
-                _statusRequis = _db.GetStatusRequis()
-                _statusRequis = _statusRequis.OrderBy(Function(r) r.id_status).ToList()
-                _segmentosNegocio = _segmentosNegocio.OrderBy(Function(r) r.id_UnidadNegocio).ToList()
-                ' Segments must already be loaded here, because setting the unit runs the setter
-                ' that filters _segmentosNegocio. A failure in this block only shows the message
-                ' and keeps whatever lists were loaded before.
-                SelectedUnidadNegocio = _unidadesNegocio.Where(Function(u) u.id_unidadNegocio = 1).FirstOrDefault()
-            End If
-
-        Catch ex As Exception
-            MessageBox.Show("Ocurrio un error al obtener listas de filtro.")
-        End Try
-
-        If selectedUnidadNegocioId Is Nothing AndAlso SelectedUnidadNegocio IsNot Nothing Then
-            SeedData(filter)
-        End If
-
     End Sub
 
     Public Sub PageLoad()
-        ' With no department rows the method returns early after assigning the filter collections.
-        ' Totals and charts then keep their previous values, or stay unset on the first load.
+        ' New collections are assigned instead of changing the old ones, so the setters raise
+        ' PropertyChanged and the bindings refresh.
+        UnidadNegocioObserv = New ObservableCollection(Of UnidadNegocio)(_unidadesNegocio)
+        StatusRequiObserv = New ObservableCollection(Of StatusRequis)(_statusRequis)
+        ' With no department rows the method returns early. Totals and charts then keep their
+        ' previous values, or stay unset on the first load.
         If _requisDepartmentList.Count = 0 Then
-            UnidadNegocioObserv = New ObservableCollection(Of UnidadNegocio)(_unidadesNegocio)
-            StatusRequiObserv = New ObservableCollection(Of StatusRequis)(_statusRequis)
             Return
         End If
         'Calculate Totals
@@ -390,10 +387,6 @@ Public Class dashboardViewModel
         TotalDeliveredRequis = _requisDeliverList.Sum(Function(r) r.TotalRequisDelivered)
         TotalPendingRequis = _requisDeliverList.Sum(Function(r) r.TotalRequisPending)
         TotalRequisOnTime = _requisDeliverList.Sum(Function(r) r.TotalRequisOnTime)
-        ' New collections are assigned instead of changing the old ones, so the setters raise
-        ' PropertyChanged and the bindings refresh.
-        UnidadNegocioObserv = New ObservableCollection(Of UnidadNegocio)(_unidadesNegocio)
-        StatusRequiObserv = New ObservableCollection(Of StatusRequis)(_statusRequis)
         ' Filtrar los segmentos de la unidad de negocio seleccionada
         If SelectedUnidadNegocio IsNot Nothing Then
             ' Same filter as the SelectedUnidadNegocio setter, so the segment list matches the
