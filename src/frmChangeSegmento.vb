@@ -148,52 +148,10 @@ Public Class frmChangeSegmento
 
     ''' <summary>
     ''' Runs whenever the unit changes and rebuilds the department list for the new unit, under the
-    ''' same rules as llenar_segmentoNegocioAgro.
+    ''' same rules as at load, with the requisition's department selected again.
     ''' </summary>
     Private Sub cbUnidadNegocio_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbUnidadNegocio.SelectedIndexChanged
-        Dim UnifiedNegocioSelected As Object = cbUnidadNegocio.SelectedItem("id_unidadNegocio")
-        Dim valorSegmentoPorUsuario As Object
-        Dim queryValueSegmento As String = "SELECT id_departamento FROM Usuarios WHERE id_usuario=@UsuarioID"
-
-        Using cmdValueSegmento As New SqlCommand(queryValueSegmento, conexion)
-            cmdValueSegmento.Parameters.AddWithValue("@UsuarioID", usuarioID)
-            Dim resultValueSegmento = cmdValueSegmento.ExecuteScalar()
-            If Not IsDBNull(resultValueSegmento) Then
-                valorSegmentoPorUsuario = resultValueSegmento
-            End If
-        End Using
-        Dim queryDepartamento As String = ""
-        ' The same departments as at load see every department of the unit except 14 and 39.
-        If (valorSegmentoPorUsuario = 5 Or valorSegmentoPorUsuario = 8 Or valorSegmentoPorUsuario = 9 Or valorSegmentoPorUsuario = 14 Or
-                valorSegmentoPorUsuario = 10 Or valorSegmentoPorUsuario = 35 Or valorSegmentoPorUsuario = 12 Or valorSegmentoPorUsuario = 34 Or valorSegmentoPorUsuario = 37 Or valorSegmentoPorUsuario = 42 Or
-                valorSegmentoPorUsuario = 24 Or valorSegmentoPorUsuario = 58 Or valorSegmentoPorUsuario = 52 Or valorSegmentoPorUsuario = 51 Or valorSegmentoPorUsuario = 30 Or valorSegmentoPorUsuario = 49) And tipoUsuario <> 4 Then
-
-            queryDepartamento = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio AND id_departamento <> 14 AND id_departamento <> 39"
-
-        ElseIf valorSegmentoPorUsuario = 17 Then
-            queryDepartamento = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio AND (id_departamento = 17 OR id_departamento = 23 OR id_departamento = 42)"
-        ElseIf valorSegmentoPorUsuario = 48 Then
-            queryDepartamento = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio AND (id_departamento = 48 OR id_departamento = 46 OR id_departamento = 33)"
-        ElseIf valorSegmentoPorUsuario = 3 Then
-            queryDepartamento = "SELECT * FROM Departamento WHERE (id_departamento = @idDepartamento OR id_departamento = 1) AND id_UnidadNegocio = @idUnidadNegocio"
-        ElseIf tipoUsuario = 4 Then
-            queryDepartamento = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio AND id_departamento <> 14 AND id_departamento <> 39"
-        Else
-            queryDepartamento = "SELECT * FROM Departamento WHERE id_departamento = @idDepartamento AND id_UnidadNegocio = @idUnidadNegocio AND id_departamento <> 14 AND id_departamento <> 39"
-        End If
-        Dim dataAdapter As New SqlDataAdapter(queryDepartamento, conexion)
-        dataAdapter.SelectCommand.Parameters.AddWithValue("@idUnidadNegocio", UnifiedNegocioSelected)
-        dataAdapter.SelectCommand.Parameters.AddWithValue("@idDepartamento", If(valorSegmentoPorUsuario, DBNull.Value))
-        Dim dataTable As New DataTable("Departmento")
-        dataAdapter.Fill(dataTable)
-
-        dataTable.Columns.Add("DisplayColumn", GetType(String), "segmento_Negocio + ' - ' + nombre_departamento")
-
-        With cbSegmentoNegocio
-            .DataSource = dataTable
-            .ValueMember = "id_departamento"
-            .DisplayMember = "DisplayColumn"
-        End With
+        llenar_segmentoNegocioAgro()
         cbSegmentoNegocio.SelectedValue = IDDEPARTAMENTOSELECION
 
     End Sub
