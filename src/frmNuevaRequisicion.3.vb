@@ -147,6 +147,7 @@ Partial Public Class frmNuevaRequisicion
 
             End Using
         End Using
+        If String.IsNullOrEmpty(coordinadorCorreo) Then Exit Sub
 
         Dim SmtpServer As New SmtpClient("mail.empresa.example")
         SmtpServer.Port = 587
@@ -232,7 +233,6 @@ Partial Public Class frmNuevaRequisicion
             .Body = strHtml
             .IsBodyHtml = True
             .Priority = MailPriority.Normal
-            If String.IsNullOrEmpty(coordinadorCorreo) Then Exit Sub
             .To.Add(coordinadorCorreo)
             If Not String.IsNullOrEmpty(coordinadorCorreo2) Then
                 .CC.Add(coordinadorCorreo2) ' Agregar destinatario condicionalmente
@@ -297,6 +297,8 @@ Partial Public Class frmNuevaRequisicion
 
             End Using
         End Using
+        ' If the user has no id_autorizante1, the INNER JOIN returns no row and no mail is prepared.
+        If String.IsNullOrEmpty(correoDestinatario1) Then Exit Sub
 
         Dim SmtpServer As New SmtpClient("mail.empresa.example")
         SmtpServer.Port = 587
@@ -373,9 +375,6 @@ Partial Public Class frmNuevaRequisicion
             .Body = strHtml
             .IsBodyHtml = True
             .Priority = MailPriority.Normal
-            ' If the user has no id_autorizante1, the INNER JOIN returns no row and
-            ' correoDestinatario1 is Nothing, and no mail is prepared.
-            If String.IsNullOrEmpty(correoDestinatario1) Then Exit Sub
             .To.Add(correoDestinatario1)
 
             If Not String.IsNullOrEmpty(correoDestinatario2) Then
