@@ -555,7 +555,6 @@ Public Class frmMainAlmacen
                 Dim ConceptoServicio As Object = Row("Caracteristicas")
                 Dim Proveedor As Object = Row("Proveedor")
                 Dim FechaEnvioProv As Object = Row("FechaEnvioProveedor")
-                Dim Fecha_EntregaProveedor As Object = Row("FechaEntregaProveedor")
                 Dim FechaEnvioProveedor As Object = Row("FechaEnvioProveedor") '
                 Dim DiasRespuesta As Object = Row("DiasRespuesta") '
                 Dim TipoMoneda As Object = Row("TipoMoneda")
