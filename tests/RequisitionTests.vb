@@ -202,20 +202,25 @@ Public Class RequisitionTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM requisicion_detalle WHERE id_requi = @p0", folio)))
     End Sub
 
-    ' J14 (almacen, Tus requisiciones, "Imprimir"): a PDF under C:\requisitions with the folio and its line.
-    <Fact>
-    Public Sub PrintWritesPdf()
-        Dim folio = Requisicion(4)
+    ' The user (of type 4) prints the requisition from "Tus requisiciones" ("Imprimir"); the files it wrote under C:\requisitions.
+    Private Function Imprimir(usuario As String, folio As Integer) As String()
         IO.Directory.CreateDirectory("C:\\requisitions") ' the folder the program makes before its first print
         Dim antes = IO.Directory.GetFiles("C:\\requisitions")
-        Using m = Principal(Of frmMainAlmacen)("almacen")
+        Using m = Principal(Of frmMainAlmacen)(usuario)
             Luego(Of frmRequisicionesS)(Sub(f)
                                             ClicCelda(f.dgv_Requisiciones, Fila(f.dgv_Requisiciones, "ID", folio), 14)
                                             f.Close()
                                         End Sub)
             Ejecutar(Sub() Clic(m, "Button3"))
         End Using
-        Dim pdf = IO.Directory.GetFiles("C:\\requisitions").Except(antes).Single()
+        Return IO.Directory.GetFiles("C:\\requisitions").Except(antes).ToArray()
+    End Function
+
+    ' J14 (almacen, Tus requisiciones, "Imprimir"): a PDF under C:\requisitions with the folio and its line.
+    <Fact>
+    Public Sub PrintWritesPdf()
+        Dim folio = Requisicion(4)
+        Dim pdf = Imprimir("almacen", folio).Single()
         Assert.Matches("requisicion_[-_0-9]+\.pdf$", pdf)
         Using doc = PdfDocument.Open(IO.File.ReadAllBytes(pdf))
             Dim texto = String.Join(" ", doc.GetPages().SelectMany(Function(p) p.GetWords()).Select(Function(w) w.Text))
@@ -228,17 +233,7 @@ Public Class RequisitionTests
     <Fact>
     Public Sub PrintWithoutSignatureWritesPdf()
         Dim usuario = CInt(Valor("INSERT INTO Usuarios (nombre_usuario, [contraseña_usuario], nombre_completo, correo, IdTipoUsuario, id_departamento, id_unidadNegocio) VALUES ('almacen14', '1234', 'ALMACEN SIN FIRMA', 'almacen14@empresa.example', 4, 33, 1); SELECT SCOPE_IDENTITY()"))
-        Dim folio = Requisicion(usuario)
-        IO.Directory.CreateDirectory("C:\\requisitions")
-        Dim antes = IO.Directory.GetFiles("C:\\requisitions")
-        Using m = Principal(Of frmMainAlmacen)("almacen14")
-            Luego(Of frmRequisicionesS)(Sub(f)
-                                            ClicCelda(f.dgv_Requisiciones, Fila(f.dgv_Requisiciones, "ID", folio), 14)
-                                            f.Close()
-                                        End Sub)
-            Ejecutar(Sub() Clic(m, "Button3"))
-        End Using
-        Assert.Single(IO.Directory.GetFiles("C:\\requisitions").Except(antes))
+        Assert.Single(Imprimir("almacen14", Requisicion(usuario)))
     End Sub
 
     ' J15 (almacen, Cambiar Firma): the drawn signature is stored as a PNG and named in USUARIOS.firma_usuario.
