@@ -229,6 +229,8 @@ Public Class AuthorizationTests
                 Ejecutar(Sub() Clic(m, "btnAutorizar"))
             Finally
                 revision?.Dispose()
+                ' Back to the amount and observation of the other requisitions of solicita's lists.
+                Valor("UPDATE requisicion SET observacion_solicita = 'PRUEBA AUTORIZACION', monto_aprobado = 0 WHERE id_requi = @p0", a)
             End Try
         End Using
         Assert.Equal(3, CInt(Valor("SELECT status_requi FROM requisicion WHERE id_requi = @p0 AND check_autoriza = 1", a)))
