@@ -52,7 +52,7 @@ Friend Module Ui
     ''' <summary>Runs the start of a job and every queued step; fails when a step's window never opened or a handler threw.</summary>
     Public Sub Ejecutar(inicio As Action, Optional segundos As Integer = 60)
         Mensajes.Clear() : errores.Clear() : vistos.Clear() : enCurso = 0
-        Dim antes As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
+        Dim antes As New HashSet(Of Form)(Ventanas())
         Dim limite = Date.Now.AddSeconds(segundos)
         Dim t As New Timer With {.Interval = 100}
         Dim enPaso = False
@@ -93,10 +93,21 @@ Friend Module Ui
         If pendientes.Count > 0 Then Throw New Exception("No se abrió: " & String.Join(", ", pendientes) & ". Mensajes: " & String.Join(" | ", Mensajes))
     End Sub
 
+    ' The open windows. A message box the program shows from a worker thread (frmMainAlmacen's product sync) joins
+    ' Application.OpenForms on that thread, so a copy that it interrupts is taken again.
+    Private Function Ventanas() As List(Of Form)
+        Do
+            Try
+                Return Application.OpenForms.Cast(Of Form).ToList()
+            Catch ex As InvalidOperationException
+            End Try
+        Loop
+    End Function
+
     ''' <summary>Lets the message loop paint and run its timers, as the screen does between a user's actions.</summary>
     Public Sub Bombear()
         For i = 1 To 5
-            For Each f In Application.OpenForms.Cast(Of Form).ToList()
+            For Each f In Ventanas()
                 If f.Visible Then f.Refresh()
             Next
             Application.DoEvents()
@@ -107,7 +118,7 @@ Friend Module Ui
     ' Starts the step whose window is shown. The step runs from the window's message queue, not inside the timer
     ' (Mono does not tick a timer again while its Tick runs): the windows a step opens get their own steps.
     Private Sub Avanzar(antes As HashSet(Of Form), ByRef limite As Date)
-        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+        For Each f In Ventanas()
             If antes.Contains(f) OrElse vistos.Contains(f) OrElse Not f.Visible OrElse f.IsDisposed Then Continue For
             abiertas.Add(f)
             Dim paso = If(EsMensaje(f), Nothing, pasos.FirstOrDefault(Function(x) x.Tipo IsNot Nothing AndAlso x.Tipo.IsInstanceOfType(f)))
@@ -134,7 +145,7 @@ Friend Module Ui
             ' Nothing more will happen: close the dialogs the job left open so the test ends.
             limite = Date.MaxValue
             errores.Add(New TimeoutException("El trabajo no terminó a tiempo"))
-            For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso Not antes.Contains(x)).ToList()
+            For Each f In Ventanas().Where(Function(x) x.Modal AndAlso Not antes.Contains(x))
                 f.DialogResult = DialogResult.Cancel
             Next
         End If
