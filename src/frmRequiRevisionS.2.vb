@@ -227,16 +227,16 @@ Public Class frmRequiRevisionS
 
     ''' <summary>
     ''' Only the authorizer's name is shown. When id_autorizante is NULL the INNER JOIN returns
-    ''' nothing, and the read then fails into the catch.
+    ''' nothing, and the name is left as it is.
     ''' </summary>
     Private Sub obtener_FirmaAutorizante()
         Try
             Dim mycommand As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             mycommand.Parameters.AddWithValue("@idRequi", idRequi)
             Dim myreader As SqlDataReader = mycommand.ExecuteReader
-            myreader.Read()
-
-            txtAutoriza.Text = myreader(1)
+            If myreader.Read() Then
+                txtAutoriza.Text = myreader(1)
+            End If
 
 
             myreader.Close()
@@ -301,11 +301,11 @@ Public Class frmRequiRevisionS
             Dim rutaArchivo As String = ""
 
             ' File rows are written for every staged image before any upload happens. A failed
-            ' upload only shows a message, so its row stays, pointing at a path with no file.
+            ' upload removes its row and shows a message.
             For Each datosArchivo As FileData In selectedFiles
                 ' This must match the path used for the upload below. For example, a picked "Foto
-                ' A.jpg" staged as "FotoA.jpg_4821" is stored and uploaded as
-                ' "/Requisiciones/FOTOS PRODUCTOS/FotoA.jpg_4821".
+                ' A.jpg" staged as "FotoA_4821.jpg" is stored and uploaded as
+                ' "/Requisiciones/FOTOS PRODUCTOS/FotoA_4821.jpg".
                 rutaArchivo = "/Requisiciones/FOTOS PRODUCTOS/" & String.Format("{0}", datosArchivo.FileName)
 
                 Using comandoInsercion As New SqlCommand(insertarArchivosDetalle, conexion)
@@ -325,6 +325,11 @@ Public Class frmRequiRevisionS
                     Dim ftpManager As New FTP_Helper
                     ftpManager.SaveFile(datosArchivo.FilePath, ConfigurationManager.AppSettings("FTPHost") & rutaArchivo)
                 Catch ex As Exception
+                    Using comandoBorrado As New SqlCommand("DELETE FROM Archivos_RequisicionDetalle WHERE id_detalle = @IdDetalle AND ruta_archivo = @RutaArchivo", conexion)
+                        comandoBorrado.Parameters.AddWithValue("@IdDetalle", idDetalleGenerado)
+                        comandoBorrado.Parameters.AddWithValue("@RutaArchivo", rutaArchivo)
+                        comandoBorrado.ExecuteNonQuery()
+                    End Using
                     MessageBox.Show($"Ocurrió un error al guardar el archivo, favor de intentarlo mas tarde.")
                 End Try
             Next
@@ -404,7 +409,7 @@ Public Class frmRequiRevisionS
             Dim fecha As String = Format(Date.Today, "ddMMyy")
 
             Dim extension As String = Path.GetExtension(OpenFileDialog1.FileName)
-            If (extension = ".pdf") Then
+            If String.Equals(extension, ".pdf", StringComparison.OrdinalIgnoreCase) Then
 
                 Dim randomNumber As Integer = DateTime.Now.Millisecond And Integer.MaxValue
                 Dim nombre As String = fecha & "_" & idRequi & "_" & usuarioID & "_" & randomNumber & ".pdf"
@@ -417,10 +422,11 @@ Public Class frmRequiRevisionS
                     ftpManager.SaveFile(OpenFileDialog1.FileName, ConfigurationManager.AppSettings("FTPHost") & carpeta)
                 Catch ex As Exception
                     MessageBox.Show($"Ocurrio un error al guardar el archivo, favor de intentarlo mas tarde.")
+                    Return
                 End Try
 
 
-                ' The Archivos row is written even when the upload above failed.
+                ' The Archivos row is written only after the upload above succeeds.
                 Dim mycommand As New SqlCommand("INSERT INTO Archivos (nombre_archivo, ruta_archivo, id_requi) VALUES (@nombreArchivo, @rutaArchivo, @idRequi)", conexion)
                 mycommand.Parameters.AddWithValue("@nombreArchivo", nombre)
                 mycommand.Parameters.AddWithValue("@rutaArchivo", carpeta)
@@ -769,6 +775,7 @@ Public Class frmRequiRevisionS
         If reader(1) IsNot DBNull.Value Then
             esCoordinador2 = reader(1)
         End If
+        reader.Close()
 
         IsEditableVariable = manejadorDb.GetIsEditable(idRequi)
 
@@ -955,7 +962,10 @@ Public Class frmRequiRevisionS
             Dim mycommand = New SqlCommand("SELECT prod_stock, id_unidad FROM productos where id_producto = @idProducto", conexion)
             mycommand.Parameters.AddWithValue("@idProducto", idProductoSelected)
             Dim myreader = mycommand.ExecuteReader
-            myreader.Read()
+            If Not myreader.Read() Then
+                myreader.Close()
+                Return
+            End If
             idUnidadProducto = myreader(1)
 
 
@@ -1264,6 +1274,7 @@ Public Class frmRequiRevisionS
 
                 ' Any non-null prod_nuevo blocks the product until purchasing validates it.
                 productoAprobado = Not IsDBNull(reader("prod_nuevo"))
+                reader.Close()
 
             End Using
 
@@ -1386,10 +1397,10 @@ Public Class frmRequiRevisionS
                 Dim aleatorio As New Random()
 
                 Dim fileBytes As Byte() = System.IO.File.ReadAllBytes(filePath)
-                ' The random suffix goes after the extension, so "Foto A.jpg" becomes
-                ' "FotoA.jpg_4821". The suffix ranges from 0 to 99998.
+                ' The random suffix goes before the extension, so "Foto A.jpg" becomes
+                ' "FotoA_4821.jpg". The suffix ranges from 0 to 99998.
                 Dim datosArchivo As New FileData() With {
-                        .FileName = $"{System.IO.Path.GetFileName(filePath).Replace(" ", "").Replace(" - ", "").Replace(" & ", "")}_{aleatorio.Next(0, 99999)}",
+                        .FileName = $"{System.IO.Path.GetFileNameWithoutExtension(filePath).Replace(" ", "").Replace(" - ", "").Replace(" & ", "")}_{aleatorio.Next(0, 99999)}{System.IO.Path.GetExtension(filePath)}",
                         .FileType = System.IO.Path.GetExtension(filePath),
                         .FileContent = fileBytes,
                         .FilePath = filePath
@@ -1440,6 +1451,7 @@ Public Class frmRequiRevisionS
                 motivo = dgv_Detalle.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
 
             ElseIf columnName.Equals("cantidad") Then
+                If Not IsNumeric(dgv_Detalle.Rows(e.RowIndex).Cells(e.ColumnIndex).Value) Then Return
                 cantidad = dgv_Detalle.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
             End If
 
