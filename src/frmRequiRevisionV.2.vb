@@ -3,6 +3,7 @@ Imports System.Data.SqlClient
 Imports System.IO
 
 Public Class frmRequiRevisionV
+    Private idProveedorRequi As Object
     Private Sub formato_DgvDetalle()
         dgv_Detalle.Columns.Clear()
         dgv_Detalle.Columns.Add("ID", "ID")
@@ -41,6 +42,7 @@ Public Class frmRequiRevisionV
         ' set before either runs.
         usuarioRequi = dr(2)
         lblProveedor.Text = dr(6)
+        idProveedorRequi = dr(7)
 
         txtProveedor.Text = dr(6)
         txtObservacionesA.Text = dr(3)
@@ -116,7 +118,7 @@ Public Class frmRequiRevisionV
 
     End Sub
     Private Sub completar_requisicion()
-        Dim f_entregaEstimada As Date = Format(dtpEntregaEstimada.Value, "dd/MM/yyyy HH:mm:ss")
+        Dim f_entregaEstimada As Date = dtpEntregaEstimada.Value
         Dim idAut1 As Integer = idAutorizante1(usuarioRequi)
         Dim idAut2 As Integer = idAutorizante2(usuarioRequi)
 
@@ -135,33 +137,35 @@ Public Class frmRequiRevisionV
             ' drA stays open while forzar and fechas run on the same connection, so several open
             ' readers must be allowed on it.
             drA.Read()
-            ' Amounts below the first approver's limit go to idAut1, and amounts above it go to
+            ' Amounts up to the first approver's limit go to idAut1, and amounts above it go to
             ' idAut2. The text is converted to a number to compare with the limit.
-            If txtMonto.Text < drA(0) Then
-                Dim forzar As New SqlCommand("UPDATE REQUISICION SET status_requi=2, monto_aprobado=@monto, requi_leida='0', id_autorizante = @idAutorizante, llena_full=1" & " " &
+            If txtMonto.Text <= drA(0) Then
+                Dim forzar As New SqlCommand("UPDATE REQUISICION SET status_requi=2, monto_aprobado=@monto, requi_leida='0', id_autorizante = @idAutorizante, llena_full=1, id_proveedor=@idProveedor" & " " &
                                              "WHERE id_requi = @idRequi ", conexion)
                 forzar.Parameters.AddWithValue("@monto", txtMonto.Text)
                 forzar.Parameters.AddWithValue("@idAutorizante", idAut1)
+                forzar.Parameters.AddWithValue("@idProveedor", idProveedorRequi)
                 forzar.Parameters.AddWithValue("@idRequi", idRequi)
                 Dim r2 As Integer
                 r2 = forzar.ExecuteNonQuery
                 'Insertar fecha entrega estimada
                 Dim fechas As New SqlCommand("INSERT INTO fechas_requisicion (entrega_estimada, id_requi) VALUES (@entregaEstimada, @idRequi)", conexion)
-                fechas.Parameters.AddWithValue("@entregaEstimada", CStr(f_entregaEstimada))
+                fechas.Parameters.AddWithValue("@entregaEstimada", f_entregaEstimada)
                 fechas.Parameters.AddWithValue("@idRequi", idRequi)
                 Dim r3 As Integer
                 r3 = fechas.ExecuteNonQuery
             ElseIf txtMonto.Text > drA(0) Then
-                Dim forzar As New SqlCommand("UPDATE REQUISICION SET status_requi=2, monto_aprobado=@monto, requi_leida='0', id_autorizante = @idAutorizante, llena_full=1" & " " &
+                Dim forzar As New SqlCommand("UPDATE REQUISICION SET status_requi=2, monto_aprobado=@monto, requi_leida='0', id_autorizante = @idAutorizante, llena_full=1, id_proveedor=@idProveedor" & " " &
                                              "WHERE id_requi = @idRequi ", conexion)
                 forzar.Parameters.AddWithValue("@monto", txtMonto.Text)
                 forzar.Parameters.AddWithValue("@idAutorizante", idAut2)
+                forzar.Parameters.AddWithValue("@idProveedor", idProveedorRequi)
                 forzar.Parameters.AddWithValue("@idRequi", idRequi)
                 Dim r2 As Integer
                 r2 = forzar.ExecuteNonQuery
                 'Insertar fecha entrega estimada
                 Dim fechas As New SqlCommand("INSERT INTO fechas_requisicion (entrega_estimada, id_requi) VALUES (@entregaEstimada, @idRequi)", conexion)
-                fechas.Parameters.AddWithValue("@entregaEstimada", CStr(f_entregaEstimada))
+                fechas.Parameters.AddWithValue("@entregaEstimada", f_entregaEstimada)
                 fechas.Parameters.AddWithValue("@idRequi", idRequi)
                 Dim r3 As Integer
                 r3 = fechas.ExecuteNonQuery
@@ -195,6 +199,7 @@ Public Class frmRequiRevisionV
             Dim dr As SqlDataReader = cmd.ExecuteReader
             dr.Read()
             txtProveedor.Text = dr.Item(0)
+            idProveedorRequi = idProveedor
             dr.Close()
         End If
     End Sub
@@ -206,9 +211,10 @@ Public Class frmRequiRevisionV
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then 'si seleccionamos archivo
             Dim fecha As String = Format(DateTime.Today, "ddMMyy") 'obtener la fecha y guardarla en formato ddmmyy
             Dim extension As String = IO.Path.GetExtension(OpenFileDialog1.FileName) 'tomamos extension del archivo y comparamos si es PDF
-            ' This comparison is case-sensitive, so a file ending in ".PDF" gets the format error.
-            If extension = ".pdf" Then
+            ' The comparison ignores case, so a file ending in ".PDF" is accepted as well.
+            If String.Equals(extension, ".pdf", StringComparison.OrdinalIgnoreCase) Then
                 ' Rnd() is in [0, 1), so the suffix is always between 1 and 999.
+                Randomize()
                 Dim numAleatorio As Integer = CInt(Int(999 * Rnd()) + 1)
                 ' For requisition 15, user 7 and suffix 42, the name is the ddMMyy date followed
                 ' by " 15 7_42.pdf".
@@ -225,6 +231,7 @@ Public Class frmRequiRevisionV
 
                 Catch ex As Exception
                     MessageBox.Show("Ocurrio un error al guardar el archivo, favor de intentarlo mas tarde.")
+                    Exit Sub
                 End Try
                 'insertamos a la base de datos
                 Dim cmdArchivo As New SqlCommand("INSERT INTO Archivos (nombre_archivo, ruta_archivo, id_requi) VALUES (@nombreArchivo, @rutaArchivo, @idRequi)", conexion)
@@ -301,14 +308,18 @@ Public Class frmRequiRevisionV
         If dgv_Archivos.RowCount <= 0 Or txtProveedor.Text = "" Or txtMonto.Text = "" Then
             If MsgBox("Aun faltan datos importantes ¿Desea enviar requisición de todas formas?", MsgBoxStyle.OkCancel, "Requisiciones") = MsgBoxResult.Ok Then
                 completar_requisicion()
-                Me.DialogResult = System.Windows.Forms.DialogResult.OK
-                Me.Close()
+                If txtMonto.Text <> "" AndAlso txtMonto.Text <> 0 Then
+                    Me.DialogResult = System.Windows.Forms.DialogResult.OK
+                    Me.Close()
+                End If
             End If
         Else
             If MsgBox("¿Desea enviar requisición?", MsgBoxStyle.OkCancel, "Requisiciones") = MsgBoxResult.Ok Then
                 completar_requisicion()
-                Me.DialogResult = System.Windows.Forms.DialogResult.OK
-                Me.Close()
+                If txtMonto.Text <> "" AndAlso txtMonto.Text <> 0 Then
+                    Me.DialogResult = System.Windows.Forms.DialogResult.OK
+                    Me.Close()
+                End If
             End If
         End If
 
@@ -366,7 +377,7 @@ Public Class frmRequiRevisionV
         If usuarioRequi = 0 Then
             Exit Sub
         Else
-            If txtMonto.Text = "" Then
+            If Not IsNumeric(txtMonto.Text) Then
 
             Else
                 Dim montoComparar As Double
@@ -391,7 +402,7 @@ Public Class frmRequiRevisionV
                 ' The approver follows the requester's first approver's monto_autorizado. For
                 ' example, with a limit of 10,000 an amount of 8,000 shows approver 1 in black,
                 ' and 12,000 shows approver 2 in blue. The text is converted to a number for the
-                ' comparison, so text that is not numeric throws.
+                ' comparison.
                 If txtMonto.Text <= montoComparar Then
                     txtAutoriza.Text = drr(0)
                     idAutorizante = dr(0)
