@@ -46,6 +46,7 @@ Public Class frmRequiRevisionV
         ' non-zero requester and runs its approver lookup.
         usuarioRequi = lector(2)
         lblProveedor.Text = lector(6)
+        idProveedor = lector(7)
         txtProveedor.Text = lector(6)
         txtObservacionesA.Text = lector(3)
 
@@ -114,11 +115,12 @@ Public Class frmRequiRevisionV
     ''' txtAutoriza while loading.
     ''' </summary>
     Private Sub obtener_FirmaAutorizante()
+        Dim lector As SqlClient.SqlDataReader = Nothing
         Try
             'OBTENER NOMBRE AUTORIZANTE
             Dim select_datos As New SqlClient.SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             select_datos.Parameters.AddWithValue("@idRequi", idRequi)
-            Dim lector As SqlClient.SqlDataReader = select_datos.ExecuteReader
+            lector = select_datos.ExecuteReader
             ' When no row comes back, or the name is null, the exception is caught and only its
             ' message is shown.
             lector.Read()
@@ -128,6 +130,8 @@ Public Class frmRequiRevisionV
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If lector IsNot Nothing AndAlso Not lector.IsClosed Then lector.Close()
         End Try
     End Sub
     ''' <summary>
@@ -141,9 +145,8 @@ Public Class frmRequiRevisionV
         Dim vfechahora As Date
         Dim format_fecha As Date
         vfechahora = dtpEntregaEstimada.Value
-        ' The picker value goes through a dd/MM/yyyy text form and back into a Date, so it is
-        ' parsed again under the current culture.
-        format_fecha = Format(vfechahora, "dd/MM/yyyy HH:mm:ss")
+        ' The picker value is kept as a Date, with no text conversion in between.
+        format_fecha = vfechahora
 
 
         'ACTUALIZAR REQUISICION 
@@ -167,9 +170,10 @@ Public Class frmRequiRevisionV
             ' 2.
             If txtMonto.Text <= lecturauser2(0) Then
                 'actualizar requi
-                Dim cambios As New SqlClient.SqlCommand("UPDATE REQUISICION SET status_requi=2, monto_aprobado=@monto, requi_leida='0', id_autorizante = @idAutorizante, llena_full=1 WHERE id_requi = @idRequi ", conexion)
+                Dim cambios As New SqlClient.SqlCommand("UPDATE REQUISICION SET status_requi=2, monto_aprobado=@monto, requi_leida='0', id_autorizante = @idAutorizante, id_proveedor = @idProveedor, llena_full=1 WHERE id_requi = @idRequi ", conexion)
                 cambios.Parameters.AddWithValue("@monto", txtMonto.Text)
                 cambios.Parameters.AddWithValue("@idAutorizante", idAutorizante1)
+                cambios.Parameters.AddWithValue("@idProveedor", idProveedor)
                 cambios.Parameters.AddWithValue("@idRequi", idRequi)
                 cambios.ExecuteNonQuery()
 
@@ -183,9 +187,10 @@ Public Class frmRequiRevisionV
 
             ElseIf txtMonto.Text > lecturauser2(0) Then
                 'actualizar requi
-                Dim cambios As New SqlClient.SqlCommand("UPDATE REQUISICION SET status_requi=2, monto_aprobado=@monto, requi_leida='0', id_autorizante = @idAutorizante, llena_full=1 WHERE id_requi = @idRequi ", conexion)
+                Dim cambios As New SqlClient.SqlCommand("UPDATE REQUISICION SET status_requi=2, monto_aprobado=@monto, requi_leida='0', id_autorizante = @idAutorizante, id_proveedor = @idProveedor, llena_full=1 WHERE id_requi = @idRequi ", conexion)
                 cambios.Parameters.AddWithValue("@monto", txtMonto.Text)
                 cambios.Parameters.AddWithValue("@idAutorizante", idAutorizante2)
+                cambios.Parameters.AddWithValue("@idProveedor", idProveedor)
                 cambios.Parameters.AddWithValue("@idRequi", idRequi)
                 cambios.ExecuteNonQuery()
 
@@ -256,9 +261,10 @@ Public Class frmRequiRevisionV
                     Dim ftp As New FTP_Helper()
                     ftp.SaveFile(OpenFileDialog1.FileName, System.Configuration.ConfigurationManager.AppSettings("FTPHost") & ruta_archivo)
                 Catch ex As Exception
-                    ' The catch only shows a message and does not return, so the Archivos row
-                    ' below is still inserted when the upload fails.
+                    ' The catch shows a message and returns, so no Archivos row is inserted
+                    ' when the upload fails.
                     MessageBox.Show("Ocurrio un error al guardar el archivo, favor de intentarlo mas tarde.")
+                    Exit Sub
                 End Try
                 Dim guardar_archivo As New SqlClient.SqlCommand("INSERT INTO Archivos (nombre_archivo, ruta_archivo, id_requi) VALUES (@nombre, @ruta, @idRequi)", conexion)
                 guardar_archivo.Parameters.AddWithValue("@nombre", nombre_archivo)
@@ -342,20 +348,24 @@ Public Class frmRequiRevisionV
         If dgv_Archivos.RowCount <= 0 Or txtProveedor.Text = "" Or txtMonto.Text = "" Then
             Dim respuesta As Integer = MsgBox("Aun faltan datos importantes ¿Desea enviar requisición de todas formas?", MsgBoxStyle.OkCancel, "Requisiciones")
             ' MsgBox returns 1 for OK, so only OK sends. The form then closes with DialogResult.OK
-            ' even if completar_requisicion stopped at its amount check.
+            ' only if completar_requisicion got past its amount check.
             If respuesta = 1 Then
                 'completar requi
                 completar_requisicion()
-                DialogResult = DialogResult.OK
-                Me.Close()
+                If txtMonto.Text <> "" AndAlso txtMonto.Text <> 0 Then
+                    DialogResult = DialogResult.OK
+                    Me.Close()
+                End If
             End If
         Else
             Dim respuesta As Integer = MsgBox("¿Desea enviar requisición?", MsgBoxStyle.OkCancel, "Requisiciones")
             If respuesta = 1 Then
                 'completar requi
                 completar_requisicion()
-                DialogResult = DialogResult.OK
-                Me.Close()
+                If txtMonto.Text <> "" AndAlso txtMonto.Text <> 0 Then
+                    DialogResult = DialogResult.OK
+                    Me.Close()
+                End If
             End If
         End If
 
@@ -404,14 +414,14 @@ Public Class frmRequiRevisionV
 
     ''' <summary>
     ''' The RowCount guard keeps empty grids from reaching CurrentRow. The stored path in column 2
-    ''' is handed to the shell to open.
+    ''' is joined to the FilePath folder and handed to the shell to open.
     ''' </summary>
     Private Sub dgv_Archivos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
         If dgv_Archivos.RowCount = 0 Then
             Exit Sub
         End If
 
-        Process.Start(dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells(2).Value)
+        Process.Start(System.Configuration.ConfigurationManager.AppSettings("FilePath") & dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells(2).Value)
 
     End Sub
 
@@ -426,7 +436,7 @@ Public Class frmRequiRevisionV
         idAutorizante = 0
         If usuarioRequi = 0 Then
         Else
-            If txtMonto.Text <> "" Then
+            If IsNumeric(txtMonto.Text) Then
                 Dim montoAux As Double
 
                 Dim select_datos As New SqlClient.SqlCommand("SELECT id_autorizante1, id_autorizante2 FROM Usuarios where id_usuario=@usuarioRequi ", conexion)
