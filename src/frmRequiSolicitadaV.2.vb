@@ -110,8 +110,9 @@ Public Class frmRequiSolicitadaV
             Dim cmd As New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             cmd.Parameters.AddWithValue("@idRequi", CStr(idRequi))
             Dim dr As SqlDataReader = cmd.ExecuteReader
-            dr.Read()
-            txtAutoriza.Text = dr(1)
+            If dr.Read() Then
+                txtAutoriza.Text = dr(1)
+            End If
             dr.Close()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -159,9 +160,8 @@ Public Class frmRequiSolicitadaV
             Dim extension As String
             Dim servidor As String
             extension = System.IO.Path.GetExtension(OpenFileDialog1.FileName)
-            ' This comparison is case-sensitive, so a file ending in ".PDF" is rejected as the
-            ' wrong format.
-            If extension = ".pdf" Then
+            ' This comparison ignores case, so a file ending in ".PDF" is also accepted.
+            If String.Equals(extension, ".pdf", StringComparison.OrdinalIgnoreCase) Then
                 Dim nombre As Integer = System.DateTime.Now.Millisecond() And Integer.MaxValue
                 ' Stored name pattern is ddMMyy_idRequi_usuarioID_millisecond.pdf, for example
                 ' <ddMMyy>_12_7_345.pdf. The millisecond is 0 to 999, so the And with
@@ -174,11 +174,11 @@ Public Class frmRequiSolicitadaV
                 Try
                     Dim uploadfile As New FTP_Helper
                     uploadfile.SaveFile(OpenFileDialog1.FileName, ConfigurationManager.AppSettings("FTPHost") & SRutaFinal)
-
+                    txtTipoArchivo.Text = SnombreFinal
                 Catch ex As Exception
+                    txtTipoArchivo.Text = ""
                     MessageBox.Show("Ocurrio un error al guardar el archivo, favor de intentarlo mas tarde.")
                 End Try
-                txtTipoArchivo.Text = SnombreFinal
             Else
                 Dim formatoDoc = MsgBox("Formato de archivo incorrecto")
             End If
@@ -202,7 +202,7 @@ Public Class frmRequiSolicitadaV
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         ' A supplier, a nonzero amount and an uploaded file name are all required before a quote
         ' row is inserted.
-        If txtProveedor.Text = "" Or txtMonto.Text = 0 Or txtMonto.Text = 0 Or txtTipoArchivo.Text = "" Then
+        If txtProveedor.Text = "" Or Val(txtMonto.Text) = 0 Or Val(txtMonto.Text) = 0 Or txtTipoArchivo.Text = "" Then
             MsgBox("AGREGAR DATOS NECESARIOS")
         Else
             Try
@@ -228,7 +228,7 @@ Public Class frmRequiSolicitadaV
                 dtpEntregaEstimada.Value = Today
                 txtTipoArchivo.Text = ""
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message)
             End Try
         End If
 
@@ -292,11 +292,11 @@ Public Class frmRequiSolicitadaV
         ' connection must allow multiple active result sets.
         Dim dr As SqlDataReader = cmd.ExecuteReader
         dr.Read()
-        ' The amount is checked against the first approver's limit: below it goes to the first
+        ' The amount is checked against the first approver's limit: up to it goes to the first
         ' approver, above it to the second. With a limit of 5000, an amount of 3000 goes to the
-        ' first approver and 8000 to the second. An amount equal to the limit matches neither
-        ' branch, so nothing is updated.
-        If txtMonto.Text < dr(0) Then
+        ' first approver and 8000 to the second. An amount equal to the limit goes to the first
+        ' approver.
+        If txtMonto.Text <= dr(0) Then
 
             Dim cmda As New SqlCommand("UPDATE REQUISICION SET status_requi=1, monto_aprobado=@monto, requi_leida='0', id_autorizante = @idAutorizante, id_proveedor= @idProveedor, llena_full=1 WHERE id_requi = @idRequi ", conexion)
             cmda.Parameters.AddWithValue("@monto", txtMonto.Text)
