@@ -24,6 +24,11 @@ Public Class frmRequiSolicitadaV
     ''' upload before it passes the check.
     ''' </summary>
     Dim SnombreFinal As String = ""
+    ''' <summary>
+    ''' Requisition amount kept after txtMonto is reset to 0 by Button4_Click. It is read by
+    ''' completar_requisicion when txtMonto holds 0.
+    ''' </summary>
+    Dim montoRequi As String = "0"
 
     '_____________________________________________________________________________
     '_______________FORMATO DGV'S__________________________________________________
@@ -113,6 +118,7 @@ Public Class frmRequiSolicitadaV
         End If
         ' Replaces the 0 that Load placed in txtMonto with the stored monto_aprobado.
         txtMonto.Text = drEncabezado(5)
+        montoRequi = txtMonto.Text
         drEncabezado.Close()
         Dim drMaestro As SqlDataReader
         Dim cmdMaestro As SqlCommand
@@ -170,8 +176,9 @@ Public Class frmRequiSolicitadaV
             cmdFirmaAutori = New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_autorizante = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             cmdFirmaAutori.Parameters.AddWithValue("@idRequi", idRequi)
             drFirmaAutori = cmdFirmaAutori.ExecuteReader()
-            drFirmaAutori.Read()
-            txtAutoriza.Text = drFirmaAutori(1)
+            If drFirmaAutori.Read() Then
+                txtAutoriza.Text = drFirmaAutori(1)
+            End If
             drFirmaAutori.Close()
 
 
@@ -207,7 +214,7 @@ Public Class frmRequiSolicitadaV
             Dim dia As String = Format(DateTime.Today, "ddMMyy")
             Dim extension As String = System.IO.Path.GetExtension(OpenFileDialog1.FileName)
 
-            If extension = ".pdf" Then
+            If String.Equals(extension, ".pdf", StringComparison.OrdinalIgnoreCase) Then
                 ' Millisecond is 0 to 999, and the And mask leaves it unchanged. For requisition
                 ' 15, user 7 and millisecond 342, the name is the day stamp followed by
                 ' _15_7_342.pdf.
@@ -223,6 +230,10 @@ Public Class frmRequiSolicitadaV
 
                 Catch ex As Exception
                     MessageBox.Show("Ocurrio un error al guardar el archivo, favor de intentarlo mas tarde.")
+                    SnombreFinal = ""
+                    SRutaFinal = ""
+                    txtTipoArchivo.Text = ""
+                    Return
                 End Try
                 ' Button4_Click checks this text box to decide whether a file has been attached.
                 txtTipoArchivo.Text = SnombreFinal
@@ -267,6 +278,7 @@ Public Class frmRequiSolicitadaV
         ' entrega_estimada parameter.
         Dim FechaEntrega As Date = Format(dtpEntregaEstimada.Value, "dd/MM/yyyy HH:mm:ss")
         Dim fechaHoy As String = Format(Today, "dd/MM/yyyy HH:mm:ss")
+        Dim monto As String = If(Val(txtMonto.Text) = 0, montoRequi, txtMonto.Text)
         ' usuarioRequi must already be set by CARGAR_REQUISICION; these two ids are the candidate
         ' approvers returned for the requester.
         Dim idAutoriza1 As Integer = idAutorizante1(usuarioRequi)
@@ -286,11 +298,11 @@ Public Class frmRequiSolicitadaV
         ' Example: with a limit of 5000, an amount of 3000 goes to idAutoriza1 and 8000 goes to
         ' idAutoriza2. Both branches set status 1, mark it unread, store the amount, approver and
         ' supplier, and write the delivery and revision dates.
-        If txtMonto.Text < drEncabezado(0) Then
+        If monto <= drEncabezado(0) Then
             'autorizale solicitante
             Dim cmd1 As SqlCommand
             cmd1 = New SqlCommand("UPDATE REQUISICION SET status_requi=1, monto_aprobado=@monto, requi_leida='0', id_autorizante = @idAutorizante, id_proveedor= @idProveedor, llena_full=1 WHERE id_requi = @idRequi ", conexion)
-            cmd1.Parameters.AddWithValue("@monto", txtMonto.Text)
+            cmd1.Parameters.AddWithValue("@monto", monto)
             cmd1.Parameters.AddWithValue("@idAutorizante", idAutoriza1)
             cmd1.Parameters.AddWithValue("@idProveedor", idProveedor)
             cmd1.Parameters.AddWithValue("@idRequi", idRequi)
@@ -301,11 +313,11 @@ Public Class frmRequiSolicitadaV
             cmd2.Parameters.AddWithValue("@revision", fechaHoy)
             cmd2.Parameters.AddWithValue("@idRequi", idRequi)
             cmd2.ExecuteNonQuery()
-        ElseIf txtMonto.Text > drEncabezado(0) Then
+        ElseIf monto > drEncabezado(0) Then
             'autorizale gerente
             Dim cmd3 As SqlCommand
             cmd3 = New SqlCommand("UPDATE REQUISICION SET status_requi=1, monto_aprobado=@monto, requi_leida='0', id_autorizante = @idAutorizante, id_proveedor= @idProveedor, llena_full=1 WHERE id_requi = @idRequi ", conexion)
-            cmd3.Parameters.AddWithValue("@monto", txtMonto.Text)
+            cmd3.Parameters.AddWithValue("@monto", monto)
             cmd3.Parameters.AddWithValue("@idAutorizante", idAutoriza2)
             cmd3.Parameters.AddWithValue("@idProveedor", idProveedor)
             cmd3.Parameters.AddWithValue("@idRequi", idRequi)
@@ -382,6 +394,7 @@ Public Class frmRequiSolicitadaV
                 cmd2.Parameters.AddWithValue("@idRequi", idRequi)
                 cmd2.Parameters.AddWithValue("@idProveedor", idProveedor)
                 cmd2.ExecuteNonQuery()
+                montoRequi = txtMonto.Text
                 ' Rebuilding the columns before reloading clears the old rows, so the new file is
                 ' not shown twice.
                 formato_DgvArchivos()
@@ -393,7 +406,7 @@ Public Class frmRequiSolicitadaV
                 dtpEntregaEstimada.Value = Today
                 txtTipoArchivo.Text = ""
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message)
             End Try
         End If
     End Sub
