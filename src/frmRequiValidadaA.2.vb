@@ -39,6 +39,8 @@ Public Class frmRequiValidadaA
         dtrd.Close()
     End Sub
     Private Sub CARGAR_REQUISICION()
+        Dim DRED As SqlDataReader = Nothing
+        Dim DRED2 As SqlDataReader = Nothing
         Try
             ' Reset to "-" so a date that is NULL in the row never shows a leftover value.
             lblFechaSolic.Text = "-"
@@ -60,7 +62,7 @@ Public Class frmRequiValidadaA
                                             LEFT JOIN [BD_RenveMex].[dbo].[UTIL_Provider] PR ON R.id_proveedor = PR.Provider_ID
                                             WHERE R.id_requi=@idRequi", conexion)
             cd.Parameters.AddWithValue("@idRequi", idRequi)
-            Dim DRED As SqlDataReader = cd.ExecuteReader
+            DRED = cd.ExecuteReader
             DRED.Read()
 
             ' fechas_requisicion is LEFT JOINed, so any date may be NULL. Its label then stays
@@ -99,7 +101,7 @@ Public Class frmRequiValidadaA
 
             Dim cd2 As New SqlCommand("SELECT NOMBRE_DEPARTAMENTO, FIRMA_USUARIO, nombre_completo FROM Usuarios INNER JOIN Departamento ON usuarios.id_departamento = Departamento.id_departamento where id_usuario=@usuarioRequi ", conexion)
             cd2.Parameters.AddWithValue("@usuarioRequi", CStr(usuarioRequi))
-            Dim DRED2 As SqlDataReader = cd2.ExecuteReader
+            DRED2 = cd2.ExecuteReader
 
             DRED2.Read()
 
@@ -121,6 +123,9 @@ Public Class frmRequiValidadaA
             ' If no row matches, Read returns False and the next Item access throws. The message
             ' is shown and the remaining labels keep their previous text.
             MessageBox.Show(ex.Message)
+        Finally
+            If DRED IsNot Nothing AndAlso Not DRED.IsClosed Then DRED.Close()
+            If DRED2 IsNot Nothing AndAlso Not DRED2.IsClosed Then DRED2.Close()
         End Try
     End Sub
     Private Sub cargar_dgvArchivos()
@@ -158,7 +163,7 @@ Public Class frmRequiValidadaA
             cdValida.Parameters.AddWithValue("@idRequi", CStr(idRequi))
             Dim dtrValida As SqlDataReader = cdValida.ExecuteReader
             dtrValida.Read()
-            pctFirmaCompra.ImageLocation = dtrValida.Item(0)
+            pctFirmaCompra.ImageLocation = ConfigurationManager.AppSettings("FilePath") & dtrValida.Item(0)
             txtValida.Text = dtrValida.Item(1)
             lblCompras.Text = dtrValida.Item(1)
             dtrValida.Close()
