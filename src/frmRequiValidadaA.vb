@@ -53,6 +53,7 @@ Public Class frmRequiValidadaA
     End Sub
 
     Private Sub CARGAR_REQUISICION()
+        Dim db As SqlClient.SqlDataReader = Nothing
         Try
             ' Resets three date labels so that a null column shows a dash. lblFechaCompras keeps
             ' its designer dash when fecha_validacion is null.
@@ -74,7 +75,7 @@ Public Class frmRequiValidadaA
                                             LEFT JOIN [BD_RenveMex].[dbo].[UTIL_Provider] PR ON R.id_proveedor = PR.Provider_ID
                                             WHERE R.id_requi=@idRequi", conexion)
             cmd.Parameters.AddWithValue("@idRequi", idRequi)
-            Dim db As SqlClient.SqlDataReader = cmd.ExecuteReader
+            db = cmd.ExecuteReader
             ' Only the first row is used. If no requisition matches, reading db(0) throws and the
             ' Catch shows the message.
             db.Read()
@@ -128,6 +129,9 @@ Public Class frmRequiValidadaA
             dbD.Close()
 
         Catch ex As Exception
+            If db IsNot Nothing AndAlso Not db.IsClosed Then
+                db.Close()
+            End If
             MessageBox.Show(ex.Message)
         End Try
 
@@ -221,13 +225,13 @@ Public Class frmRequiValidadaA
     End Sub
 
     Private Sub dgv_Archivos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
-        ' Stops on an empty grid, where there is no row to open.
-        If dgv_Archivos.RowCount = 0 Then
+        ' Stops on an empty grid or a header, where there is no row to open.
+        If dgv_Archivos.RowCount = 0 OrElse e.RowIndex < 0 Then
             Return
         End If
         ' Starts the stored path, so the shell opens the file with its associated program. The row
-        ' comes from CurrentRow, the selected row, rather than from e.RowIndex.
-        System.Diagnostics.Process.Start(dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells(2).Value)
+        ' comes from e.RowIndex, the row that was double-clicked.
+        System.Diagnostics.Process.Start(dgv_Archivos.Rows(e.RowIndex).Cells(2).Value)
     End Sub
 
     Private Sub lblProveedor_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lblProveedor.LinkClicked
