@@ -258,10 +258,13 @@ Public Class frmRequiValidadaV
             dtreaderUsuarios2 = cmdUsuarios2.ExecuteReader
             ' This expects a validating user to exist. The exception is shown in a message box
             ' rather than stopping the form.
-            dtreaderUsuarios2.Read()
+            Try
+                dtreaderUsuarios2.Read()
 
-            lblCompras.Text = dtreaderUsuarios2(1)
-            dtreaderUsuarios2.Close()
+                lblCompras.Text = dtreaderUsuarios2(1)
+            Finally
+                dtreaderUsuarios2.Close()
+            End Try
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -366,6 +369,7 @@ Public Class frmRequiValidadaV
             SumMontoAprobado = SumMontoAprobado + total_cotizacion
             total_cotizacion = 0.0
             fecha_entrega_taller = "NO ASIGNADO"
+            dias_restantes = ""
 
         End While
         dtreaderLista.Close()
@@ -417,6 +421,7 @@ Public Class frmRequiValidadaV
     End Sub
 
     Private Sub dgvListaCompra_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvListaCompra.CellClick
+        If (e.RowIndex < 0) Then Return
 
         formato_circuloPorcentaje()
         ' Rebuilding the columns clears the previous order's lines, so repeated clicks do not
@@ -454,6 +459,7 @@ Public Class frmRequiValidadaV
 
             precioInsumo = dtreaderAutoriza(3)
             recibido = dtreaderAutoriza(4)
+            fecha_entrega = Nothing
 
             If Not IsDBNull(dtreaderAutoriza(5)) Then
 
@@ -525,7 +531,7 @@ Public Class frmRequiValidadaV
         If (e.ColumnIndex < 0) Then Return
         ' Header cells and the new-row placeholder are left to default painting.
         If (dgv_Detalle.Rows(e.RowIndex).IsNewRow) Then Return
-        Dim row As DataGridViewRow = dgv_Detalle.CurrentRow
+        Dim row As DataGridViewRow = dgv_Detalle.Rows(e.RowIndex)
         If (row.IsNewRow) Then Return
 
         If (dgv_Detalle.Columns(e.ColumnIndex).Name = "pct") Then
@@ -567,6 +573,7 @@ Public Class frmRequiValidadaV
                 e.Graphics.FillRectangle(Brushes.WhiteSmoke, e.CellBounds)
                 e.Graphics.FillRectangle(gbrush, rect)
             End If
+            gbrush.Dispose()
 
             e.Graphics.DrawString((CInt(((recibido * 100) / solicitado)).ToString & "%"), Me.Font, Brushes.Black, e.CellBounds, m_sf)
         End If
