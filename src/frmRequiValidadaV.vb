@@ -370,6 +370,7 @@ Public Class frmRequiValidadaV
             Montototal1 = Montototal1 + montoTotal
             montoTotal = 0
             proveedor2 = "NO ASIGNADO"
+            dias = ""
         End While
 
         lectura.Close()
@@ -547,7 +548,7 @@ Public Class frmRequiValidadaV
         If e.RowIndex < 0 Then Return
         If e.ColumnIndex < 0 Then Return
         If dgv_Detalle.Rows(e.RowIndex).IsNewRow Then Return
-        Dim row As DataGridViewRow = dgv_Detalle.CurrentRow
+        Dim row As DataGridViewRow = dgv_Detalle.Rows(e.RowIndex)
         If row.IsNewRow Then Return
 
         If dgv_Detalle.Columns(e.ColumnIndex).Name = "pct" Then
@@ -586,6 +587,7 @@ Public Class frmRequiValidadaV
                 e.Graphics.FillRectangle(Brushes.WhiteSmoke, e.CellBounds)
                 e.Graphics.FillRectangle(br, rect)
             End If
+            br.Dispose()
 
             ' Text is right-aligned and vertically centred by m_sf, rounded to an integer; 3 of 4
             ' prints "75%".
