@@ -75,9 +75,10 @@ Public Class frmRequisicionesA
     Private Sub cargar_dgvRequisiciones()
         ' Errors are swallowed. A failure leaves the grid with whatever rows were added before it.
         Try
-            Dim comando1 As New SqlCommand("select id_requi, fecha_solicita, monto_aprobado, ProviderName, STATUS_REQUI, CHECK_AUTORIZA, id_usuario from requisicion R " &
-                                           "inner join [BD_RenveMex].[dbo].[UTIL_Provider] PR on requisicion.id_proveedor = PR.Provider_ID " &
-                                           "WHERE R.id_autorizante=@usuarioID AND (UC.id_autorizante = @usuarioID OR UC.id_autorizante2 = @usuarioID) AND terminado=1 AND llena_full=1 AND REQUI_LEIDA=0",
+            Dim comando1 As New SqlCommand("select id_requi, fecha_solicita, monto_aprobado, ProviderName, STATUS_REQUI, CHECK_AUTORIZA, R.id_usuario from requisicion R " &
+                                           "LEFT JOIN Usuarios UC ON UC.id_usuario = R.id_usuario " &
+                                           "inner join [BD_RenveMex].[dbo].[UTIL_Provider] PR on R.id_proveedor = PR.Provider_ID " &
+                                           "WHERE R.id_autorizante=@usuarioID AND (UC.id_autorizante1 = @usuarioID OR UC.id_autorizante2 = @usuarioID) AND terminado=1 AND llena_full=1 AND REQUI_LEIDA=0",
                                            conexion)
             comando1.Parameters.AddWithValue("@usuarioID", usuarioID)
             Dim resultado As SqlDataReader
@@ -98,18 +99,16 @@ Public Class frmRequisicionesA
 
                 If resultado(4) = 1 Or (resultado(4) = 2 And CDate(resultado33(1)) >= Date.ParseExact("12/05/2025", "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)) Then
 
-                    dgv_Requisiciones.Rows.Add("■", resultado(0), resultado(0), Format(resultado(1), "dd/MM/yyyy"), Format(resultado33(0), "dd/MM/yyyy"), resultado2(0), resultado(2), resultado(3), resultado(4), resultado(5))
-                End If
-
-                If resultado(4) = 2 Then
-                    dgv_Requisiciones.Rows.Add("■", resultado(0), resultado(0), Format(resultado(1), "dd/MM/yyyy"), Format(resultado33(0), "dd/MM/yyyy"), resultado2(0), resultado(2), resultado(3), resultado(4), resultado(5))
+                    dgv_Requisiciones.Rows.Add("■", resultado(0), resultado(0), Format(resultado(1), "dd/MM/yyyy"), resultado2(0), resultado(4), resultado(5))
+                ElseIf resultado(4) = 2 Then
+                    dgv_Requisiciones.Rows.Add("■", resultado(0), resultado(0), Format(resultado(1), "dd/MM/yyyy"), resultado2(0), resultado(4), resultado(5))
 
                 End If
                 If resultado(4) = 3 Then
-                    dgv_Requisiciones.Rows.Add("■", resultado(0), resultado(0), Format(resultado(1), "dd/MM/yyyy"), Format(resultado33(0), "dd/MM/yyyy"), resultado2(0), resultado(2), resultado(3), resultado(4), resultado(5))
+                    dgv_Requisiciones.Rows.Add("■", resultado(0), resultado(0), Format(resultado(1), "dd/MM/yyyy"), resultado2(0), resultado(4), resultado(5))
                 End If
                 If resultado(4) = 4 Then
-                    dgv_Requisiciones.Rows.Add("■", resultado(0), resultado(0), Format(resultado(1), "dd/MM/yyyy"), Format(resultado33(0), "dd/MM/yyyy"), resultado2(0), resultado(2), resultado(3), resultado(4), resultado(5))
+                    dgv_Requisiciones.Rows.Add("■", resultado(0), resultado(0), Format(resultado(1), "dd/MM/yyyy"), resultado2(0), resultado(4), resultado(5))
                 End If
 
                 resultado2.Close()
@@ -284,8 +283,8 @@ Public Class frmRequisicionesA
                 comando2.Parameters.AddWithValue("@idUsuario", resultado1(3))
                 Dim resultado2 As SqlDataReader
                 resultado2 = comando2.ExecuteReader
-                resultado2.Read()
-                If solicitadoPor = resultado2(0) Then
+                If resultado2.Read Then
+                    solicitadoPor = resultado2(0)
                     Dim comando3 As New SqlCommand("select fecha_emision from FECHAS_REQUISICION where id_REQUI= @noFolio", conexion)
                     comando3.Parameters.AddWithValue("@noFolio", noFolio)
                     Dim resultado3 As SqlDataReader
@@ -303,7 +302,7 @@ Public Class frmRequisicionesA
         ElseIf opcion = 3 Then
             ' Status 3 and above. The EXISTS keeps only requisitions that have at least one detail
             ' line.
-            Dim comando1 As New SqlCommand("SELECT id_requi, status_requi, CHECK_AUTORIZA, ID_USUARIO  
+            Dim comando1 As New SqlCommand("SELECT id_requi, status_requi, CHECK_AUTORIZA, R.ID_USUARIO  
             FROM requisicion R LEFT JOIN Usuarios UC ON UC.id_usuario = R.id_usuario
             WHERE status_requi >= @opcion 
             AND (R.id_autorizante=@usuarioID OR
@@ -323,18 +322,18 @@ Public Class frmRequisicionesA
 
             While resultado1.Read
                 Dim comando2 As New SqlCommand("select nombre_completo from usuarios where id_usuario= @idUsuario", conexion)
-                comando2.Parameters.AddWithValue("@idUsuario", resultado1(6))
+                comando2.Parameters.AddWithValue("@idUsuario", resultado1(3))
                 Dim resultado2 As SqlDataReader
                 resultado2 = comando2.ExecuteReader
                 resultado2.Read()
 
-                Dim comando3 As New SqlCommand("select ENTREGA_ESTIMADA from FECHAS_REQUISICION where id_REQUI= @idRequi", conexion)
+                Dim comando3 As New SqlCommand("select fecha_emision from FECHAS_REQUISICION where id_REQUI= @idRequi", conexion)
                 comando3.Parameters.AddWithValue("@idRequi", resultado1(0))
                 Dim resultado3 As SqlDataReader
                 resultado3 = comando3.ExecuteReader
                 resultado3.Read()
 
-                Me.dgv_Requisiciones.Rows.Add("■", resultado1(0), resultado1(0), resultado1(1), Format(resultado3(0), "dd/MM/yyyy"), resultado2(0), resultado1(2), resultado1(3), resultado1(4), resultado1(5))
+                Me.dgv_Requisiciones.Rows.Add("■", resultado1(0), resultado1(0), Format(resultado3(0), "dd/MM/yyyy"), resultado2(0), resultado1(1), resultado1(2))
 
                 resultado2.Close()
                 resultado3.Close()
@@ -598,6 +597,7 @@ Public Class frmRequisicionesA
 
     Private Sub dgv_Requisiciones_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Requisiciones.CellClick
         formato_DgvDetalle()
+        If Me.dgv_Requisiciones.CurrentRow Is Nothing Then Exit Sub
         cargar_dgvDetalle()
         Call Limpiar_panel()
         Call cargar_panelDatos()
@@ -763,7 +763,7 @@ Public Class frmRequisicionesA
         ' Actualizar `pctFotoProducto` al seleccionar una fila en dgv_Detalle
         If dgv_Detalle.RowCount > 0 Then
             ' Column 5 is the hidden photo path of the clicked detail line.
-            Dim ruta As String = dgv_Detalle.Rows(dgv_Detalle.CurrentRow.Index).Cells(5).Value
+            Dim ruta As String = dgv_Detalle.Rows(dgv_Detalle.CurrentRow.Index).Cells(5).Value.ToString()
             If Not String.IsNullOrEmpty(ruta) Then
                 pctFotoProducto.ImageLocation = ruta
             Else
