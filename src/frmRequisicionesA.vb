@@ -79,10 +79,10 @@ Public Class frmRequisicionesA
 
     End Sub
     Private Sub cargar_dgvRequisiciones()
-        ' Any exception here is caught without a message, so the list keeps whatever rows were
+        ' Any exception here is caught and its message shown, and the list keeps whatever rows were
         ' added before the failure.
         Try
-            Dim buscarRequi As New System.Data.SqlClient.SqlCommand("select id_requi, fecha_solicita, monto_aprobado, ProviderName, STATUS_REQUI, CHECK_AUTORIZA, id_usuario from requisicion R inner join [BD_RenveMex].[dbo].[UTIL_Provider] PR on requisicion.id_proveedor = PR.Provider_ID WHERE R.id_autorizante=@usuarioID AND (UC.id_autorizante = @usuarioID OR UC.id_autorizante2 = @usuarioID) AND terminado=1 AND llena_full=1 AND REQUI_LEIDA=0", conexion)
+            Dim buscarRequi As New System.Data.SqlClient.SqlCommand("select id_requi, fecha_solicita, monto_aprobado, ProviderName, STATUS_REQUI, CHECK_AUTORIZA, R.id_usuario from requisicion R inner join [BD_RenveMex].[dbo].[UTIL_Provider] PR on R.id_proveedor = PR.Provider_ID LEFT JOIN Usuarios UC ON UC.id_usuario = R.id_usuario WHERE R.id_autorizante=@usuarioID AND (UC.id_autorizante1 = @usuarioID OR UC.id_autorizante2 = @usuarioID) AND terminado=1 AND llena_full=1 AND REQUI_LEIDA=0", conexion)
             buscarRequi.Parameters.AddWithValue("@usuarioID", usuarioID)
             Dim resultadoBuscarRequi As SqlDataReader = buscarRequi.ExecuteReader()
 
@@ -100,8 +100,7 @@ Public Class frmRequisicionesA
 
                 If resultadoBuscarRequi(4) = 1 Or (resultadoBuscarRequi(4) = 2 And CDate(resultadoFechaEntrega(1)) >= DateTime.ParseExact("12/05/2025", "dd/MM/yyyy", CultureInfo.InvariantCulture)) Then
                     dgv_Requisiciones.Rows.Add("■", resultadoBuscarRequi(0), resultadoBuscarRequi(0), Format(resultadoBuscarRequi(1), "dd/MM/yyyy"), Format(resultadoFechaEntrega(0), "dd/MM/yyyy"), resultadoUsuario(0), resultadoBuscarRequi(2), resultadoBuscarRequi(3), resultadoBuscarRequi(4), resultadoBuscarRequi(5))
-                End If
-                If resultadoBuscarRequi(4) = 2 Then
+                ElseIf resultadoBuscarRequi(4) = 2 Then
                     dgv_Requisiciones.Rows.Add("■", resultadoBuscarRequi(0), resultadoBuscarRequi(0), Format(resultadoBuscarRequi(1), "dd/MM/yyyy"), Format(resultadoFechaEntrega(0), "dd/MM/yyyy"), resultadoUsuario(0), resultadoBuscarRequi(2), resultadoBuscarRequi(3), resultadoBuscarRequi(4), resultadoBuscarRequi(5))
                 End If
                 If resultadoBuscarRequi(4) = 3 Then
@@ -115,6 +114,7 @@ Public Class frmRequisicionesA
             End While
             resultadoBuscarRequi.Close()
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         End Try
 
@@ -281,8 +281,8 @@ Public Class frmRequisicionesA
                 Dim buscarSoli As New System.Data.SqlClient.SqlCommand("select nombre_completo from usuarios where id_usuario= @id_usuario", conexion)
                 buscarSoli.Parameters.AddWithValue("@id_usuario", resultadobuscarRequi(3))
                 Dim resultadoSoli As SqlDataReader = buscarSoli.ExecuteReader()
-                resultadoSoli.Read()
-                If solicita = resultadoSoli(0) Then
+                If resultadoSoli.Read() Then
+                    solicita = resultadoSoli(0)
                     Dim buscarFecha As New System.Data.SqlClient.SqlCommand("select fecha_emision from FECHAS_REQUISICION where id_REQUI= @id_requi", conexion)
                     buscarFecha.Parameters.AddWithValue("@id_requi", folio)
                     Dim resultadoFecha As SqlDataReader = buscarFecha.ExecuteReader()
@@ -296,7 +296,7 @@ Public Class frmRequisicionesA
             End While
             resultadobuscarRequi.Close()
         ElseIf id_estatus = 3 Then
-            Dim buscarRequi As New System.Data.SqlClient.SqlCommand("SELECT id_requi, status_requi, CHECK_AUTORIZA, ID_USUARIO  
+            Dim buscarRequi As New System.Data.SqlClient.SqlCommand("SELECT id_requi, status_requi, CHECK_AUTORIZA, R.ID_USUARIO  
             FROM requisicion R LEFT JOIN Usuarios UC ON UC.id_usuario = R.id_usuario
             WHERE status_requi >= @id_estatus 
             AND (R.id_autorizante=@usuarioID OR
@@ -312,23 +312,26 @@ Public Class frmRequisicionesA
             buscarRequi.Parameters.AddWithValue("@id_estatus", id_estatus)
             buscarRequi.Parameters.AddWithValue("@usuarioID", usuarioID)
             Dim resultadobuscarRequi As SqlDataReader = buscarRequi.ExecuteReader()
+            Try
             While resultadobuscarRequi.Read()
                 Dim buscarSoli As New System.Data.SqlClient.SqlCommand("select nombre_completo from usuarios where id_usuario= @id_usuario", conexion)
-                buscarSoli.Parameters.AddWithValue("@id_usuario", resultadobuscarRequi(6))
+                buscarSoli.Parameters.AddWithValue("@id_usuario", resultadobuscarRequi(3))
                 Dim resultadoSoli As SqlDataReader = buscarSoli.ExecuteReader()
                 resultadoSoli.Read()
 
-                Dim buscarFechaE As New System.Data.SqlClient.SqlCommand("select ENTREGA_ESTIMADA from FECHAS_REQUISICION where id_REQUI= @id_requi", conexion)
+                Dim buscarFechaE As New System.Data.SqlClient.SqlCommand("select fecha_emision from FECHAS_REQUISICION where id_REQUI= @id_requi", conexion)
                 buscarFechaE.Parameters.AddWithValue("@id_requi", resultadobuscarRequi(0))
                 Dim resultadoFechaE As SqlDataReader = buscarFechaE.ExecuteReader()
                 resultadoFechaE.Read()
 
-                dgv_Requisiciones.Rows.Add("■", resultadobuscarRequi(0), resultadobuscarRequi(0), resultadobuscarRequi(1), Format(resultadoFechaE(0), "dd/MM/yyyy"), resultadoSoli(0), resultadobuscarRequi(2), resultadobuscarRequi(3), resultadobuscarRequi(4), resultadobuscarRequi(5))
+                dgv_Requisiciones.Rows.Add("■", resultadobuscarRequi(0), resultadobuscarRequi(0), Format(resultadoFechaE(0), "dd/MM/yyyy"), resultadoSoli(0), resultadobuscarRequi(1), resultadobuscarRequi(2))
                 resultadoSoli.Close()
                 resultadoFechaE.Close()
 
             End While
+            Finally
             resultadobuscarRequi.Close()
+            End Try
             resultadobuscarRequi.Close()
         End If
         Label4.Text = dgv_Requisiciones.RowCount
@@ -733,7 +736,7 @@ Public Class frmRequisicionesA
     ''' </summary>
     Private Sub dgv_Detalle_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Detalle.CellClick
         If dgv_Detalle.RowCount > 0 Then
-            Dim url As String = dgv_Detalle.Rows(dgv_Detalle.CurrentRow.Index).Cells(5).Value
+            Dim url As String = Convert.ToString(dgv_Detalle.Rows(dgv_Detalle.CurrentRow.Index).Cells(5).Value)
             If Not String.IsNullOrEmpty(url) Then
                 pctFotoProducto.ImageLocation = url
             Else
