@@ -142,8 +142,9 @@ Public Class frmSynContpaq
 
             da.Fill(dt)
 
-            ' On an empty result the grid is not rebound and keeps its previous rows.
+            ' On an empty result the grid is cleared.
             If dt.Rows.Count = 0 Then
+                dgvOrdenMaterial.DataSource = Nothing
                 MessageBox.Show("No hay listas pendientes.")
                 Exit Sub
             Else
@@ -207,6 +208,7 @@ Public Class frmSynContpaq
             txtProveedor.Text = proveedorData.Item2
 
             If String.IsNullOrEmpty(proveedorData.Item1) Then
+                txtCodigo.Text = ""
                 txtCodigo.ReadOnly = False
             Else
                 txtCodigo.Text = proveedorData.Item1
@@ -225,7 +227,7 @@ Public Class frmSynContpaq
             Dim serie = db.GetLastSerieOfProvider(unidadNegocioUsuario, _IdProveedor)
 
             If String.IsNullOrEmpty(serie) Then
-                txtCodigo.ReadOnly = False
+                txtSerie.Enabled = True
             Else
                 txtSerie.Text = serie
             End If
@@ -277,6 +279,7 @@ Public Class frmSynContpaq
             End If
 
         Catch ex As Exception
+            CleanForm()
             MessageBox.Show(ex.Message)
         End Try
     End Sub
@@ -429,12 +432,12 @@ Public Class frmSynContpaq
             End If
 
 
-            'Cerramos la conexion
-            cerrarSesion("CONTPAQ I COMERCIAL")
-
         Catch ex As Exception
             MessageBox.Show("Error inespperado: " + ex.Message)
 
+        Finally
+            'Cerramos la conexion
+            cerrarSesion("CONTPAQ I COMERCIAL")
         End Try
     End Sub
 
