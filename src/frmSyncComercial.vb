@@ -20,6 +20,7 @@ Public Class frmSyncComercial
         ElseIf unidadNegocioUsuario = 3 Then
             MessageBox.Show("Esta opcion esta en etapa de pruebas. Proximamente estará habilitada en esta unidad de negocio....")
             Me.Close()
+            Return
             _ConceptoDefault = 1102
             _AlmacenDefault = 102
         End If
@@ -115,7 +116,7 @@ Public Class frmSyncComercial
             Else
                 txtCodigo.Text = data.CCODIGOCLIENTE
             End If
-            If String.IsNullOrEmpty(data.CIDMONEDA) Then
+            If data.CIDMONEDA = 0 Then
                 cboMoneda.Enabled = True
                 cboMoneda.SelectedValue = -1
             Else
@@ -123,7 +124,7 @@ Public Class frmSyncComercial
             End If
             Dim dataSerie = contpaqManager.GetLastSerieOfProvider(unidadNegocioUsuario, _IdProveedor)
             If String.IsNullOrEmpty(dataSerie) Then
-                txtCodigo.ReadOnly = False
+                txtSerie.Enabled = True
             Else
                 txtSerie.Text = dataSerie
             End If
@@ -137,7 +138,9 @@ Public Class frmSyncComercial
         Dim messageError As String = ""
         ' The document is created in the SDK first. Lines are flagged only when AddMaterialEmpaque
         ' returns empty text, so any SDK error leaves them pending.
-        If ValdiateForm() Then
+        If Not Succes Then
+            messageError += CStr(d)
+        ElseIf ValdiateForm() Then
             Dim objInserToPool = AddMaterialEmpaque()
             If String.IsNullOrEmpty(objInserToPool) Then
                 FlagMovimientos()
@@ -231,6 +234,7 @@ Public Class frmSyncComercial
 
             If rc <> 0 Then
                 mError += rError(rc)
+                Return mError
             End If
 
             ' Loop through DataGridView rows to retrieve values
@@ -239,8 +243,8 @@ Public Class frmSyncComercial
                 If Not row.IsNewRow Then ' Avoid adding an empty row at the end
                     Dim AltasMov As tMovimiento = Nothing
                     Dim codigo As String = row.Cells("Codigo").Value.ToString()
-                    ' Convert.ToInt32 rounds half to even, so a quantity of 2.5 is sent as 2.
-                    Dim cantidad As Integer = Convert.ToInt32(row.Cells("cantidad").Value)
+                    ' The quantity is sent with its decimals, so 2.5 is sent as 2.5.
+                    Dim cantidad As Double = Convert.ToDouble(row.Cells("cantidad").Value)
                     Dim precioUnitario As Decimal = Convert.ToDecimal(row.Cells("precio_unitario").Value)
                     AltasMov.aCodProdSer = codigo
                     AltasMov.aUnidades = cantidad
@@ -272,12 +276,13 @@ Public Class frmSyncComercial
             Result = fSetNombrePAQ("CONTPAQ I COMERCIAL")
             If (Result <> 0) Then
                 Succes = False
-                rError(Result)
+                MensajeError = rError(Result)
             Else
                 fInicioSesionSDKCONTPAQi("SUPERVISOR", "")
                 Result = fAbreEmpresa(empresa)
                 If (Result <> 0) Then
-                    rError(Result)
+                    Succes = False
+                    MensajeError = rError(Result)
                 Else
                     ' Succes becomes True only when fSetNombrePAQ and fAbreEmpresa both return 0.
                     Succes = True
