@@ -3,6 +3,7 @@ Public Class frmTestSDK
         Dim respuesta = ConexionComercial("C:\Program Files (x86)\Compac\COMERCIAL", "C:\Compac\Empresas\adRENVEMEX_2023")
 
         MessageBox.Show(respuesta)
+        cerrarSesion("CONTPAQ I COMERCIAL")
     End Sub
 
     ''' <summary>
