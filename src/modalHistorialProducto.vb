@@ -71,15 +71,14 @@ Public Class modalHistorialProducto
             End Using
         End Using
 
-        ' These are declared outside the loop, so when a lookup below finds no row, the value from
-        ' the previous line is shown again. Until a date is found, fechaRequisicion is
-        ' Date.MinValue (01/01/0001).
+        ' These are declared outside the loop and cleared at the start of each line, so when a
+        ' lookup below finds no row, its cell is left empty.
         Dim idReqDetalle As Integer = 0
         Dim noUNegocio As String = CStr(0)
         Dim idSegmentoNegocio As Integer = 0
         Dim nombreSegmentoNegocio As String = ""
         Dim folioOC As Integer = 0
-        Dim fechaRequisicion As Date
+        Dim fechaRequisicion As Object = Nothing
         Dim nombreSolicitante As String = ""
         Dim cantidad As Double = 0
 
@@ -91,6 +90,10 @@ Public Class modalHistorialProducto
             cmd.Parameters.AddWithValue("@producto", idProducto)
             Using lecturador As SqlClient.SqlDataReader = cmd.ExecuteReader()
                 Do While lecturador.Read()
+                    noUNegocio = ""
+                    nombreSegmentoNegocio = ""
+                    fechaRequisicion = Nothing
+                    nombreSolicitante = ""
                     idReqDetalle = lecturador("id_detalle").ToString()
                     idSegmentoNegocio = CInt(lecturador("id_segmentoNegocio"))
                     folioOC = CInt(lecturador("id_requi"))
