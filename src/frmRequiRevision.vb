@@ -182,18 +182,17 @@ Public Class frmRequiRevision
                 While reader.Read
                     Dim cantidad As Integer = reader("cantidad")
                     Dim productoId As Integer = reader("producto")
-                    ' A NULL motivo cannot be cast to String and raises an exception here.
-                    Dim motivo As String = reader("motivo")
+                    ' A NULL motivo is read as an empty string.
+                    Dim motivo As String = reader("motivo").ToString
 
                     ' This reader opens while the outer reader is still open on the same
                     ' connection, so the connection must allow multiple active result sets.
-                    Using productCmd As New SqlClient.SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos INNER JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", conexion)
+                    Using productCmd As New SqlClient.SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos LEFT JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", conexion)
                         productCmd.Parameters.AddWithValue("@idProducto", productoId)
 
                         Using productReader = productCmd.ExecuteReader()
-                            ' The INNER JOIN to unidades drops any product without a unit from the
-                            ' email table, while the grid query uses a LEFT JOIN and still lists
-                            ' it.
+                            ' The LEFT JOIN to unidades keeps any product without a unit in the
+                            ' email table, as the grid query does.
                             If productReader.Read Then
                                 Dim producto = productReader("prod_nombre").ToString
                                 Dim unidad = productReader("UNIDAD_TIPO").ToString
