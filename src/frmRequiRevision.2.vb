@@ -196,19 +196,18 @@ Public Class frmRequiRevision
                 While reader.Read()
                     Dim cantidad As Integer = CInt(reader("cantidad"))
                     Dim idProd As Integer = CInt(reader("producto"))
-                    ' CStr throws on a NULL motivo, which aborts the whole authorization before
-                    ' any update is made.
-                    Dim motivo As String = CStr(reader("motivo"))
+                    ' A NULL motivo is read as an empty string.
+                    Dim motivo As String = reader("motivo").ToString()
 
                     Dim nomProd As String = ""
                     Dim tipoProd As String = ""
                     Dim descProd As String = ""
 
-                    Using productCommand As New SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos INNER JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", conexion)
+                    Using productCommand As New SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos LEFT JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", conexion)
                         productCommand.Parameters.AddWithValue("@idProducto", idProd)
                         Using productReader As SqlDataReader = productCommand.ExecuteReader()
-                            ' Products with no matching unit row are left out of the mail table,
-                            ' because this uses an INNER JOIN where the grid uses a LEFT JOIN.
+                            ' Products with no matching unit row stay in the mail table, because
+                            ' this uses a LEFT JOIN as the grid does.
                             If productReader.Read() Then
 
                                 nomProd = productReader("prod_nombre").ToString()
