@@ -54,6 +54,7 @@ Public Class frmRequiValidadaA
 
     Private Sub CARGAR_REQUISICION()
         Dim db As SqlClient.SqlDataReader = Nothing
+        Dim dbD As SqlClient.SqlDataReader = Nothing
         Try
             ' Resets three date labels so that a null column shows a dash. lblFechaCompras keeps
             ' its designer dash when fecha_validacion is null.
@@ -114,7 +115,7 @@ Public Class frmRequiValidadaA
             ' department, signature and full name fill both the header and the signature block.
             Dim cmdT As New SqlClient.SqlCommand("SELECT NOMBRE_DEPARTAMENTO, FIRMA_USUARIO, nombre_completo FROM Usuarios INNER JOIN Departamento ON usuarios.id_departamento = Departamento.id_departamento where id_usuario=@idUsuario ", conexion)
             cmdT.Parameters.AddWithValue("@idUsuario", usuarioRequi)
-            Dim dbD As SqlClient.SqlDataReader = cmdT.ExecuteReader
+            dbD = cmdT.ExecuteReader
             dbD.Read()
             lblDepartamento.Text = dbD(0)
             If Not dbD.IsDBNull(1) AndAlso Not String.IsNullOrWhiteSpace(dbD(1)) Then
@@ -131,6 +132,9 @@ Public Class frmRequiValidadaA
         Catch ex As Exception
             If db IsNot Nothing AndAlso Not db.IsClosed Then
                 db.Close()
+            End If
+            If dbD IsNot Nothing AndAlso Not dbD.IsClosed Then
+                dbD.Close()
             End If
             MessageBox.Show(ex.Message)
         End Try
