@@ -200,13 +200,13 @@ Public Class frmRequiValidadaA
     End Sub
 
     Private Sub dgv_Archivos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
-        ' With no rows, CurrentRow is Nothing.
-        If dgv_Archivos.RowCount = 0 Then
+        ' With no rows, or on a header, there is no row to open.
+        If dgv_Archivos.RowCount = 0 OrElse e.RowIndex < 0 Then
 
         Else
             ' Cells(2) is the path column. Process.Start opens it with whatever program is
             ' associated with the file.
-            System.Diagnostics.Process.Start(dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells(2).Value)
+            System.Diagnostics.Process.Start(dgv_Archivos.Rows(e.RowIndex).Cells(2).Value)
 
 
         End If
