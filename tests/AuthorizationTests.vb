@@ -237,6 +237,39 @@ Public Class AuthorizationTests
         Assert.Equal(3, CInt(Valor("SELECT status_partida FROM requisicion_detalle WHERE id_requi = @p0", a)))
     End Sub
 
+    ' J17: a revision whose line has no motive and names a product without a unit is authorized in frmRequiRevision,
+    ' and the mail queued to purchasing lists that line.
+    <Fact>
+    Public Sub AuthorizesARevisionWithALineWithoutMotiveOrUnit()
+        Dim a = Requisicion(2)
+        Dim unidad = Valor("SELECT id_unidad FROM productos WHERE id_producto = 7")
+        Valor("UPDATE requisicion_detalle SET motivo = NULL, producto = 7 WHERE id_requi = @p0", a)
+        Valor("UPDATE productos SET id_unidad = NULL WHERE id_producto = 7")
+        Dim revision As Form = Nothing
+        Using m = Principal(Of frmMainAutoriza)("autoriza")
+            Cuando(Of frmRequisicionesA)(Sub(f)
+                                             Dim g = Control(Of DataGridView)(f, "dgv_Requisiciones")
+                                             Luego(f, Sub()
+                                                          ClicCelda(g, Fila(g, a), 7)
+                                                          f.Close()
+                                                      End Sub)
+                                         End Sub)
+            Cuando(Of frmRequiRevision)(Sub(f)
+                                            revision = f
+                                            Luego(f, Sub() Clic(f, "Button2"))
+                                        End Sub)
+            Responder("OK", "autorizar")
+            Try
+                Ejecutar(Sub() Clic(m, "btnAutorizar"))
+            Finally
+                revision?.Dispose()
+                Valor("UPDATE productos SET id_unidad = @p0 WHERE id_producto = 7", unidad)
+            End Try
+        End Using
+        Assert.Equal(3, CInt(Valor("SELECT status_requi FROM requisicion WHERE id_requi = @p0 AND check_autoriza = 1", a)))
+        Assert.Contains("DETERGENTE", CStr(Valor("SELECT Body FROM FailedEmails WHERE Subject = @p0", "Se ha autorizado una requisición con Folio: #" & a)))
+    End Sub
+
     ' J19: an authorized requisition whose line names a product no longer in the catalog still opens read only in
     ' frmRequiAutorizada, the line without a name.
     <Fact>
