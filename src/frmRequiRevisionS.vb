@@ -243,8 +243,7 @@ Public Class frmRequiRevisionS
 
     ''' <summary>
     ''' Shows the full name of the user referenced by requisicion.id_autorizante. With no authorizer
-    ''' set, the INNER JOIN returns no row, Read returns false, reading dts(1) throws, and the
-    ''' message box shows the error.
+    ''' set, the INNER JOIN returns no row and the name is left as it is.
     ''' </summary>
     Private Sub obtener_FirmaAutorizante()
         'Labels de resultados
@@ -253,8 +252,9 @@ Public Class frmRequiRevisionS
             cmd.Parameters.AddWithValue("@idRequi", idRequi)
             Dim dts As SqlDataReader
             dts = cmd.ExecuteReader
-            dts.Read()
-            txtAutoriza.Text = dts(1)
+            If dts.Read() Then
+                txtAutoriza.Text = dts(1)
+            End If
             dts.Close()
 
         Catch ex As Exception
@@ -338,8 +338,8 @@ Public Class frmRequiRevisionS
             ' Loop through the selectedFiles and insert each file into the database
             Dim rutaArchivo As String = ""
             ' Each photo gets a row keyed by the new detail id. ruta_archivo is the fixed folder
-            ' plus the generated file name, e.g. FileName "foto.jpg_4821" gives
-            ' "/Requisiciones/FOTOS PRODUCTOS/foto.jpg_4821".
+            ' plus the generated file name, e.g. FileName "foto_4821.jpg" gives
+            ' "/Requisiciones/FOTOS PRODUCTOS/foto_4821.jpg".
             For Each file In selectedFiles
                 rutaArchivo = "/Requisiciones/FOTOS PRODUCTOS/" & $"{file.FileName}"
                 Using insertDetalleFileCommand As New SqlCommand(insertDetalleFileQuery, conexion)
@@ -353,13 +353,19 @@ Public Class frmRequiRevisionS
             ' Guardar los archivos a la carpeta
             For Each file In selectedFiles
                 ' Uploads start only after all file rows are written, joining the FTPHost setting
-                ' with the relative path. A failed upload shows a message, leaves its row in
-                ' Archivos_RequisicionDetalle, and lets the loop continue with the next file.
+                ' with the relative path. A failed upload removes its row from
+                ' Archivos_RequisicionDetalle, shows a message, and lets the loop continue with the
+                ' next file.
                 rutaArchivo = "/Requisiciones/FOTOS PRODUCTOS/" & file.FileName
                 Try
                     Dim ftpHelper As FTP_Helper = New FTP_Helper
                     ftpHelper.SaveFile(file.FilePath, ConfigurationManager.AppSettings("FTPHost") & rutaArchivo)
                 Catch ex As Exception
+                    Using deleteDetalleFileCommand As New SqlCommand("DELETE FROM Archivos_RequisicionDetalle WHERE id_detalle = @IdDetalle AND ruta_archivo = @RutaArchivo", conexion)
+                        deleteDetalleFileCommand.Parameters.AddWithValue("@IdDetalle", newIdDetalle)
+                        deleteDetalleFileCommand.Parameters.AddWithValue("@RutaArchivo", rutaArchivo)
+                        deleteDetalleFileCommand.ExecuteNonQuery()
+                    End Using
                     MessageBox.Show("Ocurrió un error al guardar el archivo, favor de intentarlo mas tarde.")
                 End Try
 
@@ -441,9 +447,9 @@ Public Class frmRequiRevisionS
 
             Dim extension As String = Path.GetExtension(OpenFileDialog1.FileName) ' verificar extension (.pdf)
 
-            ' Exact, case-sensitive comparison, so a file ending in .PDF goes to the wrong-format
-            ' message.
-            If extension = ".pdf" Then
+            ' The comparison ignores case, so a file ending in .PDF is accepted, as the dialog
+            ' lists it.
+            If String.Equals(extension, ".pdf", StringComparison.OrdinalIgnoreCase) Then
                 Dim random As Integer = CType(DateTime.Now.Millisecond, Integer) 'numero random
                 ' The name follows the pattern date_idRequi_usuarioID_millisecond.pdf. For
                 ' example, idRequi 120, usuarioID 7 and millisecond 483 give
@@ -459,10 +465,10 @@ Public Class frmRequiRevisionS
                     ftpHelper.SaveFile(OpenFileDialog1.FileName, ConfigurationManager.AppSettings("FTPHost") & reportePath)
                 Catch ex As Exception
                     MessageBox.Show(("Ocurrio un error al guardar el archivo, favor de intentarlo mas tarde."))
+                    Return
                 End Try
 
-                ' Runs even when the upload above failed, so the Archivos row can name a file that
-                ' was not stored.
+                ' Runs only after the upload above succeeds.
                 Dim archivo As New SqlCommand("INSERT INTO Archivos (nombre_archivo, ruta_archivo, id_requi) VALUES (@nombreArchivo, @rutaArchivo, @idRequi)", conexion)
                 archivo.Parameters.AddWithValue("@nombreArchivo", reporteServidor)
                 archivo.Parameters.AddWithValue("@rutaArchivo", reportePath)
@@ -810,6 +816,7 @@ Public Class frmRequiRevisionS
         If diferentesreader(1) IsNot DBNull.Value Then
             estado2 = CInt(diferentesreader(1))
         End If
+        diferentesreader.Close()
 
         isEditable = dbManager.GetIsEditable(idRequi)
 
@@ -989,8 +996,8 @@ Public Class frmRequiRevisionS
 
     ''' <summary>
     ''' Performs the same lookup as the LostFocus handler. It also fires while the combo is being
-    ''' bound or cleared, when SelectedValue may not be a product id, and those failures fall into
-    ''' the empty catch.
+    ''' bound, when SelectedValue may not be a product id, and that failure falls into the empty
+    ''' catch. Cleared, it finds no product and leaves "0 disponibles".
     ''' </summary>
     Private Sub cmbDescripcionProducto_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbDescripcionProducto.SelectedIndexChanged
         txtStockDisponible.Text = "0 disponibles"
@@ -1004,7 +1011,10 @@ Public Class frmRequiRevisionS
             stock.Parameters.AddWithValue("@idProducto", id_producto)
             Dim stockReader As SqlDataReader
             stockReader = stock.ExecuteReader()
-            stockReader.Read()
+            If Not stockReader.Read() Then
+                stockReader.Close()
+                Exit Sub
+            End If
 
             id_unidad = stockReader(1)
             ' Get unidad 
@@ -1307,6 +1317,7 @@ Public Class frmRequiRevisionS
                 ' Any non-null prod_nuevo, whatever its value, marks the product as new and blocks
                 ' it.
                 prodNuevo = (Not IsDBNull(reader.Item("prod_nuevo")))
+                reader.Close()
             End Using
             If prodNuevo Then
                 errorMessage = "No puedes insertar un articulo nuevo, ya que aún no a sido validado por compras"
@@ -1442,11 +1453,11 @@ Public Class frmRequiRevisionS
                 ' Get the file name and type
                 Dim data As Byte() = File.ReadAllBytes(selectedFilePath)
                 ' FileName is the original name without spaces, then an underscore and a random
-                ' number from 0 to 99998, placed after the extension. For example, "Mi foto.jpg"
-                ' becomes "Mifoto.jpg_4821". The extension check uses FileType, which comes from
+                ' number from 0 to 99998, placed before the extension. For example, "Mi foto.jpg"
+                ' becomes "Mifoto_4821.jpg". The extension check uses FileType, which comes from
                 ' the original path.
                 Dim files = New FileData With {
-                           .FileName = $"{Path.GetFileName(selectedFilePath).Replace(" ", "").Replace(" - ", "").Replace(" & ", "")}_{r.Next(0, 99999)}",
+                           .FileName = $"{Path.GetFileNameWithoutExtension(selectedFilePath).Replace(" ", "").Replace(" - ", "").Replace(" & ", "")}_{r.Next(0, 99999)}{Path.GetExtension(selectedFilePath)}",
                            .FileType = Path.GetExtension(selectedFilePath),
                            .FileContent = data,
                            .FilePath = selectedFilePath
@@ -1501,8 +1512,8 @@ Public Class frmRequiRevisionS
             If editedColumn.Equals("motivo") Then
                 motivo = dgv_Detalle.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
             ElseIf editedColumn.Equals("cantidad") Then
-                ' The cell value is converted to Integer here, outside the Try, so a non-numeric
-                ' entry throws before the update runs.
+                ' A non-numeric entry is not saved.
+                If Not IsNumeric(dgv_Detalle.Rows(e.RowIndex).Cells(e.ColumnIndex).Value) Then Exit Sub
                 cantidad = dgv_Detalle.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
             End If
 
