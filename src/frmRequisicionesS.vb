@@ -101,6 +101,11 @@ Public Class frmRequisicionesS
                     dgv_Requisiciones.Rows.Add("■", dr3(0), dr3(0), Format(dr3(1), "dd/MM/yyyy HH:mm:ss"), monto,
                                                dr3(3), dr3(4), "SOLICITADA/NUEVA", dr3(5), dr3(6), dr3(7), dr3(8))
                 Else
+                    If dr3(2) = 0 Then
+                        monto = "$0"
+                    Else
+                        monto = Format(dr3(2), "$ ###,###,###")
+                    End If
                     dgv_Requisiciones.Rows.Add("■", dr3(0), dr3(0), Format(dr3(1), "dd/MM/yyyy HH:mm:ss"), monto,
                                                dr3(3), dr3(4), "SOLICITADA/REVISION", dr3(5), dr3(6), dr3(7), dr3(8))
                 End If
@@ -370,11 +375,11 @@ Public Class frmRequisicionesS
                 If dr3(3) = 1 Then
 
                     dgv_Requisiciones.Rows.Add("■", dr3(0), dr3(0), Format(dr3(1), "dd/MM/yyyy HH:mm:ss"), Format(dr3(2), "$ ###,###,###"),
-                                               dr3(3), dr3(4), "SOLICITADA/NUEVA", dr3(5), dr3(7), "", dr3(8))
+                                               dr3(3), dr3(4), "SOLICITADA/NUEVA", dr3(5), dr3(6), dr3(7), dr3(8))
                 Else
 
                     dgv_Requisiciones.Rows.Add("■", dr3(0), dr3(0), Format(dr3(1), "dd/MM/yyyy HH:mm:ss"), Format(dr3(2), "$ ###,###,###"),
-                                               dr3(3), dr3(4), "SOLICITADA/REVISION", dr3(5), dr3(7), "", dr3(8))
+                                               dr3(3), dr3(4), "SOLICITADA/REVISION", dr3(5), dr3(6), dr3(7), dr3(8))
                 End If
             End While
             dr3.Close()
@@ -642,7 +647,7 @@ Public Class frmRequisicionesS
 
     ''' <summary>
     ''' Mails the user returned by idAutorizante1 for the logged-in user, listing the products of
-    ''' the requisition in the current row. The While loops keep the last row read. If the first
+    ''' each unsent requisition in the grid. The While loops keep the last row read. If the first
     ''' query returns no row, the recipient stays unset and adding it to the message fails outside
     ''' the Try.
     ''' </summary>
@@ -677,17 +682,17 @@ Public Class frmRequisicionesS
         For Each dr As DataGridViewRow In dgv_Requisiciones.Rows
             ' enviado comes from hidden column 10; a requisition already marked as sent is
             ' skipped.
-            Dim isSend As Boolean = dgv_Requisiciones.CurrentRow.Cells(10).Value
+            Dim isSend As Boolean = dr.Cells(10).Value
             If Not isSend Then
                 If dr IsNot Nothing Then
-                    folio = dgv_Requisiciones.CurrentRow.Cells(2).Value
+                    folio = dr.Cells(2).Value
                     Dim clienteCorreo As System.Net.Mail.SmtpClient = New System.Net.Mail.SmtpClient()
                     Dim mensajeCorreo As System.Net.Mail.MailMessage = New System.Net.Mail.MailMessage()
                     With clienteCorreo
                         .Port = 25
                         .Host = "smtp.correo.example"
                         .Credentials = New System.Net.NetworkCredential("requisiciones@correo.example", "<SMTP_PASSWORD>")
-                        .EnableSsl = False
+                        .EnableSsl = True
 
                     End With
 
@@ -705,6 +710,7 @@ Public Class frmRequisicionesS
                         ' Each product becomes one HTML line with quantity, product name and
                         ' motive, ending in <br>.
                         message = message + "<b> <font color= ""#FDA856""> ●  " & dr2(0) & " " & If(dr3.HasRows, dr3(0), "") & " <font color= ""#666666"">" & ", para / motivo: " & "</b>" & dr2(2) & "</font>" & "<br>"
+                        dr3.Close()
                     End While
                     dr2.Close()
 
@@ -875,6 +881,7 @@ Public Class frmRequisicionesS
     End Sub
 
     Private Sub dgv_Requisiciones_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Requisiciones.CellClick
+        If e.RowIndex < 0 Then Exit Sub
         ' CellClick follows the current-cell change, so CurrentRow is the clicked row.
         idRequi = dgv_Requisiciones.CurrentRow.Cells(1).Value
 
@@ -914,9 +921,10 @@ Public Class frmRequisicionesS
                 Formato_dgvRequisiciones()
 
                 obtener_departamento()
-                ' Rebinding the combo resets its selection, so the reload passes the remembered
-                ' IdStatusRequiSelected instead of reading the combo.
+                ' Rebinding the combo resets its selection, so the remembered IdStatusRequiSelected
+                ' is selected again and passed to the reload.
                 cargar_cmbFiltro()
+                cmbFiltro.SelectedValue = IdStatusRequiSelected
                 SCROLL_COMBO(IdStatusRequiSelected, "")
                 Label5.Text = dgv_Requisiciones.RowCount
             Else
