@@ -186,6 +186,25 @@ Public Class RequisitionTests
         Assert.True(CBool(Valor("SELECT flag_autorizado FROM requisicion WHERE id_requi = @p0", folio)))
     End Sub
 
+    ' J12 with a quantity typed in words in the line grid: the form stays open and the line keeps its quantity.
+    <Fact>
+    Public Sub EditQuantityInWordsKeepsLine()
+        Dim folio = Requisicion(1)
+        Using m = Principal(Of frmMainSolicita)("solicita")
+            Luego(Of frmRequisicionesS)(Sub(f)
+                                            ClicCelda(f.dgv_Requisiciones, Fila(f.dgv_Requisiciones, "ID", folio), 12)
+                                            f.Close()
+                                        End Sub)
+            Luego(Of frmRequiRevisionS)(Sub(f)
+                                            f.dgv_Detalle.CurrentCell = f.dgv_Detalle.Rows(0).Cells("cantidad")
+                                            f.dgv_Detalle.CurrentCell.Value = "DOS"
+                                            f.Close()
+                                        End Sub)
+            Ejecutar(Sub() Clic(m, "btnMisRequisiciones"))
+        End Using
+        Assert.Equal(4, CInt(Valor("SELECT cantidad FROM requisicion_detalle WHERE id_requi = @p0", folio)))
+    End Sub
+
     ' J13 (almacen, Tus requisiciones, "Eliminar"): the requisition and its lines are gone.
     <Fact>
     Public Sub DeleteRemovesRequisition()
