@@ -251,6 +251,7 @@ Public Class frmRequiRevisionV
             If extension.ToLower() = ".pdf" Then
                 ' Int(999 * Rnd()) + 1 gives a value from 1 to 999. It reduces, but does not rule
                 ' out, clashing names for the same requisition, user and day.
+                Randomize()
                 Dim aleatorio As Integer = CInt(Int(999 * Rnd()) + 1)
                 ' Name pattern: ddMMyy, a space, idRequi, a space, usuarioID, an underscore, the
                 ' random number, then .pdf. For example, requisition 42, user 7 and random value
