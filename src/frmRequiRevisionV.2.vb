@@ -108,8 +108,7 @@ Public Class frmRequiRevisionV
                                "where id_REQUI=@idRequi ", conexion)
             cmd2.Parameters.AddWithValue("@idRequi", idRequi)
             Dim dr2 As SqlDataReader = cmd2.ExecuteReader
-            dr2.Read()
-            txtAutoriza.Text = dr2(1)
+            If dr2.Read() Then txtAutoriza.Text = dr2(1)
 
             dr2.Close()
         Catch ex As Exception
@@ -362,10 +361,10 @@ Public Class frmRequiRevisionV
     Private Sub dgv_Archivos_CellDoubleClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
         If dgv_Archivos.RowCount <> 0 Then
             With dgv_Archivos
-                ' Cell 2 holds ruta_archivo. Process.Start opens it with the application the shell
-                ' associates with it.
+                ' Cell 2 holds ruta_archivo, relative to the FilePath folder. Process.Start opens it
+                ' with the application the shell associates with it.
                 Dim z As DataGridViewCell = .Rows(dgv_Archivos.CurrentRow.Index).Cells(2)
-                System.Diagnostics.Process.Start(z.Value)
+                System.Diagnostics.Process.Start(ConfigurationManager.AppSettings("FilePath") & z.Value)
             End With
         End If
     End Sub
