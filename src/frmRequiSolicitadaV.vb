@@ -274,9 +274,8 @@ Public Class frmRequiSolicitadaV
     End Sub
 
     Private Sub completar_requisicion()
-        ' The picker value is formatted to text and converted back to Date for the
-        ' entrega_estimada parameter.
-        Dim FechaEntrega As Date = Format(dtpEntregaEstimada.Value, "dd/MM/yyyy HH:mm:ss")
+        ' The picker value is kept as a Date for the entrega_estimada parameter.
+        Dim FechaEntrega As Date = dtpEntregaEstimada.Value
         Dim fechaHoy As String = Format(Today, "dd/MM/yyyy HH:mm:ss")
         Dim monto As String = If(Val(txtMonto.Text) = 0, montoRequi, txtMonto.Text)
         ' usuarioRequi must already be set by CARGAR_REQUISICION; these two ids are the candidate
@@ -383,7 +382,7 @@ Public Class frmRequiSolicitadaV
                 ' The amount is converted to Integer before the insert. id_tipoArchivo is fixed at
                 ' 1 and terminado_archivos at 0 in the statement below.
                 Dim A As Integer = txtMonto.Text
-                Dim B As Date = dtpEntregaEstimada.Value.ToString("dd/MM/yyyy HH:mm:ss")
+                Dim B As Date = dtpEntregaEstimada.Value
 
                 Dim cmd2 As SqlCommand
                 cmd2 = New SqlCommand("INSERT INTO archivos (nombre_archivo, ruta_archivo, terminado_archivos, monto_estimado , entrega_estimada, id_tipoArchivo, id_requi, id_proveedor) VALUES (@nombre, @ruta, '0', @monto, @entrega , '1' , @idRequi, @idProveedor)", conexion)
