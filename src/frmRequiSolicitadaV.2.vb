@@ -8,6 +8,8 @@ Public Class frmRequiSolicitadaV
     ''' </summary>
     Dim SRutaFinal As String = ""
     Dim SnombreFinal As String = ""
+    ' Requisition amount kept for completar_requisicion after Button4_Click resets txtMonto to 0.
+    Dim montoRequi As String = "0"
     Sub formato_DgvDetalle()
         dgv_Detalle.Columns.Clear()
         dgv_Detalle.Columns.Add("ID", "ID")
@@ -69,6 +71,7 @@ Public Class frmRequiSolicitadaV
             lblFechaRevi.Text = Format(dr(4), "dd/MM/yyyy HH:mm:ss")
         End If
         Me.txtMonto.Text = dr(5)
+        montoRequi = txtMonto.Text
         dr.Close()
 
         Dim cmdb As New SqlCommand("SELECT NOMBRE_DEPARTAMENTO, FIRMA_USUARIO, nombre_completo FROM Usuarios INNER JOIN Departamento ON usuarios.id_departamento = Departamento.id_departamento where id_usuario=@idUsuario ", conexion)
@@ -209,16 +212,17 @@ Public Class frmRequiSolicitadaV
                 Dim montoEstimado As Integer
                 Dim fechaEntregaEstimada As DateTime
                 montoEstimado = txtMonto.Text
-                fechaEntregaEstimada = dtpEntregaEstimada.Value.ToString("dd/MM/yyyy HH:mm:ss")
+                fechaEntregaEstimada = dtpEntregaEstimada.Value
                 ' Every inserted quote has tipo 1 and terminado_archivos 0.
                 Dim cmdia As New SqlCommand("INSERT INTO archivos (nombre_archivo, ruta_archivo, terminado_archivos, monto_estimado , entrega_estimada, id_tipoArchivo, id_requi, id_proveedor) VALUES (@nombre, @ruta, '0', @monto, @entrega , '1' , @idRequi, @idProveedor)", conexion)
                 cmdia.Parameters.AddWithValue("@nombre", SnombreFinal)
                 cmdia.Parameters.AddWithValue("@ruta", SRutaFinal)
                 cmdia.Parameters.AddWithValue("@monto", CStr(montoEstimado))
-                cmdia.Parameters.AddWithValue("@entrega", CStr(dtpEntregaEstimada.Value))
+                cmdia.Parameters.AddWithValue("@entrega", dtpEntregaEstimada.Value)
                 cmdia.Parameters.AddWithValue("@idRequi", CStr(idRequi))
                 cmdia.Parameters.AddWithValue("@idProveedor", CStr(idProveedor))
                 cmdia.ExecuteNonQuery()
+                montoRequi = txtMonto.Text
                 ' Clearing the columns also empties the grid, so reloading does not duplicate
                 ' rows.
                 formato_DgvArchivos()
@@ -280,9 +284,10 @@ Public Class frmRequiSolicitadaV
     End Sub
 
     Private Sub completar_requisicion()
-        Dim FechaEstimada As Date = Format(dtpEntregaEstimada.Value, "dd/MM/yyyy HH:mm:ss")
+        Dim FechaEstimada As Date = dtpEntregaEstimada.Value
         ' Built from Today, so the time part is always 00:00:00.
         Dim fechaRevision As String = Format(Today, "dd/MM/yyyy HH:mm:ss")
+        Dim monto As String = If(Val(txtMonto.Text) = 0, montoRequi, txtMonto.Text)
         Dim usuarioDeptoRevision As Integer = idAutorizante1(usuarioRequi)
         Dim usuarioDeptoRevision2 As Integer = idAutorizante2(usuarioRequi)
 
@@ -296,28 +301,28 @@ Public Class frmRequiSolicitadaV
         ' approver, above it to the second. With a limit of 5000, an amount of 3000 goes to the
         ' first approver and 8000 to the second. An amount equal to the limit goes to the first
         ' approver.
-        If txtMonto.Text <= dr(0) Then
+        If monto <= dr(0) Then
 
             Dim cmda As New SqlCommand("UPDATE REQUISICION SET status_requi=1, monto_aprobado=@monto, requi_leida='0', id_autorizante = @idAutorizante, id_proveedor= @idProveedor, llena_full=1 WHERE id_requi = @idRequi ", conexion)
-            cmda.Parameters.AddWithValue("@monto", txtMonto.Text)
+            cmda.Parameters.AddWithValue("@monto", monto)
             cmda.Parameters.AddWithValue("@idAutorizante", CStr(usuarioDeptoRevision))
             cmda.Parameters.AddWithValue("@idProveedor", CStr(idProveedor))
             cmda.Parameters.AddWithValue("@idRequi", CStr(idRequi))
             cmda.ExecuteNonQuery()
             Dim cmdb As New SqlCommand("update fechas_requisicion set entrega_estimada=@entrega,  fecha_revision=@revision WHERE id_requi = @idRequi ", conexion)
-            cmdb.Parameters.AddWithValue("@entrega", CStr(FechaEstimada))
+            cmdb.Parameters.AddWithValue("@entrega", FechaEstimada)
             cmdb.Parameters.AddWithValue("@revision", fechaRevision)
             cmdb.Parameters.AddWithValue("@idRequi", CStr(idRequi))
             cmdb.ExecuteNonQuery()
-        ElseIf txtMonto.Text > dr(0) Then
+        ElseIf monto > dr(0) Then
             Dim cmda As New SqlCommand("UPDATE REQUISICION SET status_requi=1, monto_aprobado=@monto, requi_leida='0', id_autorizante = @idAutorizante, id_proveedor= @idProveedor, llena_full=1 WHERE id_requi = @idRequi ", conexion)
-            cmda.Parameters.AddWithValue("@monto", txtMonto.Text)
+            cmda.Parameters.AddWithValue("@monto", monto)
             cmda.Parameters.AddWithValue("@idAutorizante", CStr(usuarioDeptoRevision2))
             cmda.Parameters.AddWithValue("@idProveedor", CStr(idProveedor))
             cmda.Parameters.AddWithValue("@idRequi", CStr(idRequi))
             cmda.ExecuteNonQuery()
             Dim cmdb As New SqlCommand("update fechas_requisicion set entrega_estimada=@entrega,  fecha_revision=@revision WHERE id_requi = @idRequi ", conexion)
-            cmdb.Parameters.AddWithValue("@entrega", CStr(FechaEstimada))
+            cmdb.Parameters.AddWithValue("@entrega", FechaEstimada)
             cmdb.Parameters.AddWithValue("@revision", fechaRevision)
             cmdb.Parameters.AddWithValue("@idRequi", CStr(idRequi))
             cmdb.ExecuteNonQuery()
