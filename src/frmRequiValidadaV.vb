@@ -256,10 +256,12 @@ Public Class frmRequiValidadaV
             consulta = New SqlCommand("SELECT  FIRMA_USUARIO, nombre_completo FROM requisicion INNER JOIN Usuarios ON requisicion.id_validacion = usuarios.id_usuario where id_REQUI=@idRequi ", conexion)
             consulta.Parameters.AddWithValue("@idRequi", idRequi)
             lectura = consulta.ExecuteReader()
-            lectura.Read()
-            lblCompras.Text = lectura(1)
-
-            lectura.Close()
+            Try
+                lectura.Read()
+                lblCompras.Text = lectura(1)
+            Finally
+                lectura.Close()
+            End Try
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -427,11 +429,12 @@ Public Class frmRequiValidadaV
     ''' </summary>
     Private GB1 As DataGridViewButtonColumn = New DataGridViewButtonColumn()
     ''' <summary>
-    ''' Handles a click on any cell, including the "Generar" button. It reads the order from the
+    ''' Handles a click on any row cell, including the "Generar" button. It reads the order from the
     ''' current row rather than from e.RowIndex, then reloads the products, the documents and the
     ''' completion circle for that order.
     ''' </summary>
     Private Sub dgvListaCompra_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvListaCompra.CellClick
+        If e.RowIndex < 0 Then Return
         formato_circuloPorcentaje()
         formato_DgvDetalle()
 
