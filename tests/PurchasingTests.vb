@@ -254,13 +254,15 @@ Public Class PurchasingTests
         Dim req, det As Integer
         Dim lista = ListaEnTransito(req, det)
         Valor("UPDATE ListaCompra SET monto_total = 2625 WHERE id_ListaCompra = @p0", lista)
-        Dim ordenes As DataGridView = Nothing, lineas As New List(Of String)
+        PurchasingTests.Lista(req, 5)
+        Dim ordenes As DataGridView = Nothing, lineas As New List(Of String), dias As String = Nothing
         Using m = Principal(Of frmMainValida)("compras")
             Luego(Of frmRequiValidadaV)(Sub(f)
                                                 ordenes = Control(Of DataGridView)(f, "dgvListaCompra")
                                                 Assert.Equal(lista, CInt(ordenes.Rows(0).Cells(1).Value))
                                                 Assert.Equal("PAPELERIA DEL CENTRO SA DE CV", ordenes.Rows(0).Cells(2).Value)
                                                 Assert.Equal("$2,625", ordenes.Rows(0).Cells(3).Value)
+                                                dias = CStr(ordenes.Rows(1).Cells(5).Value)
                                                 ClicCelda(ordenes, 0, 2)
                                                 lineas.AddRange(Control(Of DataGridView)(f, "dgv_Detalle").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(2).Value)))
                                                 Clic(f, "Button3")
@@ -268,6 +270,7 @@ Public Class PurchasingTests
             Ejecutar(Sub() ClicCelda(Grid(m), Fila(m, det), 3))
         End Using
         Assert.Equal({"HOJAS BLANCAS CARTA", "CAJA DE CARTON AGUACATE"}, lineas)
+        Assert.Equal("", dias)   ' the second order has no quotation: no day count of the first one
     End Sub
 
     ' J27: "Recotizar" on a line in transit sends it back to pending, out of its list.
@@ -332,15 +335,18 @@ Public Class PurchasingTests
         Dim producto = PurchasingTests.Producto("ARTICULO DE HISTORIAL")
         Dim antes = Linea(Requisicion(), 3, producto:=producto, cantidad:=2)
         Dim det = Linea(Requisicion(), 3, producto:=producto, cantidad:=7)
-        Dim filas As New List(Of String)
+        Valor("INSERT INTO fechas_requisicion (id_requiDetalle, fecha_emision) VALUES (@p0, '2026-03-01')", antes)
+        Dim filas As New List(Of String), fechas As New List(Of Object)
         Using m = Principal(Of frmMainValida)("compras")
             Luego(Of modalHistorialProducto)(Sub(f)
                                                      filas.AddRange(Control(Of DataGridView)(f, "dgvHistorialProductos").Rows.Cast(Of DataGridViewRow).Select(Function(r) $"{r.Cells(0).Value} {r.Cells(6).Value} {r.Cells(7).Value}"))
+                                                     fechas.AddRange(Control(Of DataGridView)(f, "dgvHistorialProductos").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(4).Value))
                                                      f.Close()
                                                  End Sub)
             Ejecutar(Sub() Menu(m, det, "Historial articulo"))
         End Using
         Assert.Equal({$"{antes} ARTICULO DE HISTORIAL 2", $"{det} ARTICULO DE HISTORIAL 7"}, filas)
+        Assert.Equal({CObj(New Date(2026, 3, 1)), Nothing}, fechas)   ' the line without dates row shows none, not the other's
     End Sub
 
     ' J31: "Añadir observación" writes the purchasing note typed in the InputBox.
