@@ -216,7 +216,7 @@ Public Class frmSynContpaq
 
             ' Without a stored currency the combo is enabled and cleared so the user must pick
             ' one.
-            If String.IsNullOrEmpty(proveedorData.Item3) Then
+            If proveedorData.Item3 = 0 Then
                 cboMoneda.Enabled = True
                 cboMoneda.SelectedValue = -1
             Else
@@ -307,7 +307,7 @@ Public Class frmSynContpaq
 
             If ret <> 0 Then
                 Succes = False
-                SDKCommer.rError(ret)
+                sError = SDKCommer.rError(ret)
 
             Else
 
@@ -319,7 +319,8 @@ Public Class frmSynContpaq
                 ret = SDKCommer.fAbreEmpresa(empresa)
 
                 If ret <> 0 Then
-                    SDKCommer.rError(ret)
+                    Succes = False
+                    sError = SDKCommer.rError(ret)
 
                 Else
                     Succes = True
@@ -371,7 +372,9 @@ Public Class frmSynContpaq
             'Validamos que la lista no tenga errores.
             Dim Errores = ""
 
-            If dgvOrdenMaterial.SelectedRows.Count > 0 Then
+            If Not Succes Then
+                MessageBox.Show(ResultadoConexion)
+            ElseIf dgvOrdenMaterial.SelectedRows.Count > 0 Then
                 Dim ModuloError = New StringBuilder()
                 For Each row As DataGridViewRow In dgvOrdenMaterial.Rows
                     If Not row.IsNewRow Then
@@ -481,9 +484,8 @@ Public Class frmSynContpaq
                     Movimiento = New SDKCommer.tMovimiento()
 
                     Dim key = row.Cells("Codigo").Value.ToString
-                    ' Convert.ToInt32 rounds a fractional quantity to the nearest even integer, so
-                    ' 2.5 becomes 2 and 3.5 becomes 4.
-                    Dim cantidad = Convert.ToInt32(row.Cells("cantidad").Value)
+                    ' The quantity is sent with its decimals, so 2.5 is sent as 2.5.
+                    Dim cantidad = Convert.ToDouble(row.Cells("cantidad").Value)
                     Dim precio = Convert.ToDecimal(row.Cells("precio_unitario").Value)
 
                     'Parametros de movimiento
@@ -631,7 +633,9 @@ Public Class frmSynContpaq
                 CargarFormulario(Id_ListaCompra)
 
                 'Validamos el formulario
-                If ValdiateForm() Then
+                If Not Succes Then
+                    MessageBox.Show(ResultadoConexion)
+                ElseIf ValdiateForm() Then
                     'Capturamos la compra en contpaq
                     Dim ResultadoMovimiento = AddMaterialEmpaque()
 
