@@ -159,6 +159,7 @@ Public Class frmSyncComercial
             messageError += "Hay datos incompletos."
         End If
         MessageBox.Show(messageError)
+        cerrarSesion("CONTPAQ I COMERCIAL")
     End Sub
     Private Function IsProductionConnection(connectionString As String) As Boolean
         Return connectionString.ToLower().Contains("jaldevio") Or connectionString.ToLower().Contains("192.168.2.100")
