@@ -8,7 +8,7 @@ Public Class frmTestSDK
 
     ''' <summary>
     ''' Returns "CONEXION ESTABLECIDA" only when fSetNombrePAQ and fAbreEmpresa both return 0;
-    ''' otherwise the text stays empty or holds an exception message.
+    ''' otherwise the SDK's error text or an exception message.
     ''' </summary>
     Function ConexionComercial(ruta As String, empresa As String)
         Dim resultado = ""
@@ -23,15 +23,14 @@ Public Class frmTestSDK
             password = "CONTPAQ I COMERCIAL"
             resultadoInt = REQUISICIONES.SDKCommer.fSetNombrePAQ(password)
             If resultadoInt <> 0 Then
-                ' After a nonzero code the result stays empty unless rError raises.
-                REQUISICIONES.SDKCommer.rError(resultadoInt)
+                resultado = REQUISICIONES.SDKCommer.rError(resultadoInt)
             Else
                 password = "SUPERVISOR"
                 user = ""
                 REQUISICIONES.SDKCommer.fInicioSesionSDKCONTPAQi(password, user)
                 resultadoInt = REQUISICIONES.SDKCommer.fAbreEmpresa(empresa)
                 If resultadoInt <> 0 Then
-                    REQUISICIONES.SDKCommer.rError(resultadoInt)
+                    resultado = REQUISICIONES.SDKCommer.rError(resultadoInt)
                 Else
                     resultado = "CONEXION ESTABLECIDA"
                 End If
