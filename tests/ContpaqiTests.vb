@@ -49,4 +49,26 @@ Public Class ContpaqiTests
         Assert.Matches("^MOV \d+ \d+ EMP001 7 2 12\.5$", nuevas(1))
         Assert.Equal("1 1", Valor("SELECT CONCAT(l.IsCompraSyncContpaq, ' ', MIN(d.IsCompraSyncContpaq)) FROM ListaCompra l JOIN requisicion_detalle d ON d.id_ListaCompra = l.id_ListaCompra WHERE l.id_ListaCompra = @p0 GROUP BY l.IsCompraSyncContpaq", lista))
     End Sub
+
+    ' J57 as above with a line of 2.5 units: the movement carries 2.5 units, not a rounded 2, and the synced order
+    ' leaves the pending grid (here the last one), so it cannot be posted twice.
+    <Fact>
+    Public Sub PurchaseSyncKeepsFractionalQuantity()
+        Dim lista = WarehouseJobsTests.Lista(RequisicionDeEmpaque(7))
+        Valor("UPDATE ListaCompra SET FacturaRecibida = 1, Xml_Id = 2 WHERE id_ListaCompra = @p0", lista)
+        Valor("UPDATE requisicion_detalle SET Xml_Id = 2, cantidad = 2.5 WHERE id_ListaCompra = @p0", lista)
+        Dim journal = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "contpaqi", "journal.tsv")
+        Dim antes = If(File.Exists(journal), File.ReadAllLines(journal).Length, 0)
+        Luego(Of frmSynContpaq)(Sub(f)
+                                    Dim g = f.dgvOrdenMaterial
+                                    ClicCelda(g, g.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("id_ListaCompra").Value) = lista).Index, g.Columns("orden_compra").Index)
+                                    Clic(f, "btnSyncSingle")
+                                    Assert.DoesNotContain(g.Rows.Cast(Of DataGridViewRow), Function(r) CInt(r.Cells("id_ListaCompra").Value) = lista)
+                                    f.Close()
+                                End Sub)
+        Using m = Principal(Of frmPanelAdministrador)("admin")
+            Ejecutar(Sub() Clic(m, "btnSynContpaq"))
+        End Using
+        Assert.Contains(File.ReadAllLines(journal).Skip(antes), Function(l) l.EndsWith(vbTab & "EMP001" & vbTab & "2.5" & vbTab & "2" & vbTab & "12.5"))
+    End Sub
 End Class
