@@ -1139,11 +1139,11 @@ Public Class frmRequisicionMaterialEmpaque
             For Each filePath As String In ofd.FileNames
                 Dim random As New Random()
 
-                ' The suffix is added after the extension. Example: "Caja 1.jpg" becomes
-                ' "Caja1.jpg_4821". Random.Next excludes its upper bound, so the suffix runs from
+                ' The suffix is added before the extension. Example: "Caja 1.jpg" becomes
+                ' "Caja1_4821.jpg". Random.Next excludes its upper bound, so the suffix runs from
                 ' 0 to 99998.
                 Dim fileData = New FileData With {
-                .FileName = $"{Path.GetFileName(filePath).Replace(" ", "").Replace(" - ", "").Replace(" & ", "")}_{random.Next(0, 99999)}",
+                .FileName = $"{Path.GetFileNameWithoutExtension(filePath).Replace(" ", "").Replace(" - ", "").Replace(" & ", "")}_{random.Next(0, 99999)}{Path.GetExtension(filePath)}",
                 .FileType = Path.GetExtension(filePath),
                 .FileContent = File.ReadAllBytes(filePath),
                 .FilePath = filePath
