@@ -172,9 +172,9 @@ Public Class frmCrearListasCompra
             Dim Dr_Ver As SqlClient.SqlDataReader
             Dr_Ver = cmd_Ver.ExecuteReader
             If Dr_Ver.Read Then
-                DfechaSolicita = CDate(Format(Dr_Ver.Item(0), "dd/MM/yyyy HH:mm:ss"))
+                DfechaSolicita = CDate(Dr_Ver.Item(0))
                 usuarioRequi = Dr_Ver.Item(2)
-                If Not IsDBNull(Dr_Ver.Item(4)) Then DfechaRevi = CDate(Format(Dr_Ver.Item(4), "dd/MM/yyyy HH:mm:ss"))
+                If Not IsDBNull(Dr_Ver.Item(4)) Then DfechaRevi = CDate(Dr_Ver.Item(4))
             End If
             Dr_Ver.Close()
             Dim Scmd As String
@@ -366,7 +366,7 @@ Public Class frmCrearListasCompra
             .Host = "mail.empresa.example"
 
             .Credentials = New System.Net.NetworkCredential("SMTP_USUARIO", "SMTP_CONTRASENA") 'propiedades de la autenticacion
-            .EnableSsl = False
+            .EnableSsl = True
         End With
 
 
