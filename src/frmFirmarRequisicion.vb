@@ -599,7 +599,7 @@ Public Class frmFirmarRequisicion
             .Port = 25
             .Host = "mail.empresa.example"
             .Credentials = New NetworkCredential("requisiciones@empresa.example", "<SMTP_PASSWORD>")
-            .EnableSsl = False
+            .EnableSsl = True
         End With
 
         Dim material As String = ""
