@@ -641,7 +641,7 @@ Public Class frmFirmarRequisicion
             .Port = 25
             .Host = "mail.empresa.example"
             .Credentials = New System.Net.NetworkCredential("requisiciones@empresa.example", "SMTP_PASSWORD")
-            .EnableSsl = False
+            .EnableSsl = True
         End With
 
         'ingresar el motivo, cantidad y producto utilizando el folio
