@@ -167,12 +167,12 @@ Partial Public Class frmNuevaRequisicion
         Dim SmtpServer As New SmtpClient()
         Dim Message As New MailMessage()
 
-        ' Port 25 with SSL off; the account used is fixed here, not taken from the signed-in user.
+        ' Port 25 with SSL (STARTTLS); the account used is fixed here, not taken from the signed-in user.
         With SmtpServer
             .Port = 25
             .Host = "mail.empresa.example"
             .Credentials = New System.Net.NetworkCredential("requisiciones@empresa.example", "<SMTP_PASSWORD>")
-            .EnableSsl = False
+            .EnableSsl = True
         End With
 
         Dim xMaterial_solicitado As String = ""
