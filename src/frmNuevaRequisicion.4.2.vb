@@ -150,7 +150,7 @@ Partial Public Class frmNuevaRequisicion
             .Host = "mail.empresa.example"
 
             .Credentials = New NetworkCredential("requisiciones@empresa.example", "<SMTP_PASSWORD>") 'inicio sesion de correo
-            .EnableSsl = False
+            .EnableSsl = True
         End With
 
         Dim lista As String
