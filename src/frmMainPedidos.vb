@@ -388,8 +388,8 @@ Public Class frmMainPedidos
     End Sub
 
     Private Sub ESCOJER_OPCION()
-        Dim FechaIni As Date = CDate(Format(DTFecha1.Value, "dd/MM/yyyy HH:mm:ss"))
-        Dim FechaFinal As Date = CDate(Format(DTFecha2.Value, "dd/MM/yyyy HH:mm:ss"))
+        Dim FechaIni As Date = DTFecha1.Value
+        Dim FechaFinal As Date = DTFecha2.Value
 
         ' SelectedValue is the id_status of the chosen combo item; only 4 and 6 load rows, and any
         ' other status leaves the grid empty.
