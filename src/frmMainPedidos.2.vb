@@ -393,8 +393,8 @@ Public Class frmMainPedidos
     ''' the columns first.
     ''' </summary>
     Private Sub ESCOJER_OPCION()
-        Dim fecha1 As Date = Format(DTFecha1.Value, "dd/MM/yyyy HH:mm:ss")
-        Dim fecha2 As Date = Format(DTFecha2.Value, "dd/MM/yyyy HH:mm:ss")
+        Dim fecha1 As Date = DTFecha1.Value
+        Dim fecha2 As Date = DTFecha2.Value
 
 
         Dim var As Integer = cmbFiltro.SelectedValue
