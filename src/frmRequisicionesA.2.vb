@@ -73,7 +73,7 @@ Public Class frmRequisicionesA
 
     End Sub
     Private Sub cargar_dgvRequisiciones()
-        ' Errors are swallowed. A failure leaves the grid with whatever rows were added before it.
+        ' A failure shows its message and leaves the grid with whatever rows were added before it.
         Try
             Dim comando1 As New SqlCommand("select id_requi, fecha_solicita, monto_aprobado, ProviderName, STATUS_REQUI, CHECK_AUTORIZA, R.id_usuario from requisicion R " &
                                            "LEFT JOIN Usuarios UC ON UC.id_usuario = R.id_usuario " &
@@ -117,6 +117,7 @@ Public Class frmRequisicionesA
             End While
             resultado.Close()
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         End Try
 
@@ -320,6 +321,7 @@ Public Class frmRequisicionesA
             Dim resultado1 As SqlDataReader
             resultado1 = comando1.ExecuteReader
 
+            Try
             While resultado1.Read
                 Dim comando2 As New SqlCommand("select nombre_completo from usuarios where id_usuario= @idUsuario", conexion)
                 comando2.Parameters.AddWithValue("@idUsuario", resultado1(3))
@@ -338,7 +340,9 @@ Public Class frmRequisicionesA
                 resultado2.Close()
                 resultado3.Close()
             End While
+            Finally
             resultado1.Close()
+            End Try
             resultado1.Close()
 
         End If
