@@ -99,15 +99,15 @@ Public Class frmRequisicionesA
                 resultadoFechaEntrega.Read()
 
                 If resultadoBuscarRequi(4) = 1 Or (resultadoBuscarRequi(4) = 2 And CDate(resultadoFechaEntrega(1)) >= DateTime.ParseExact("12/05/2025", "dd/MM/yyyy", CultureInfo.InvariantCulture)) Then
-                    dgv_Requisiciones.Rows.Add("■", resultadoBuscarRequi(0), resultadoBuscarRequi(0), Format(resultadoBuscarRequi(1), "dd/MM/yyyy"), Format(resultadoFechaEntrega(0), "dd/MM/yyyy"), resultadoUsuario(0), resultadoBuscarRequi(2), resultadoBuscarRequi(3), resultadoBuscarRequi(4), resultadoBuscarRequi(5))
+                    dgv_Requisiciones.Rows.Add("■", resultadoBuscarRequi(0), resultadoBuscarRequi(0), Format(resultadoBuscarRequi(1), "dd/MM/yyyy"), resultadoUsuario(0), resultadoBuscarRequi(4), resultadoBuscarRequi(5))
                 ElseIf resultadoBuscarRequi(4) = 2 Then
-                    dgv_Requisiciones.Rows.Add("■", resultadoBuscarRequi(0), resultadoBuscarRequi(0), Format(resultadoBuscarRequi(1), "dd/MM/yyyy"), Format(resultadoFechaEntrega(0), "dd/MM/yyyy"), resultadoUsuario(0), resultadoBuscarRequi(2), resultadoBuscarRequi(3), resultadoBuscarRequi(4), resultadoBuscarRequi(5))
+                    dgv_Requisiciones.Rows.Add("■", resultadoBuscarRequi(0), resultadoBuscarRequi(0), Format(resultadoBuscarRequi(1), "dd/MM/yyyy"), resultadoUsuario(0), resultadoBuscarRequi(4), resultadoBuscarRequi(5))
                 End If
                 If resultadoBuscarRequi(4) = 3 Then
-                    dgv_Requisiciones.Rows.Add("■", resultadoBuscarRequi(0), resultadoBuscarRequi(0), Format(resultadoBuscarRequi(1), "dd/MM/yyyy"), Format(resultadoFechaEntrega(0), "dd/MM/yyyy"), resultadoUsuario(0), resultadoBuscarRequi(2), resultadoBuscarRequi(3), resultadoBuscarRequi(4), resultadoBuscarRequi(5))
+                    dgv_Requisiciones.Rows.Add("■", resultadoBuscarRequi(0), resultadoBuscarRequi(0), Format(resultadoBuscarRequi(1), "dd/MM/yyyy"), resultadoUsuario(0), resultadoBuscarRequi(4), resultadoBuscarRequi(5))
                 End If
                 If resultadoBuscarRequi(4) = 4 Then
-                    dgv_Requisiciones.Rows.Add("■", resultadoBuscarRequi(0), resultadoBuscarRequi(0), Format(resultadoBuscarRequi(1), "dd/MM/yyyy"), Format(resultadoFechaEntrega(0), "dd/MM/yyyy"), resultadoUsuario(0), resultadoBuscarRequi(2), resultadoBuscarRequi(3), resultadoBuscarRequi(4), resultadoBuscarRequi(5))
+                    dgv_Requisiciones.Rows.Add("■", resultadoBuscarRequi(0), resultadoBuscarRequi(0), Format(resultadoBuscarRequi(1), "dd/MM/yyyy"), resultadoUsuario(0), resultadoBuscarRequi(4), resultadoBuscarRequi(5))
                 End If
                 resultadoUsuario.Close()
                 resultadoFechaEntrega.Close()
@@ -579,6 +579,7 @@ Public Class frmRequisicionesA
     Private Sub dgv_Requisiciones_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Requisiciones.CellClick
 
         formato_DgvDetalle()
+        If dgv_Requisiciones.CurrentRow Is Nothing Then Exit Sub
         cargar_dgvDetalle()
         Limpiar_panel()
         cargar_panelDatos()
