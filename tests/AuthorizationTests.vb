@@ -59,6 +59,41 @@ Public Class AuthorizationTests
         Assert.Equal(1, CInt(Valor("SELECT status_requi FROM requisicion WHERE id_requi = @p0", b)))
     End Sub
 
+    ' J16 with TODAS ticked (AUTORIZADA chosen before): the queue lists the filled requisitions of autoriza's requesters
+    ' once each, in revision or validated (as purchasing leaves them: llena_full 1, a supplier), and VER opens the
+    ' view of the status; unticking it goes back to the AUTORIZADA list.
+    <Fact>
+    Public Sub AllListsEachRequisitionOnceAndOpensItsView()
+        Dim r = Requisicion(2), v = Requisicion(4)
+        Valor("UPDATE requisicion SET llena_full = 1, id_proveedor = 1 WHERE id_requi IN (@p0, @p1)", r, v)
+        Dim todas As List(Of Integer) = Nothing
+        Dim vista As Form = Nothing
+        Using m = Principal(Of frmMainAutoriza)("autoriza")
+            Cuando(Of frmRequisicionesA)(Sub(f)
+                                             Dim g = Control(Of DataGridView)(f, "dgv_Requisiciones")
+                                             Elegir(Control(Of ComboBox)(f, "cmbFiltro"), 3)
+                                             Control(Of CheckBox)(f, "CheckBox1").Checked = True
+                                             todas = Folios(g)
+                                             Luego(f, Sub()
+                                                          ClicCelda(g, Fila(g, v), 7)
+                                                          Control(Of CheckBox)(f, "CheckBox1").Checked = False
+                                                          f.Close()
+                                                      End Sub)
+                                         End Sub)
+            Cuando(Of frmRequiValidadaA)(Sub(f)
+                                             vista = f
+                                             f.DialogResult = DialogResult.Cancel
+                                         End Sub)
+            Try
+                Ejecutar(Sub() Clic(m, "btnAutorizar"))
+            Finally
+                vista?.Dispose()
+            End Try
+        End Using
+        Assert.Equal(1, todas.Where(Function(x) x = r).Count())
+        Assert.Equal(1, todas.Where(Function(x) x = v).Count())
+    End Sub
+
     ' J17: VER on a requested requisition opens frmFirmarRequisicion with its lines; "Firmar y Autorizar" authorizes it
     ' and the queue is rebuilt without it.
     <Fact>
