@@ -61,12 +61,13 @@ Public Class AuthorizationTests
 
     ' J16 with TODAS ticked (AUTORIZADA chosen before): the queue lists the filled requisitions of autoriza's requesters
     ' once each, in revision or validated (as purchasing leaves them: llena_full 1, a supplier), and VER opens the
-    ' view of the status; unticking it goes back to the AUTORIZADA list.
+    ' view of the status; unticking it goes back to the AUTORIZADA list, which holds the validated one without
+    ' check_autoriza (no estimated delivery date recorded).
     <Fact>
     Public Sub AllListsEachRequisitionOnceAndOpensItsView()
         Dim r = Requisicion(2), v = Requisicion(4)
-        Valor("UPDATE requisicion SET llena_full = 1, id_proveedor = 1 WHERE id_requi IN (@p0, @p1)", r, v)
-        Dim todas As List(Of Integer) = Nothing
+        Valor("UPDATE requisicion SET llena_full = 1, id_proveedor = 1, check_autoriza = 0 WHERE id_requi IN (@p0, @p1)", r, v)
+        Dim todas As List(Of Integer) = Nothing, autorizadas As List(Of Integer) = Nothing
         Dim vista As Form = Nothing
         Using m = Principal(Of frmMainAutoriza)("autoriza")
             Cuando(Of frmRequisicionesA)(Sub(f)
@@ -77,6 +78,7 @@ Public Class AuthorizationTests
                                              Luego(f, Sub()
                                                           ClicCelda(g, Fila(g, v), 7)
                                                           Control(Of CheckBox)(f, "CheckBox1").Checked = False
+                                                          autorizadas = Folios(g)
                                                           f.Close()
                                                       End Sub)
                                          End Sub)
@@ -92,6 +94,7 @@ Public Class AuthorizationTests
         End Using
         Assert.Equal(1, todas.Where(Function(x) x = r).Count())
         Assert.Equal(1, todas.Where(Function(x) x = v).Count())
+        Assert.Contains(v, autorizadas)
     End Sub
 
     ' J17: VER on a requested requisition opens frmFirmarRequisicion with its lines; "Firmar y Autorizar" authorizes it
