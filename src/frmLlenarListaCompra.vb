@@ -559,11 +559,15 @@ Public Class frmLlenarListaCompra
                 SRutaFinal = SRuta & SnombreFinal
                 Try
                     Dim ftpHelper As New FTP_Helper()
-                    ' An upload failure is only reported, not rethrown. The file name is still
-                    ' shown and kept for the next insert.
+                    ' An upload failure is reported and its file name is not kept for the next
+                    ' insert.
                     ftpHelper.SaveFile(OpenFileDialog1.FileName, ConfigurationManager.AppSettings("FTPHost") & SRutaFinal)
                 Catch ex As Exception
                     MessageBox.Show("Ocurrió un error al guardar el archivo, favor de intentarlo mas tarde.")
+                    SnombreFinal = ""
+                    SRutaFinal = ""
+                    txtTipoArchivo.Text = ""
+                    Return
                 End Try
                 txtTipoArchivo.Text = SnombreFinal
             Else
