@@ -261,6 +261,7 @@ Public Class frmVerficarProductos
                     helper.SaveFile(openFileDialog.FileName, ConfigurationManager.AppSettings("FTPHost") & rutaImagen)
                 Catch ex As Exception
                     MessageBox.Show("Ocurrio un error al guardar el archivo, favor d eintentarlo mas tarde.")
+                    Exit Sub
                 End Try
 
                 ' The preview uses the same relative path as the upload. Button5 later reads this
