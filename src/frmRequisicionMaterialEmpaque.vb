@@ -600,7 +600,7 @@ Public Class frmRequisicionMaterialEmpaque
             ' **************************************************************************************
             Dim insertImageQuery As String = "INSERT INTO Archivos_RequisicionDetalle (id_detalle, nombre_archivo, ruta_archivo) VALUES (@IdDetalle, @NombreArchivo, @RutaArchivo)"
             ' All file rows are written to the database before any upload starts. A failed upload
-            ' shows a message and the loop moves on; the database row for that file stays.
+            ' removes its row, shows a message and the loop moves on.
             Dim uploadPath As String = ""
             For Each partidaFile In selectedFiles
                 ' The stored ruta is relative. Uploads prefix it with the FTPHost setting, while
@@ -621,6 +621,11 @@ Public Class frmRequisicionMaterialEmpaque
                     Dim ftpHelper As New FTP_Helper()
                     ftpHelper.SaveFile(partidaFile.FilePath, System.Configuration.ConfigurationManager.AppSettings("FTPHost") & uploadPath)
                 Catch ex As Exception
+                    Using cmd As New SqlCommand("DELETE FROM Archivos_RequisicionDetalle WHERE id_detalle = @IdDetalle AND ruta_archivo = @RutaArchivo", conexion)
+                        cmd.Parameters.AddWithValue("@IdDetalle", idDetalleInserted)
+                        cmd.Parameters.AddWithValue("@RutaArchivo", uploadPath)
+                        cmd.ExecuteNonQuery()
+                    End Using
                     MessageBox.Show("Ocurrió un error al guardar el archivo, favor de intentarlo mas tarde.")
                 End Try
             Next
