@@ -414,15 +414,15 @@ Public Class frmRequiRevisionV
     End Sub
 
     ''' <summary>
-    ''' The RowCount guard keeps empty grids from reaching CurrentRow. The stored path in column 2
-    ''' is joined to the FilePath folder and handed to the shell to open.
+    ''' An empty grid or a header double-click opens nothing. The stored path in column 2 of the
+    ''' double-clicked row is joined to the FilePath folder and handed to the shell to open.
     ''' </summary>
     Private Sub dgv_Archivos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
-        If dgv_Archivos.RowCount = 0 Then
+        If dgv_Archivos.RowCount = 0 OrElse e.RowIndex < 0 Then
             Exit Sub
         End If
 
-        Process.Start(System.Configuration.ConfigurationManager.AppSettings("FilePath") & dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells(2).Value)
+        Process.Start(System.Configuration.ConfigurationManager.AppSettings("FilePath") & dgv_Archivos.Rows(e.RowIndex).Cells(2).Value)
 
     End Sub
 
