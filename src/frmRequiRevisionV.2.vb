@@ -359,11 +359,11 @@ Public Class frmRequiRevisionV
     End Sub
 
     Private Sub dgv_Archivos_CellDoubleClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
-        If dgv_Archivos.RowCount <> 0 Then
+        If dgv_Archivos.RowCount <> 0 AndAlso e.RowIndex >= 0 Then
             With dgv_Archivos
                 ' Cell 2 holds ruta_archivo, relative to the FilePath folder. Process.Start opens it
                 ' with the application the shell associates with it.
-                Dim z As DataGridViewCell = .Rows(dgv_Archivos.CurrentRow.Index).Cells(2)
+                Dim z As DataGridViewCell = .Rows(e.RowIndex).Cells(2)
                 System.Diagnostics.Process.Start(ConfigurationManager.AppSettings("FilePath") & z.Value)
             End With
         End If
