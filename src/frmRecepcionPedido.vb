@@ -1171,12 +1171,12 @@ Partial Public Class frmRecepcionPedido
     End Sub
 
     ''' <summary>
-    ''' Opens the attachment's RUTA path with the program the shell associates with it; an empty
-    ''' grid exits early.
+    ''' Opens the double-clicked attachment's RUTA path with the program the shell associates with
+    ''' it; an empty grid or a header exits early.
     ''' </summary>
     Private Sub dgv_Archivos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
-        If dgv_Archivos.RowCount = 0 Then Exit Sub
-        Process.Start(dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells("RUTA").Value)
+        If dgv_Archivos.RowCount = 0 OrElse e.RowIndex < 0 Then Exit Sub
+        Process.Start(dgv_Archivos.Rows(e.RowIndex).Cells("RUTA").Value)
     End Sub
 
     ''' <summary>
