@@ -978,10 +978,10 @@ Public Class frmRecepcionPedido
     End Sub
 
     Private Sub dgv_Archivos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Archivos.CellDoubleClick
-        If dgv_Archivos.RowCount <> 0 Then
+        If dgv_Archivos.RowCount <> 0 AndAlso e.RowIndex >= 0 Then
             ' Opens the file with its associated program through the shell, using the RUTA value
             ' as is.
-            System.Diagnostics.Process.Start(dgv_Archivos.Rows(dgv_Archivos.CurrentRow.Index).Cells("RUTA").Value)
+            System.Diagnostics.Process.Start(dgv_Archivos.Rows(e.RowIndex).Cells("RUTA").Value)
         End If
 
     End Sub
