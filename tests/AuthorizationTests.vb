@@ -243,12 +243,9 @@ Public Class AuthorizationTests
         Assert.Equal({d & " SOLICITA PRUEBA", c & " SOLICITA PRUEBA"}, vistas)
     End Sub
 
-    ' J17: a requisition returned for revision with no observation or amount recorded opens in frmRequiRevision, and
-    ' "Firmar y Autorizar" authorizes it.
-    <Fact>
-    Public Sub AuthorizesARevisionWithoutObservationOrAmount()
-        Dim a = Requisicion(2)
-        Valor("UPDATE requisicion SET observacion_solicita = NULL, monto_aprobado = NULL WHERE id_requi = @p0", a)
+    ' J17's steps for a requisition in revision: autoriza's VER opens frmRequiRevision, whose "Firmar y Autorizar"
+    ' authorizes it; deshacer then puts back what the test changed, whether the steps passed or not.
+    Private Shared Sub FirmarRevision(a As Integer, deshacer As Action)
         Dim revision As Form = Nothing
         Using m = Principal(Of frmMainAutoriza)("autoriza")
             Cuando(Of frmRequisicionesA)(Sub(f)
@@ -267,10 +264,19 @@ Public Class AuthorizationTests
                 Ejecutar(Sub() Clic(m, "btnAutorizar"))
             Finally
                 revision?.Dispose()
-                ' Back to the amount and observation of the other requisitions of solicita's lists.
-                Valor("UPDATE requisicion SET observacion_solicita = 'PRUEBA AUTORIZACION', monto_aprobado = 0 WHERE id_requi = @p0", a)
+                deshacer()
             End Try
         End Using
+    End Sub
+
+    ' J17: a requisition returned for revision with no observation or amount recorded opens in frmRequiRevision, and
+    ' "Firmar y Autorizar" authorizes it.
+    <Fact>
+    Public Sub AuthorizesARevisionWithoutObservationOrAmount()
+        Dim a = Requisicion(2)
+        Valor("UPDATE requisicion SET observacion_solicita = NULL, monto_aprobado = NULL WHERE id_requi = @p0", a)
+        ' Then back to the amount and observation of the other requisitions of solicita's lists.
+        FirmarRevision(a, Sub() Valor("UPDATE requisicion SET observacion_solicita = 'PRUEBA AUTORIZACION', monto_aprobado = 0 WHERE id_requi = @p0", a))
         Assert.Equal(3, CInt(Valor("SELECT status_requi FROM requisicion WHERE id_requi = @p0 AND check_autoriza = 1", a)))
         Assert.Equal(3, CInt(Valor("SELECT status_partida FROM requisicion_detalle WHERE id_requi = @p0", a)))
     End Sub
@@ -283,27 +289,7 @@ Public Class AuthorizationTests
         Dim unidad = Valor("SELECT id_unidad FROM productos WHERE id_producto = 7")
         Valor("UPDATE requisicion_detalle SET motivo = NULL, producto = 7 WHERE id_requi = @p0", a)
         Valor("UPDATE productos SET id_unidad = NULL WHERE id_producto = 7")
-        Dim revision As Form = Nothing
-        Using m = Principal(Of frmMainAutoriza)("autoriza")
-            Cuando(Of frmRequisicionesA)(Sub(f)
-                                             Dim g = Control(Of DataGridView)(f, "dgv_Requisiciones")
-                                             Luego(f, Sub()
-                                                          ClicCelda(g, Fila(g, a), 7)
-                                                          f.Close()
-                                                      End Sub)
-                                         End Sub)
-            Cuando(Of frmRequiRevision)(Sub(f)
-                                            revision = f
-                                            Luego(f, Sub() Clic(f, "Button2"))
-                                        End Sub)
-            Responder("OK", "autorizar")
-            Try
-                Ejecutar(Sub() Clic(m, "btnAutorizar"))
-            Finally
-                revision?.Dispose()
-                Valor("UPDATE productos SET id_unidad = @p0 WHERE id_producto = 7", unidad)
-            End Try
-        End Using
+        FirmarRevision(a, Sub() Valor("UPDATE productos SET id_unidad = @p0 WHERE id_producto = 7", unidad))
         Assert.Equal(3, CInt(Valor("SELECT status_requi FROM requisicion WHERE id_requi = @p0 AND check_autoriza = 1", a)))
         Assert.Contains("DETERGENTE", CStr(Valor("SELECT Body FROM FailedEmails WHERE Subject = @p0", "Se ha autorizado una requisición con Folio: #" & a)))
     End Sub
