@@ -1,4 +1,4 @@
-' Stand-in for Microsoft.Office.Interop.Excel as src/ExcelHelper.vb and src/frmMainValida.5.vb use it:
+' Stand-in for Microsoft.Office.Interop.Excel as src/ExcelHelper.vb and src/frmMainValida.CountsExportAndFilters.vb use it:
 ' plain classes (so "New Excel.Application" works) handing on to ClosedXML 0.105.1. ExportAsFixedFormat
 ' renders the visible used range of each sheet to PDF with PDFsharp-MigraDoc (no Excel, no LibreOffice).
 Imports System.IO
