@@ -99,8 +99,7 @@ Public Class TdsConnection
         Select Case type
             Case &H12 : Send(sid, PreLoginReply(data))
             Case &H10
-                Dim reply = Login(data)
-                Send(sid, reply)
+                Send(sid, Login(data))
             Case 6 : Send(sid, Tokens.DoneOnly(&H20)) ' attention: acknowledge
             Case Else
                 Send(sid, handler.Execute(type, data))
