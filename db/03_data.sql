@@ -1,6 +1,6 @@
--- REQUISICIONES catalog data: the rows the jobs need to run (statuses, business units, departments/segments,
+-- REQUISICIONES catalog data: the rows the program needs to run (statuses, business units, departments/segments,
 -- priorities, currencies, file types, units, categories, business lines), one user of each type 1-5
--- (password 1234, compared in plain text), and a few products, suppliers and supplier invoices to try the jobs.
+-- (password 1234, compared in plain text), and a few products, suppliers and supplier invoices to try it with.
 
 USE REQUISDb;
 
