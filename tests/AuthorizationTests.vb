@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-' Authorization (J16-J19): the queue frmRequisicionesA as autoriza opens it from frmMainAutoriza and as compras
+' Authorization: the queue frmRequisicionesA as autoriza opens it from frmMainAutoriza and as compras
 ' (second authorizer of solicita) from frmMainValida's "AUTORIZAR", and the dialogs its VER opens.
 Public Class AuthorizationTests
     ' A finished requisition of solicita (autorizante1: autoriza, autorizante2: compras) with one line, in a status, saved
@@ -28,7 +28,7 @@ Public Class AuthorizationTests
         Bombear()
     End Sub
 
-    ' J16: autoriza's queue lists the requisitions waiting for it and counts them; AUTORIZAR authorizes one (header,
+    ' autoriza's queue lists the requisitions waiting for it and counts them; AUTORIZAR authorizes one (header,
     ' dates, lines, mail queued to purchasing) and the list is rebuilt without it.
     <Fact>
     Public Sub QueueAuthorizesARequisition()
@@ -59,7 +59,7 @@ Public Class AuthorizationTests
         Assert.Equal(1, CInt(Valor("SELECT status_requi FROM requisicion WHERE id_requi = @p0", b)))
     End Sub
 
-    ' J16 with TODAS ticked (AUTORIZADA chosen before): the queue lists the filled requisitions of autoriza's requesters
+    ' With TODAS ticked (AUTORIZADA chosen before): the queue lists the filled requisitions of autoriza's requesters
     ' once each, in revision or validated (as purchasing leaves them: llena_full 1, a supplier), and VER opens the
     ' view of the status; unticking it goes back to the AUTORIZADA list, which holds the validated one without
     ' check_autoriza (no estimated delivery date recorded).
@@ -97,7 +97,7 @@ Public Class AuthorizationTests
         Assert.Contains(v, autorizadas)
     End Sub
 
-    ' J17: VER on a requested requisition opens frmFirmarRequisicion with its lines; "Firmar y Autorizar" authorizes it
+    ' VER on a requested requisition opens frmFirmarRequisicion with its lines; "Firmar y Autorizar" authorizes it
     ' and the queue is rebuilt without it.
     <Fact>
     Public Sub SignAndAuthorizeFromTheDetail()
@@ -132,7 +132,7 @@ Public Class AuthorizationTests
         Assert.Equal(3, CInt(Valor("SELECT status_partida FROM requisicion_detalle WHERE id_requi = @p0", a)))
     End Sub
 
-    ' J18: purchasing (frmMainValida "AUTORIZAR", VER) cannot sign, only reject or return: RECHAZAR with a reason sends
+    ' Purchasing (frmMainValida "AUTORIZAR", VER) cannot sign, only reject or return: RECHAZAR with a reason sends
     ' the requisition back (status 2, its lines 2, the revision date of that requisition only); "Habilitar Edicion"
     ' returns another one for editing and leaves its status.
     <Fact>
@@ -174,7 +174,7 @@ Public Class AuthorizationTests
         Assert.Equal(1, CInt(Valor("SELECT status_requi FROM requisicion WHERE id_requi = @p0", b)))
     End Sub
 
-    ' J17's RECHAZAR for a requester without a mail address: the rejection is stored and the detail closes.
+    ' RECHAZAR in VER's detail for a requester without a mail address: the rejection is stored and the detail closes.
     <Fact>
     Public Sub RejectsARequisitionOfARequesterWithoutMail()
         Dim a = Requisicion(1)
@@ -205,7 +205,7 @@ Public Class AuthorizationTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM FailedEmails WHERE EmailAddress = ''")))
     End Sub
 
-    ' J19: with AUTORIZADA chosen the queue lists what autoriza authorized; VER shows a validated requisition
+    ' With AUTORIZADA chosen the queue lists what autoriza authorized; VER shows a validated requisition
     ' (frmRequiValidadaA) and an authorized one (frmRequiAutorizada) read only.
     <Fact>
     Public Sub ViewsAuthorizedAndValidatedRequisitions()
@@ -243,7 +243,7 @@ Public Class AuthorizationTests
         Assert.Equal({d & " SOLICITA PRUEBA", c & " SOLICITA PRUEBA"}, vistas)
     End Sub
 
-    ' J17's steps for a requisition in revision: autoriza's VER opens frmRequiRevision, whose "Firmar y Autorizar"
+    ' The steps of signing a requisition in revision: autoriza's VER opens frmRequiRevision, whose "Firmar y Autorizar"
     ' authorizes it; deshacer then puts back what the test changed, whether the steps passed or not.
     Private Shared Sub FirmarRevision(a As Integer, deshacer As Action)
         Dim revision As Form = Nothing
@@ -269,7 +269,7 @@ Public Class AuthorizationTests
         End Using
     End Sub
 
-    ' J17: a requisition returned for revision with no observation or amount recorded opens in frmRequiRevision, and
+    ' A requisition returned for revision with no observation or amount recorded opens in frmRequiRevision, and
     ' "Firmar y Autorizar" authorizes it.
     <Fact>
     Public Sub AuthorizesARevisionWithoutObservationOrAmount()
@@ -281,7 +281,7 @@ Public Class AuthorizationTests
         Assert.Equal(3, CInt(Valor("SELECT status_partida FROM requisicion_detalle WHERE id_requi = @p0", a)))
     End Sub
 
-    ' J17: a revision whose line has no motive and names a product without a unit is authorized in frmRequiRevision,
+    ' A revision whose line has no motive and names a product without a unit is authorized in frmRequiRevision,
     ' and the mail queued to purchasing lists that line.
     <Fact>
     Public Sub AuthorizesARevisionWithALineWithoutMotiveOrUnit()
@@ -294,7 +294,7 @@ Public Class AuthorizationTests
         Assert.Contains("DETERGENTE", CStr(Valor("SELECT Body FROM FailedEmails WHERE Subject = @p0", "Se ha autorizado una requisición con Folio: #" & a)))
     End Sub
 
-    ' J19: an authorized requisition whose line names a product no longer in the catalog still opens read only in
+    ' An authorized requisition whose line names a product no longer in the catalog still opens read only in
     ' frmRequiAutorizada, the line without a name.
     <Fact>
     Public Sub ViewsAnAuthorizedRequisitionWithAMissingProduct()
