@@ -2,7 +2,7 @@ Imports System.Configuration
 Imports System.Reflection
 Imports UglyToad.PdfPig
 
-' The requester's jobs J7-J15, each from the main window's button (or the J11 list's grid button), then the
+' The requester's jobs, each from the main window's button (or a grid button of "my requisitions"), then the
 ' rules they rest on.
 Public Class RequisitionTests
     Implements IDisposable
@@ -34,7 +34,7 @@ Public Class RequisitionTests
         Return m.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = texto)
     End Function
 
-    ' A finished requisition of the user, as J7 leaves it: its approver, one line (CLORO), its dates row.
+    ' A finished requisition of the user as a new one is saved: its approver, one line (CLORO), its dates row.
     Private Shared Function Requisicion(usuario As Integer, Optional status As Integer = 1) As Integer
         Dim folio = CInt(Valor("INSERT INTO requisicion (id_usuario, IdUserCreated, id_autorizante, status_requi, terminado, id_unidadNegocio, observacion_solicita) VALUES (@p0, @p0, 2, @p1, 1, 1, 'LIMPIEZA DE OFICINAS'); SELECT SCOPE_IDENTITY()", usuario, status))
         Valor("INSERT INTO fechas_requisicion (id_requi, fecha_emision) VALUES (@p0, GETDATE())", folio)
@@ -42,7 +42,7 @@ Public Class RequisitionTests
         Return folio
     End Function
 
-    ' A packaging purchase of almacen as J8 leaves it (10 boxes at 12, list in transit); returns its line.
+    ' A packaging purchase of almacen as its form saves it (10 boxes at 12, list in transit); returns its line.
     Private Shared Function CompraEmpaque() As Integer
         Dim folio = CInt(Valor("INSERT INTO requisicion (id_usuario, status_requi, terminado) VALUES (4, 1, 0); SELECT SCOPE_IDENTITY()"))
         Dim partida = CInt(Valor("INSERT INTO requisicion_detalle (id_requi, producto, cantidad, precio_unitario, motivo, status_partida, id_ListaCompra, id_segmentoNegocio, FechaEntrega) VALUES (@p0, 4, 10, 12, 'CAJAS', 1, 0, 14, GETDATE()); SELECT SCOPE_IDENTITY()", folio))
@@ -55,7 +55,7 @@ Public Class RequisitionTests
         Return grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(columna).Value IsNot Nothing AndAlso CInt(r.Cells(columna).Value) = valor).Index
     End Function
 
-    ' J7 (solicita, GENERAR REQUISICIÓN): a line whose product has no unit (the unit dialog asks for it), then saved.
+    ' solicita's GENERAR REQUISICIÓN: a line whose product has no unit (the unit dialog asks for it), then saved.
     <Fact>
     Public Sub NewRequisitionIsSavedWithItsLine()
         Dim producto = CInt(Valor("INSERT INTO productos (prod_nombre, prod_descripcion, id_unidad, id_categoriaProducto, idTipoGiroNegocio) VALUES ('ESCOBA', 'ESCOBA DE MIJO', NULL, 4, 1); SELECT SCOPE_IDENTITY()"))
@@ -82,7 +82,7 @@ Public Class RequisitionTests
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM fechas_requisicion WHERE id_requi = @p0", folio)))
     End Sub
 
-    ' J8 as almacen does it (MATERIAL EMPAQUE): 10 boxes at 12 in pesos, no exchange rate typed, saved; returns the folio.
+    ' MATERIAL EMPAQUE as almacen does it: 10 boxes at 12 in pesos, no exchange rate typed, saved; returns the folio.
     Friend Shared Function CompraEmpaqueEnPesos() As Integer
         Dim folio As Integer
         Using m = Principal(Of frmMainAlmacen)("almacen")
@@ -101,7 +101,7 @@ Public Class RequisitionTests
         Return folio
     End Function
 
-    ' J8 (almacen, MATERIAL EMPAQUE): a purchase in pesos, with no exchange rate typed, goes to a purchase list in transit.
+    ' almacen's MATERIAL EMPAQUE: a purchase in pesos, with no exchange rate typed, goes to a purchase list in transit.
     <Fact>
     Public Sub PackagingPurchaseInPesosIsSaved()
         Dim folio = CompraEmpaqueEnPesos()
@@ -110,7 +110,7 @@ Public Class RequisitionTests
         Assert.Equal(120D, CDec(Valor("SELECT importemx FROM requisicion_detalle WHERE status_partida = 5 AND id_requi = @p0", folio)))
     End Sub
 
-    ' J9 (almacen, right-click "Modificar compra", then "Editar partida"): the line's quantity and the list amount change.
+    ' almacen's right-click "Modificar compra", then "Editar partida": the line's quantity and the list amount change.
     <Fact>
     Public Sub EditPackagingLineUpdatesPurchase()
         Dim partida = CompraEmpaque()
@@ -134,7 +134,7 @@ Public Class RequisitionTests
         Assert.Equal(180D, CDec(Valor("SELECT l.monto_total FROM ListaCompra l JOIN requisicion_detalle d ON d.id_ListaCompra = l.id_ListaCompra WHERE d.id_detalle = @p0", partida)))
     End Sub
 
-    ' J10 (almacen, right-click "Eliminar", confirmed): the packaging line is gone.
+    ' almacen's right-click "Eliminar", confirmed: the packaging line is gone.
     <Fact>
     Public Sub DeletePackagingLine()
         Dim partida = CompraEmpaque()
@@ -149,7 +149,7 @@ Public Class RequisitionTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM requisicion_detalle WHERE id_detalle = @p0", partida)))
     End Sub
 
-    ' J11 (solicita, TUS REQUISICIONES): the list shows the user's new requisition.
+    ' solicita's TUS REQUISICIONES: the list shows the user's new requisition.
     <Fact>
     Public Sub MyRequisitionsListsTheNewOne()
         Dim folio = Requisicion(1)
@@ -164,7 +164,7 @@ Public Class RequisitionTests
         Assert.Contains(folio, folios)
     End Sub
 
-    ' J12 (solicita, TUS REQUISICIONES, "Editar"): a line added and the requisition sent again.
+    ' solicita's TUS REQUISICIONES, "Editar": a line added and the requisition sent again.
     <Fact>
     Public Sub EditAddsLineAndResubmits()
         Dim folio = Requisicion(1)
@@ -186,7 +186,7 @@ Public Class RequisitionTests
         Assert.True(CBool(Valor("SELECT flag_autorizado FROM requisicion WHERE id_requi = @p0", folio)))
     End Sub
 
-    ' J12 with a quantity typed in words in the line grid: the form stays open and the line keeps its quantity.
+    ' "Editar" with a quantity typed in words in the line grid: the form stays open and the line keeps its quantity.
     <Fact>
     Public Sub EditQuantityInWordsKeepsLine()
         Dim folio = Requisicion(1)
@@ -205,7 +205,7 @@ Public Class RequisitionTests
         Assert.Equal(4, CInt(Valor("SELECT cantidad FROM requisicion_detalle WHERE id_requi = @p0", folio)))
     End Sub
 
-    ' J13 (almacen, Tus requisiciones, "Eliminar"): the requisition and its lines are gone.
+    ' almacen's Tus requisiciones, "Eliminar": the requisition and its lines are gone.
     <Fact>
     Public Sub DeleteRemovesRequisition()
         Dim folio = Requisicion(4)
@@ -235,7 +235,7 @@ Public Class RequisitionTests
         Return IO.Directory.GetFiles("C:\\requisitions").Except(antes).ToArray()
     End Function
 
-    ' J14 (almacen, Tus requisiciones, "Imprimir"): a PDF under C:\requisitions with the folio and its line.
+    ' almacen's Tus requisiciones, "Imprimir": a PDF under C:\requisitions with the folio and its line.
     <Fact>
     Public Sub PrintWritesPdf()
         Dim folio = Requisicion(4)
@@ -248,14 +248,14 @@ Public Class RequisitionTests
         End Using
     End Sub
 
-    ' J14 by a requester who has stored no signature yet: the PDF is still written.
+    ' "Imprimir" by a requester who has stored no signature yet: the PDF is still written.
     <Fact>
     Public Sub PrintWithoutSignatureWritesPdf()
         Dim usuario = CInt(Valor("INSERT INTO Usuarios (nombre_usuario, [contraseña_usuario], nombre_completo, correo, IdTipoUsuario, id_departamento, id_unidadNegocio) VALUES ('almacen14', '1234', 'ALMACEN SIN FIRMA', 'almacen14@empresa.example', 4, 33, 1); SELECT SCOPE_IDENTITY()"))
         Assert.Single(Imprimir("almacen14", Requisicion(usuario)))
     End Sub
 
-    ' J15 (almacen, Cambiar Firma): the drawn signature is stored as a PNG and named in USUARIOS.firma_usuario.
+    ' almacen's Cambiar Firma: the drawn signature is stored as a PNG and named in USUARIOS.firma_usuario.
     <Fact>
     Public Sub SignatureIsDrawnAndStored()
         Using m = Principal(Of frmMainAlmacen)("almacen")
@@ -275,8 +275,9 @@ Public Class RequisitionTests
         End Using
     End Sub
 
-    ' J7's refusals, in one new requisition of a purchasing-department requester (who may pick packaging products):
-    ' no quantity, no reason, packaging mixed with other products, too short observations; closing discards the folio.
+    ' GENERAR REQUISICIÓN's refusals, in one new requisition of a purchasing-department requester (who may pick
+    ' packaging products): no quantity, no reason, packaging mixed with other products, too short observations;
+    ' closing discards the folio.
     <Fact>
     Public Sub NewRequisitionRefusals()
         Valor("INSERT INTO Usuarios (nombre_usuario, [contraseña_usuario], nombre_completo, firma_usuario, id_autorizante1, IdTipoUsuario, id_departamento, id_unidadNegocio) VALUES ('solicita8', '1234', 'SOLICITA COMPRAS', '/firmas/solicita.png', 2, 1, 8, 1)")
@@ -306,7 +307,8 @@ Public Class RequisitionTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM requisicion WHERE id_requi = @p0", folio)))
     End Sub
 
-    ' J8's exchange rate: a purchase in dollars is refused without a rate, and with one its amounts in pesos use it.
+    ' MATERIAL EMPAQUE's exchange rate: a purchase in dollars is refused without a rate, and with one its amounts in
+    ' pesos use it.
     <Fact>
     Public Sub PackagingPurchaseInDollarsNeedsRate()
         Dim folio As Integer, lineas As New List(Of Integer)
@@ -332,8 +334,8 @@ Public Class RequisitionTests
         Assert.Equal(2040D, CDec(Valor("SELECT importemx FROM requisicion_detalle WHERE id_requi = @p0", folio)))
     End Sub
 
-    ' J12 and J13 from the list refuse what is past the requester: editing an authorized requisition, deleting one
-    ' already in a purchase list.
+    ' "Editar" and "Eliminar" of the list refuse what is past the requester: editing an authorized requisition,
+    ' deleting one already in a purchase list.
     <Fact>
     Public Sub ListRefusesEditingAuthorizedAndDeletingPurchased()
         Dim autorizada = Requisicion(1, 3)
