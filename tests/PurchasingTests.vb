@@ -90,7 +90,7 @@ Public Class PurchasingTests
         Return Directory.GetDirectories(Outbox).Where(Function(d) Directory.GetCreationTime(d) >= desde.AddSeconds(-1) AndAlso Path.GetFileName(d).Contains(texto)).ToList()
     End Function
 
-    ' J20: ticking "Aut Compras" on a line authorizes its whole requisition for purchasing and queues the notice mail.
+    ' Ticking "Aut Compras" on a line authorizes its whole requisition for purchasing and queues the notice mail.
     <Fact>
     Public Sub AutComprasTickAuthorizesTheRequisition()
         Dim req = Requisicion(verificada:=0)
@@ -105,7 +105,7 @@ Public Class PurchasingTests
         Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM FailedEmails WHERE Subject = @p0", "REQ AUTORIZADA FOLIO #" & req)))
     End Sub
 
-    ' J20 with no date filter ticked: the notice mail is queued all the same.
+    ' "Aut Compras" with no date filter ticked: the notice mail is queued all the same.
     <Fact>
     Public Sub AutComprasTickWithoutDateFilterQueuesTheMail()
         Dim req = Requisicion(verificada:=0)
@@ -118,7 +118,7 @@ Public Class PurchasingTests
         Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM FailedEmails WHERE Subject = @p0", "REQ AUTORIZADA FOLIO #" & req)))
     End Sub
 
-    ' J21: "Lista compra" on a pending line, "Crear Lista", one product moved to the list and "Guardar Lista".
+    ' "Lista compra" on a pending line, "Crear Lista", one product moved to the list and "Guardar Lista".
     <Fact>
     Public Sub ListaCompraButtonBuildsAPurchaseList()
         Dim req = Requisicion()
@@ -144,7 +144,7 @@ Public Class PurchasingTests
         Assert.Equal(0, CInt(Dato("requisicion_detalle", "id_ListaCompra", "id_detalle", otra)))
     End Sub
 
-    ' J22: "Solicitar Cotizacion" on a list leaves an Outlook draft asking for the quotation of its products.
+    ' "Solicitar Cotizacion" on a list leaves an Outlook draft asking for the quotation of its products.
     <Fact>
     Public Sub SolicitarCotizacionLeavesADraft()
         Dim req = Requisicion()
@@ -164,9 +164,9 @@ Public Class PurchasingTests
         Assert.Contains(">5.00<", html)
     End Sub
 
-    ' J23: "Asignar Cotizacion", a supplier, dollars and a typed price (the amount follows), "Insertar cotizacion",
+    ' "Asignar Cotizacion", a supplier, dollars and a typed price (the amount follows), "Insertar cotizacion",
     ' the quotation ticked as principal and "Autorizar compra": the list and its line are in transit. A packaging
-    ' purchase in pesos (J8) made just before leaves the day's dollar rate to the quotation.
+    ' purchase in pesos made just before leaves the day's dollar rate to the quotation.
     <Fact>
     Public Sub QuotationWithTypedPriceAuthorizesThePurchase()
         Valor("INSERT INTO TipoCambio (TasaCambio, fecha_tipoCambio) VALUES (17.5, NOW())")
@@ -214,7 +214,7 @@ Public Class PurchasingTests
         Return lista
     End Function
 
-    ' J25: "Generar" on an order in transit makes the purchase order workbook (each line once, however many
+    ' "Generar" on an order in transit makes the purchase order workbook (each line once, however many
     ' quotation files the list has) and its PDF, and a draft to the supplier with both attached.
     <Fact>
     Public Sub GenerarMakesThePurchaseOrderOnce()
@@ -248,7 +248,7 @@ Public Class PurchasingTests
         Assert.Contains("Requi: " & req, File.ReadAllText(Path.Combine(draft, "draft.html")))
     End Sub
 
-    ' J26: "Lista compra" on a line in transit shows its order with supplier and amount, and the order's lines.
+    ' "Lista compra" on a line in transit shows its order with supplier and amount, and the order's lines.
     <Fact>
     Public Sub ListaCompraOnALineInTransitShowsItsOrder()
         Dim req, det As Integer
@@ -273,7 +273,7 @@ Public Class PurchasingTests
         Assert.Equal("", dias)   ' the second order has no quotation: no day count of the first one
     End Sub
 
-    ' J27: "Recotizar" on a line in transit sends it back to pending, out of its list.
+    ' "Recotizar" on a line in transit sends it back to pending, out of its list.
     <Fact>
     Public Sub RecotizarSendsALineBackToQuotation()
         Dim req = Requisicion(4)
@@ -287,7 +287,7 @@ Public Class PurchasingTests
         Assert.Equal(0, CInt(Dato("requisicion_detalle", "id_ListaCompra", "id_detalle", det)))
     End Sub
 
-    ' J28: "Eliminar" removes the line.
+    ' "Eliminar" removes the line.
     <Fact>
     Public Sub EliminarRemovesTheLine()
         Dim req = Requisicion()
@@ -301,7 +301,7 @@ Public Class PurchasingTests
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM requisicion_detalle WHERE id_detalle = @p0", otra)))
     End Sub
 
-    ' J29: "Cambiar articulo" puts another product on the line.
+    ' "Cambiar articulo" puts another product on the line.
     <Fact>
     Public Sub CambiarArticuloChangesTheProduct()
         Dim det = Linea(Requisicion(), 3, producto:=1)
@@ -315,7 +315,7 @@ Public Class PurchasingTests
         Assert.Equal(3, CInt(Dato("requisicion_detalle", "producto", "id_detalle", det)))
     End Sub
 
-    ' J29 on a line whose product has no photo nor subcategory (NULLs): the dialog loads and changes it too.
+    ' The same on a line whose product has no photo nor subcategory (NULLs): the dialog loads and changes it too.
     <Fact>
     Public Sub CambiarArticuloOfAProductWithoutPhoto()
         Dim det = Linea(Requisicion(), 3, producto:=Producto("ARTICULO SIN FOTO"))
@@ -329,7 +329,7 @@ Public Class PurchasingTests
         Assert.Equal(3, CInt(Dato("requisicion_detalle", "producto", "id_detalle", det)))
     End Sub
 
-    ' J30: "Historial articulo" lists every request of the line's product.
+    ' "Historial articulo" lists every request of the line's product.
     <Fact>
     Public Sub HistorialArticuloListsEveryRequestOfTheProduct()
         Dim producto = PurchasingTests.Producto("ARTICULO DE HISTORIAL")
@@ -349,7 +349,7 @@ Public Class PurchasingTests
         Assert.Equal({CObj(New Date(2026, 3, 1)), Nothing}, fechas)   ' the line without dates row shows none, not the other's
     End Sub
 
-    ' J31: "Añadir observación" writes the purchasing note typed in the InputBox.
+    ' "Añadir observación" writes the purchasing note typed in the InputBox.
     <Fact>
     Public Sub AnadirObservacionWritesTheNote()
         Dim det = Linea(Requisicion(), 3)
@@ -360,7 +360,7 @@ Public Class PurchasingTests
         Assert.Equal("LLAMAR AL PROVEEDOR", Dato("requisicion_detalle", "Descripcion", "id_detalle", det))
     End Sub
 
-    ' J32: "Cancelar Pendientes" on a line in transit cuts it to the quantity received.
+    ' "Cancelar Pendientes" on a line in transit cuts it to the quantity received.
     <Fact>
     Public Sub CancelarPendientesClosesTheLineAtTheReceivedQuantity()
         Dim req = Requisicion(4)
@@ -375,7 +375,7 @@ Public Class PurchasingTests
         Assert.Equal(90D, CDec(Dato("ListaCompra", "porcentaje", "id_ListaCompra", lista)))
     End Sub
 
-    ' J33: "Cambiar prioridad" makes a normal line urgent.
+    ' "Cambiar prioridad" makes a normal line urgent.
     <Fact>
     Public Sub CambiarPrioridadTogglesThePriority()
         Dim det = Linea(Requisicion(), 3)
@@ -385,7 +385,7 @@ Public Class PurchasingTests
         Assert.Equal(2, CInt(Dato("requisicion_detalle", "id_prioridad", "id_detalle", det)))
     End Sub
 
-    ' J34: "Cambiar Fecha de Recepción" stores the date picked in frmChangeFechaRecepcion.
+    ' "Cambiar Fecha de Recepción" stores the date picked in frmChangeFechaRecepcion.
     <Fact>
     Public Sub CambiarFechaDeRecepcionStoresTheDate()
         Dim req = Requisicion(4)
@@ -401,7 +401,7 @@ Public Class PurchasingTests
         Assert.Equal(New Date(2025, 3, 14), CDate(Dato("requisicion_detalle", "fecha_recepcion", "id_detalle", det)).Date)
     End Sub
 
-    ' J35: "Mover partida a revision" with a reason, then "Quitar de revision".
+    ' "Mover partida a revision" with a reason, then "Quitar de revision".
     <Fact>
     Public Sub RevisionMovesALineInAndOut()
         Dim det = Linea(Requisicion(), 3)
@@ -415,7 +415,7 @@ Public Class PurchasingTests
         Assert.False(CBool(Dato("requisicion_detalle", "IsRevision", "id_detalle", det)))
     End Sub
 
-    ' J36: a quantity typed in the grid's Cantidad column is saved while the line is pending.
+    ' A quantity typed in the grid's Cantidad column is saved while the line is pending.
     <Fact>
     Public Sub QuantityTypedInTheGridIsSaved()
         Dim det = Linea(Requisicion(), 3, cantidad:=3)
@@ -425,7 +425,7 @@ Public Class PurchasingTests
         Assert.Equal(8D, CDec(Dato("requisicion_detalle", "cantidad", "id_detalle", det)))
     End Sub
 
-    ' J37: from a line in the warehouse, frmRecepcionPedido's "Nueva orden de compra de materiales pendientes"
+    ' From a line in the warehouse, frmRecepcionPedido's "Nueva orden de compra de materiales pendientes"
     ' with the short line ticked: the missing quantity goes to a new list in quotation; the invoice files reload
     ' with their path under RUTA.
     <Fact>
