@@ -3,7 +3,7 @@ Imports System.Drawing
 Imports System.IO
 Imports System.Reflection
 
-' Catalog jobs J47-J55 (products, categories, subcategories, product verification, suppliers), each from the
+' Catalog jobs (products, categories, subcategories, product verification, suppliers), each from the
 ' main window's button, then the rules they rest on.
 Public Class CatalogTests
     Private Shared ReadOnly Raiz As String = ConfigurationManager.AppSettings("FilePath")
@@ -48,7 +48,7 @@ Public Class CatalogTests
         Return CInt(Valor("INSERT INTO [BD_RenveMex].[dbo].[UTIL_Provider] (ProviderName, City) VALUES (@p0, 'URUAPAN'); SELECT SCOPE_IDENTITY()", nombre))
     End Function
 
-    ' J47: the catalog of "CSTAR. PRODUCTOS" finds a pending product, marks it new, shows its photo; a search
+    ' The catalog of "CSTAR. PRODUCTOS" finds a pending product, marks it new, shows its photo; a search
     ' without match empties the list.
     <Fact>
     Public Sub CatalogoMuestraFotoYVaciaSinCoincidencias()
@@ -75,7 +75,7 @@ Public Class CatalogTests
         Assert.Equal(0, filas)
     End Sub
 
-    ' J48: "NUEVO PRODUCTO" saves two products in a row, each with its photo over FTP, with consecutive codes of
+    ' "NUEVO PRODUCTO" saves two products in a row, each with its photo over FTP, with consecutive codes of
     ' the subcategory's key. Each stock box has its own caption just above it.
     <Fact>
     Public Sub NuevoProductoGuardaDosConCodigosSeguidos()
@@ -106,7 +106,7 @@ Public Class CatalogTests
         Assert.True(File.Exists(Raiz & CStr(Valor("SELECT prod_foto FROM productos WHERE prod_nombre = 'PRODUCTO J48 DOS'"))))
     End Sub
 
-    ' J49: purchasing (department 8) edits a product from the catalog ("Editar", GUARDAR), leaves a second edit with
+    ' Purchasing (department 8) edits a product from the catalog ("Editar", GUARDAR), leaves a second edit with
     ' CANCELAR, then disables it ("Eliminar").
     <Fact>
     Public Sub EditarProductoGuardaCancelaYElimina()
@@ -138,7 +138,7 @@ Public Class CatalogTests
         Assert.Equal(1, CInt(Valor("SELECT IsDisabled FROM productos WHERE id_producto = @p0", id)))
     End Sub
 
-    ' J50: the admin adds a category, changes its code through "Editar" and deletes it; the list is rebuilt each time.
+    ' The admin adds a category, changes its code through "Editar" and deletes it; the list is rebuilt each time.
     ' CANCELAR closes the window and the panel opens the next one.
     <Fact>
     Public Sub CategoriaSeAgregaEditaYElimina()
@@ -165,7 +165,7 @@ Public Class CatalogTests
         Assert.Equal(1, CInt(Valor("SELECT IsDisabled FROM Producto_Categorias WHERE Nombre = 'CATEGORIA J50'")))
     End Sub
 
-    ' J51: the admin adds a subcategory (key TJD-101-00000) and moves it to another category through "Editar" (key
+    ' The admin adds a subcategory (key TJD-101-00000) and moves it to another category through "Editar" (key
     ' TJE-101-00000), then deletes it: the search no longer lists it. CANCELAR closes the window and the panel opens
     ' the next one.
     <Fact>
@@ -201,7 +201,7 @@ Public Class CatalogTests
         Assert.Equal(0, quedan)
     End Sub
 
-    ' J52: purchasing modifies a pending product ("PRODUCTOS NUEVOS"): it is validated and its photo still loads.
+    ' Purchasing modifies a pending product ("PRODUCTOS NUEVOS"): it is validated and its photo still loads.
     <Fact>
     Public Sub VerificarModificaYValidaConservandoFoto()
         Dim foto = "/Requisiciones/FOTOS PRODUCTOS/J52.png"
@@ -224,7 +224,7 @@ Public Class CatalogTests
         Assert.True(File.Exists(Raiz & CStr(Valor("SELECT prod_foto FROM productos WHERE id_producto = @p0", id))))
     End Sub
 
-    ' J53: the supplier list of "Proveedores"; "Eliminar" disables the supplier and the rebuilt list lacks it; the
+    ' The supplier list of "Proveedores"; "Eliminar" disables the supplier and the rebuilt list lacks it; the
     ' same search then finds nothing and leaves the list empty, without an error.
     <Fact>
     Public Sub EliminarProveedorLoQuitaDeLaLista()
@@ -248,7 +248,7 @@ Public Class CatalogTests
         Assert.True(CBool(Valor("SELECT IsDisabled FROM [BD_RenveMex].[dbo].[UTIL_Provider] WHERE Provider_ID = @p0", id)))
     End Sub
 
-    ' J54: "Nuevo" creates a supplier; "Editar" on its row changes its city. The list is rebuilt after each.
+    ' "Nuevo" creates a supplier; "Editar" on its row changes its city. The list is rebuilt after each.
     <Fact>
     Public Sub ProveedorSeCreaYEdita()
         Using m = Principal(Of frmMainAlmacen)("almacen")
@@ -274,7 +274,7 @@ Public Class CatalogTests
         Assert.Equal("ZAMORA", Valor("SELECT City FROM [BD_RenveMex].[dbo].[UTIL_Provider] WHERE ProviderName = 'PROVEEDOR J54'"))
     End Sub
 
-    ' J55: a unit-4 warehouse user sees a supplier's movements ("Ver Movimientos").
+    ' A unit-4 warehouse user sees a supplier's movements ("Ver Movimientos").
     <Fact>
     Public Sub HistorialProveedorMuestraSusPartidas()
         Valor("INSERT INTO Usuarios (nombre_usuario, contraseña_usuario, nombre_completo, correo, IdTipoUsuario, id_departamento, id_unidadNegocio) VALUES ('almacen4', '1234', 'ALMACEN UNIDAD 4', 'almacen4@empresa.example', 4, 33, 4)")
@@ -297,7 +297,7 @@ Public Class CatalogTests
         Assert.Equal({detalle}, partidas)
     End Sub
 
-    ' Rules of J50/J51: a category with subcategories, or a subcategory with products, is not deleted.
+    ' A category with subcategories, or a subcategory with products, is not deleted.
     <Fact>
     Public Sub BorrarCategoriaOSubcategoriaEnUsoSeRechaza()
         Dim cat = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA R1 EN USO', 'TRA'); SELECT SCOPE_IDENTITY()"))
@@ -328,8 +328,8 @@ Public Class CatalogTests
         Assert.Equal(0, CInt(Valor("SELECT IsDisabled FROM Producto_SubCategorias WHERE id_ProductoSubCategoria = @p0", subcat)))
     End Sub
 
-    ' Rules of J52 ELIMINAR: a pending product no requisition uses is disabled; one in use is first replaced in its
-    ' requisitions through frmChangeProduct, then disabled.
+    ' Rules of ELIMINAR in product verification: a pending product no requisition uses is disabled; one in use is
+    ' first replaced in its requisitions through frmChangeProduct, then disabled.
     <Fact>
     Public Sub EliminarEnVerificacionDeshabilitaOReemplaza()
         Dim libre = Producto("PRODUCTO R2 SIN USO", "", True)
@@ -355,7 +355,7 @@ Public Class CatalogTests
         Assert.Equal(1, CInt(Valor("SELECT IsDisabled FROM productos WHERE id_producto = @p0", usado)))
     End Sub
 
-    ' Rule of J47/J49: only department 8 gets the catalog's "Editar" and "Eliminar" columns (almacen is of department 33).
+    ' Only department 8 gets the catalog's "Editar" and "Eliminar" columns (almacen is of department 33).
     <Fact>
     Public Sub CatalogoSinEdicionFueraDelDepartamento8()
         Dim visibles As New List(Of Boolean)
