@@ -1,11 +1,11 @@
 Imports System.IO
 Imports REQUISICIONES.Tests.WarehouseJobsTests
 
-' The CONTPAQi jobs: J56 (frmMainAlmacen "Sync Prods Comer.") and J57 (the admin panel's "SINCRONIZAR COMPRAS
+' The CONTPAQi syncs: products (frmMainAlmacen "Sync Prods Comer.") and purchases (the admin panel's "SINCRONIZAR COMPRAS
 ' CONTPAQi", frmSynContpaq), whose SDK stand-in (stubs/OutsideLibs/SDKCommer.vb) journals what it is sent.
 Public Class ContpaqiTests
 
-    ' J56 (almacen, "Sync Prods Comer.", Yes): products of the user's business line without a CONTPAQi code get
+    ' Product sync (almacen, "Sync Prods Comer.", Yes): products of the user's business line without a CONTPAQi code get
     ' their own code as CCODIGOPRODUCTO.
     <Fact>
     Public Sub ProductSyncGivesContpaqiCodes()
@@ -23,13 +23,13 @@ Public Class ContpaqiTests
         Assert.Equal(codigo, Valor("SELECT CCODIGOPRODUCTO FROM productos WHERE prod_codigo = @p0", codigo))
     End Sub
 
-    ' J57 (admin, "SINCRONIZAR COMPRAS CONTPAQi", a pending packaging order clicked, "SINCRONIZAR"): the purchase
-    ' document and its movement are posted to CONTPAQi and the lines and the list are flagged as synced.
+    ' Purchase sync (admin, "SINCRONIZAR COMPRAS CONTPAQi", a pending packaging order clicked, "SINCRONIZAR"): the
+    ' purchase document and its movement are posted to CONTPAQi and the lines and the list are flagged as synced.
     <Fact>
     Public Sub PurchaseSyncPostsPackagingOrder()
         Dim folio = RequisicionDeEmpaque(7)
         Dim lista = WarehouseJobsTests.Lista(folio)
-        Valor("UPDATE ListaCompra SET FacturaRecibida = 1, Xml_Id = 2 WHERE id_ListaCompra = @p0", lista)   ' as J42 leaves it
+        Valor("UPDATE ListaCompra SET FacturaRecibida = 1, Xml_Id = 2 WHERE id_ListaCompra = @p0", lista)   ' the invoice linked
         Valor("UPDATE requisicion_detalle SET Xml_Id = 2 WHERE id_ListaCompra = @p0", lista)
         Dim journal = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "contpaqi", "journal.tsv")
         Dim antes = If(File.Exists(journal), File.ReadAllLines(journal).Length, 0)
@@ -50,8 +50,8 @@ Public Class ContpaqiTests
         Assert.Equal("1 1", Valor("SELECT CONCAT(l.IsCompraSyncContpaq, ' ', MIN(d.IsCompraSyncContpaq)) FROM ListaCompra l JOIN requisicion_detalle d ON d.id_ListaCompra = l.id_ListaCompra WHERE l.id_ListaCompra = @p0 GROUP BY l.IsCompraSyncContpaq", lista))
     End Sub
 
-    ' J57 as above with a line of 2.5 units: the movement carries 2.5 units, not a rounded 2, and the synced order
-    ' leaves the pending grid (here the last one), so it cannot be posted twice.
+    ' Purchase sync as above with a line of 2.5 units: the movement carries 2.5 units, not a rounded 2, and the synced
+    ' order leaves the pending grid (here the last one), so it cannot be posted twice.
     <Fact>
     Public Sub PurchaseSyncKeepsFractionalQuantity()
         Dim lista = WarehouseJobsTests.Lista(RequisicionDeEmpaque(7))
