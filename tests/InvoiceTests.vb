@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports UglyToad.PdfPig
 Imports REQUISICIONES.Tests.WarehouseJobsTests
 
-' The invoice jobs J42-J46: from frmRecepcionPedido's list column "Insertar Factura" (frmInsertarFactura_v3 and its
+' The invoice jobs: from frmRecepcionPedido's list column "Insertar Factura" (frmInsertarFactura_v3 and its
 ' "Agregar Factura", frmInsertarFactura_v2), and for the TRM warehouse from frmMainAlmacen's "Lista de Facturas".
 Public Class InvoiceTests
 
@@ -46,7 +46,7 @@ Public Class InvoiceTests
         Return "almacentrm"
     End Function
 
-    ' J42 (Recepcion, "Insertar Factura", "Agregar Factura", "Asociar", the line ticked, "Aceptar"): the invoice is
+    ' Recepcion, "Insertar Factura", "Agregar Factura", "Asociar", the line ticked, "Aceptar": the invoice is
     ' linked to the list and its line; with all received, the invoice's 10 % completes the line (status 6) and
     ' the list, which closes.
     <Fact>
@@ -69,7 +69,7 @@ Public Class InvoiceTests
         Assert.Contains("LISTA DE COMPRAS ENTREGADA COMPLETA", Mensajes)
     End Sub
 
-    ' J43 (Insertar Factura, "Ver Factura"): the invoice's PDF under FacturasPath is opened. Mono has no desktop to
+    ' Insertar Factura, "Ver Factura": the invoice's PDF under FacturasPath is opened. Mono has no desktop to
     ' open a document with: it tries to run the file and refuses with "Access denied" (5) when the file is there,
     ' "Cannot find the specified file" (2) when it is not.
     <Fact>
@@ -85,7 +85,7 @@ Public Class InvoiceTests
         Assert.Equal(5, Assert.IsType(Of ComponentModel.Win32Exception)(abrir?.GetBaseException()).NativeErrorCode)
     End Sub
 
-    ' J44 (Insertar Factura, "Ver Partidas"): a PDF of the lines billed on the invoice, in C:\requisitions.
+    ' Insertar Factura, "Ver Partidas": a PDF of the lines billed on the invoice, in C:\requisitions.
     <Fact>
     Public Sub InvoiceLinesPdfListsBilledLines()
         Dim folio = RequisicionDeEmpaque(10)
@@ -110,7 +110,7 @@ Public Class InvoiceTests
         End Using
     End Sub
 
-    ' J45 (TRM warehouse, "Lista de Facturas"): every supplier invoice, narrowed by the search box, which keeps the
+    ' The TRM warehouse's "Lista de Facturas": every supplier invoice, narrowed by the search box, which keeps the
     ' grid's columns as they were.
     <Fact>
     Public Sub InvoiceListSearchesInvoices()
@@ -134,7 +134,7 @@ Public Class InvoiceTests
         Assert.Equal(vistas(0), vistas(1))
     End Sub
 
-    ' J46 (Lista de Facturas, "Asociar", a service order picked, "Asociar"): the invoice becomes a delivered
+    ' Lista de Facturas, "Asociar", a service order picked, "Asociar": the invoice becomes a delivered
     ' requisition of that service order, a line per concept mapped to a workshop product, in a list that carries it.
     <Fact>
     Public Sub InvoiceAssociatedWithServiceOrder()
