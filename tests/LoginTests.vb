@@ -1,14 +1,13 @@
 Imports System.IO
 
-' Login and session (J1-J3) through frmLogin and the main windows, and the queued mail that frmLogin sends as it
-' opens (J59).
+' Login and session through frmLogin and the main windows, and the queued mail that frmLogin sends as it opens.
 Public Class LoginTests
     Private Shared Sub Escribir(f As frmLogin, usuario As String, clave As String)
         Control(Of TextBox)(f, "txtUsuario").Text = usuario
         Control(Of TextBox)(f, "txtContraseña").Text = clave
     End Sub
 
-    ' J1: "Iniciar" and Enter in the password box open the window of the user's type; a wrong password is refused.
+    ' "Iniciar" and Enter in the password box open the window of the user's type; a wrong password is refused.
     <Fact>
     Public Sub LoginOpensTheWindowOfTheUsersType()
         Dim abiertas As New List(Of Form)
@@ -45,7 +44,7 @@ Public Class LoginTests
         End Using
     End Sub
 
-    ' J2: with "Recordar contraseña" ticked the next login comes filled in; a params.txt among the temporary files
+    ' With "Recordar contraseña" ticked the next login comes filled in; a params.txt among the temporary files
     ' (user and password encrypted) logs in by itself.
     <Fact>
     Public Sub RemembersTheUserAndLogsInFromParams()
@@ -80,7 +79,7 @@ Public Class LoginTests
         End Try
     End Sub
 
-    ' J3: leaving a main window asks "¿Esta seguro de salir del programa?"; No keeps it open (Yes ends the process).
+    ' Leaving a main window asks "¿Esta seguro de salir del programa?"; No keeps it open (Yes ends the process).
     <Fact>
     Public Sub LeavingAsksAndNoKeepsTheWindow()
         Using m = Principal(Of frmMainAlmacen)("almacen")
@@ -95,7 +94,7 @@ Public Class LoginTests
         End Using
     End Sub
 
-    ' J59: mail a job queued (DbManager.InsertEmailFailed) goes out over SMTP when frmLogin opens and is marked sent.
+    ' Mail a job queued (DbManager.InsertEmailFailed) goes out over SMTP when frmLogin opens and is marked sent.
     <Fact>
     Public Sub QueuedMailIsSentWhenTheLoginOpens()
         abrirConexion()
