@@ -1,4 +1,4 @@
-' Warehouse jobs (type-4 user, frmMainAlmacen) that run through frmRecepcionPedido (J38-J40, from the grid's
+' Warehouse jobs (type-4 user, frmMainAlmacen) that run through frmRecepcionPedido (from the grid's
 ' "Recepcion" button) and frmCapturaObservacion, then the percentage rules reception rests on.
 Public Class WarehouseJobsTests
 
@@ -22,7 +22,7 @@ Public Class WarehouseJobsTests
         Return Valor("SELECT " & campo & " FROM requisicion_detalle WHERE id_requi = @p0 ORDER BY id_detalle LIMIT 1 OFFSET " & n, folio)
     End Function
 
-    ' J38's start: frmMainAlmacen, lines "En transito", the folio searched, "Recepcion" on its first line; then
+    ' Reception's start: frmMainAlmacen, lines "En transito", the folio searched, "Recepcion" on its first line; then
     ' what the user does there.
     Friend Shared Sub Recepcion(folio As Integer, accion As Action(Of frmRecepcionPedido))
         Using m = Principal(Of frmMainAlmacen)("almacen")
@@ -38,7 +38,7 @@ Public Class WarehouseJobsTests
         End Using
     End Sub
 
-    ' J39 from its start: "Insertar" on line n of the list, the quantity typed and accepted.
+    ' Receiving from that start: "Insertar" on line n of the list, the quantity typed and accepted.
     Private Shared Sub Recibir(folio As Integer, n As Integer, cantidad As Integer)
         Luego(Of frmInsertarCantidad)(Sub(f)
                                           f.nudCantidad.Value = cantidad
@@ -48,7 +48,7 @@ Public Class WarehouseJobsTests
         Recepcion(folio, Sub(f) ClicCelda(f.DgvDetalle, n, 7))
     End Sub
 
-    ' J38 (almacen, "Recepcion"): the requisition's purchase list with its supplier and delivered %, its lines
+    ' almacen's "Recepcion": the requisition's purchase list with its supplier and delivered %, its lines
     ' as received/ordered, and the delivery evidence with its path under FilePath.
     <Fact>
     Public Sub ReceptionShowsListLinesAndEvidence()
@@ -64,7 +64,7 @@ Public Class WarehouseJobsTests
                       "EVIDENCIA " & Configuration.ConfigurationManager.AppSettings("FilePath") & "/evidencias/foto.png"}, vistas)
     End Sub
 
-    ' J39 (Recepcion, line "Insertar"): the whole quantity of a line whose invoice is in puts the line in the
+    ' Recepcion, line "Insertar": the whole quantity of a line whose invoice is in puts the line in the
     ' warehouse (status 6, 100 %), logs the delivery, closes the list at 100 % and stamps fecha_concretada on
     ' the packaging requisition's line.
     <Fact>
@@ -80,7 +80,7 @@ Public Class WarehouseJobsTests
         Assert.Equal(1, CInt(Valor("SELECT COUNT(fecha_concretada) FROM fechas_requisicion WHERE id_requiDetalle = @p0", detalle)))
     End Sub
 
-    ' J39 rules: without the invoice a whole line weighs 90, so it stays in transit; a part of a line weighs its
+    ' Receiving rules: without the invoice a whole line weighs 90, so it stays in transit; a part of a line weighs its
     ' share of 90; the list takes the share of all it received and stays open below 100.
     <Fact>
     Public Sub BelowHundredLinesStayInTransitAndListOpen()
@@ -93,7 +93,7 @@ Public Class WarehouseJobsTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(fecha_concretada) FROM fechas_requisicion WHERE id_requi = @p0", folio)))
     End Sub
 
-    ' J40 (Recepcion, list column "Historial Entrega"): the deliveries of the list with product, quantity and comment.
+    ' Recepcion, list column "Historial Entrega": the deliveries of the list with product, quantity and comment.
     <Fact>
     Public Sub DeliveryHistoryListsReceivedQuantities()
         Dim folio = RequisicionDeEmpaque(10)
@@ -108,7 +108,7 @@ Public Class WarehouseJobsTests
         Assert.Equal(folio & " CAJA DE CARTON AGUACATE 3.00 PRIMERA ENTREGA", fila)
     End Sub
 
-    ' J40 with a delivered line deleted since: its delivery shows no product, not the one listed before it.
+    ' The same with a delivered line deleted since: its delivery shows no product, not the one listed before it.
     <Fact>
     Public Sub DeliveryHistoryShowsNoProductForADeletedLine()
         Dim folio = RequisicionDeEmpaque(10, 10)
