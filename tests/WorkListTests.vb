@@ -1,7 +1,7 @@
 Imports System.IO
 Imports ClosedXML.Excel
 
-' The work list of the main windows (J4-J6): the line grids of frmMainValida (compras) and frmMainAlmacen (almacen).
+' The work list of the main windows: the line grids of frmMainValida (compras) and frmMainAlmacen (almacen).
 Public Class WorkListTests
     ' A line of a finished, authorized requisition of solicita (unit 1, emitted today) on a purchase list.
     Private Shared Function Linea(status As Integer, motivo As String, ByRef requi As Integer) As Integer
@@ -17,7 +17,7 @@ Public Class WorkListTests
         Return g.Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("id_partida").Value)).ToList()
     End Function
 
-    ' J4: after almacen made a requisition ("GENERAR REQUISICION") and it was authorized, compras' grid lists its line
+    ' After almacen made a requisition ("GENERAR REQUISICION") and it was authorized, compras' grid lists its line
     ' with the segment the form chose, and the older lines after it.
     <Fact>
     Public Sub PurchasingGridListsEveryLine()
@@ -51,7 +51,7 @@ Public Class WorkListTests
         End Using
     End Sub
 
-    ' J5: a click on a line in frmMainAlmacen, with no status box ticked, shows its purchase and warehouse data.
+    ' A click on a line in frmMainAlmacen, with no status box ticked, shows its purchase and warehouse data.
     <Fact>
     Public Sub LineClickShowsPurchaseAndWarehouseData()
         Dim requi As Integer
@@ -66,7 +66,7 @@ Public Class WorkListTests
         End Using
     End Sub
 
-    ' J5 (compras): a click on a line with no purchase note and no revision reason (NULL) shows its data.
+    ' compras' grid: a click on a line with no purchase note and no revision reason (NULL) shows its data.
     <Fact>
     Public Sub PurchasingLineClickWithoutNotesShowsItsData()
         Dim requi As Integer
@@ -80,7 +80,7 @@ Public Class WorkListTests
         End Using
     End Sub
 
-    ' J6: "Exportar concentrado" writes the lines listed (here one, found by its folio) with the extra purchase columns.
+    ' "Exportar concentrado" writes the lines listed (here one, found by its folio) with the extra purchase columns.
     <Fact>
     Public Sub ExportWritesTheListedLines()
         Dim requi As Integer
