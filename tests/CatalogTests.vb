@@ -11,7 +11,7 @@ Public Class CatalogTests
     Private Shared Sub ElegirArchivo(ruta As String)
         Cuando(Of Form)(Sub(d)
                             d.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = ruta
-                            DirectCast(d.AcceptButton, Button).PerformClick()
+                            d.AcceptButton.PerformClick()
                         End Sub)
     End Sub
 
