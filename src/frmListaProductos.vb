@@ -117,7 +117,7 @@ Public Class frmListaProductos
 
     Private Sub cargar_dgvDetalle2()
         Dim cantidad As Double = 0
-        Dim id_detalle As Integer = 0
+        Dim id_producto As Integer = 0
         Dim cmd As New SqlCommand("select id_detalle, cantidad, producto from requisicion_detalle where id_listaCompra= @id_listaCompra ", conexion)
         cmd.Parameters.AddWithValue("@id_listaCompra", CStr(IId_ListaCompra))
         Dim dr As SqlDataReader = cmd.ExecuteReader
@@ -125,13 +125,11 @@ Public Class frmListaProductos
         Try
         While (dr.Read())
             cantidad = dr(1)
-            ' Column 2 of requisicion_detalle is the product id, so id_detalle here holds the
-            ' product key used for the lookup below.
-            id_detalle = dr(2)
+            id_producto = dr(2)
             Dim cmd2 As New SqlCommand("Select prod_nombre, UNIDAD_TIPO, prod_foto " &
                                        "from productos INNER JOIN unidades  ON  productos.id_unidad=unidades.id_unidad where id_producto=@id_producto",
                                        conexion)
-            cmd2.Parameters.AddWithValue("@id_producto", CStr(id_detalle))
+            cmd2.Parameters.AddWithValue("@id_producto", CStr(id_producto))
             drAsignado = cmd2.ExecuteReader
             drAsignado.Read()
             ' Only five values are added, so the two price columns stay empty for items already on
