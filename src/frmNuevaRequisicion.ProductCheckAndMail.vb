@@ -258,7 +258,7 @@ Partial Public Class frmNuevaRequisicion
     End Sub
 
     Private Sub enviarCorreo()
-        Dim correoDestinatario1, correoDestinatario2, nombreDestinatario, correoAutorizante1, correoAutorizante2, correoSolicitante As String
+        Dim correoDestinatario1, correoDestinatario2, nombreDestinatario, correoAutorizante1, correoAutorizante2, nombreSolicitante As String
 
         nombreDestinatario = cbSegmentoNegocio.Text
 
@@ -283,9 +283,7 @@ Partial Public Class frmNuevaRequisicion
             Using lector As SqlDataReader = cmd.ExecuteReader()
 
                 If lector.Read() Then
-                    ' correoSolicitante holds NombreUsuario, the requester's full name, which is
-                    ' used in the subject and greeting.
-                    correoSolicitante = lector("NombreUsuario").ToString()
+                    nombreSolicitante = lector("NombreUsuario").ToString()
                     correoDestinatario1 = lector("correo").ToString()
                     nombreDestinatario = lector("nombre_completo").ToString()
                     nombreDepartamento = lector("nombre_departamento").ToString()
@@ -312,7 +310,7 @@ Partial Public Class frmNuevaRequisicion
                 "<h3><font color=""#1C658C"">Se ha <font color=""#357C3C"">emitido</font> una requisición de materiales, con los siguientes datos</h3>" &
                 $"<font color=""#666666""><b>Unidad de Negocio</b> {unidadNegocio}</font><br>" &
                 $"<font color=""#666666""><b>Folio</b> {idRequi}</font><br>" &
-                $"<font color=""#666666""><b>Solicita</b> {correoSolicitante}</font><br>" &
+                $"<font color=""#666666""><b>Solicita</b> {nombreSolicitante}</font><br>" &
                 $"<font color=""#666666""><b>Segmento de Negocio</b> {nombreDepartamento}</font><br><br>" &
                 "<h3><b>Lista de productos que han sido solicitados</b></h3>" &
                 "<table style='border-collapse: collapse; font-family: Arial, sans-serif; font-size: 12px;'>" &
@@ -371,7 +369,7 @@ Partial Public Class frmNuevaRequisicion
         Dim MessageX3 As New MailMessage()
         With MessageX3
             .From = New MailAddress("notificaciones@empresa.example")
-            .Subject = $"REQUISICION COMPRA - {correoSolicitante}: #{idRequi}"
+            .Subject = $"REQUISICION COMPRA - {nombreSolicitante}: #{idRequi}"
             .Body = strHtml
             .IsBodyHtml = True
             .Priority = MailPriority.Normal
@@ -387,9 +385,9 @@ Partial Public Class frmNuevaRequisicion
         Try
 
             Dim dbReto As New DbManager
-            dbReto.InsertEmailFailed(correoDestinatario1, $"REQUISICION COMPRA - {correoSolicitante}: #{idRequi}", strHtml, "Attempt")
+            dbReto.InsertEmailFailed(correoDestinatario1, $"REQUISICION COMPRA - {nombreSolicitante}: #{idRequi}", strHtml, "Attempt")
             If Not String.IsNullOrEmpty(correoDestinatario2) Then
-                dbReto.InsertEmailFailed(correoDestinatario2, $"REQUISICION COMPRA - {correoSolicitante}: #{idRequi}", strHtml, "Attempt")
+                dbReto.InsertEmailFailed(correoDestinatario2, $"REQUISICION COMPRA - {nombreSolicitante}: #{idRequi}", strHtml, "Attempt")
             End If
 
             MessageBox.Show("Su mensaje de correo ha sido enviado.", "Correo enviado", MessageBoxButton.OK)
@@ -397,9 +395,9 @@ Partial Public Class frmNuevaRequisicion
             ' Unlike the coordinator mail, both approvers get a failure row with the exception
             ' message.
             Dim dbReto As New DbManager
-            dbReto.InsertEmailFailed(correoDestinatario1, $"REQUISICION COMPRA - {correoSolicitante}: #{idRequi}", strHtml, ex.Message)
+            dbReto.InsertEmailFailed(correoDestinatario1, $"REQUISICION COMPRA - {nombreSolicitante}: #{idRequi}", strHtml, ex.Message)
             If Not String.IsNullOrEmpty(correoDestinatario2) Then
-                dbReto.InsertEmailFailed(correoDestinatario2, $"REQUISICION COMPRA - {correoSolicitante}: #{idRequi}", strHtml, ex.Message)
+                dbReto.InsertEmailFailed(correoDestinatario2, $"REQUISICION COMPRA - {nombreSolicitante}: #{idRequi}", strHtml, ex.Message)
             End If
 
         End Try
