@@ -231,7 +231,7 @@ Public Class frmRequiEspera
         Dim solicitante As String
         Dim emailJefe As String
         Dim nombreJefe As String
-        Dim jefeGerente As String
+        Dim nombreDepartamento As String
         Dim correo2 As String
         Dim nombre2 As String
         Dim unidadNegocio As String = lblUnidadNegocio.Text
@@ -246,7 +246,7 @@ Public Class frmRequiEspera
                     solicitante = reader("NombreUsuario").ToString()
                     emailJefe = reader("correo").ToString()
                     nombreJefe = reader("nombre_completo").ToString()
-                    jefeGerente = reader("nombre_departamento").ToString()
+                    nombreDepartamento = reader("nombre_departamento").ToString()
                     ' The null tests use the column aliases correo2 and nombre2, looked up through
                     ' GetOrdinal, and leave Nothing when that approver has no value.
                     correo2 = If(Not reader.IsDBNull(reader.GetOrdinal("correo2")), reader.GetString(reader.GetOrdinal("correo2")), Nothing)
@@ -273,7 +273,7 @@ Public Class frmRequiEspera
         $"<font color=""#666666""><b>Unidad de Negocio</b> {unidadNegocio}</font><br>" +
         $"<font color=""#666666""><b>Folio</b> {folio}</font><br>" +
         $"<font color=""#666666""><b>Solicita</b> {solicitante}</font><br>" +
-        $"<font color=""#666666""><b>Segmento de Negocio</b> {jefeGerente}</font><br><br>" +
+        $"<font color=""#666666""><b>Segmento de Negocio</b> {nombreDepartamento}</font><br><br>" +
             "<h3><b>Lista de productos que han sido solicitados</b></h3>" +
             "<table style='border-collapse: collapse; font-family: Arial, sans-serif; font-size: 12px;'>" +
             "<tr style='background-color: #eee;'>" +
