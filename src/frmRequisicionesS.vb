@@ -657,7 +657,7 @@ Public Class frmRequisicionesS
         Dim nombre1 As String
         Dim folio As Integer
         Dim correo As String = ""
-        Dim correofpdts, primeramayus As String
+        Dim correoAutoriza, nombreAutoriza As String
         Dim idValidador As Integer = idValida(usuarioID)
         Dim Idautoriza As Integer = idAutorizante1(usuarioID)
 
@@ -665,8 +665,8 @@ Public Class frmRequisicionesS
         cms1.Parameters.AddWithValue("@idAutoriza", Idautoriza)
         Dim dr1 As SqlClient.SqlDataReader = cms1.ExecuteReader
         While dr1.Read
-            correofpdts = dr1(0)
-            primeramayus = dr1(1)
+            correoAutoriza = dr1(0)
+            nombreAutoriza = dr1(1)
         End While
         dr1.Close()
 
@@ -716,9 +716,9 @@ Public Class frmRequisicionesS
 
                     With mensajeCorreo
                         .From = New System.Net.Mail.MailAddress(correo)
-                        .To.Add(correofpdts)
+                        .To.Add(correoAutoriza)
                         .Subject = "Se ha emitido una requisición con Folio: #" & folio
-                        .Body = "<h1>  <font color= ""#FDA856"">HOLA, " & primeramayus & "</font> </h1>" & "<h3> <font color= ""#1C658C""> Se ha <font color= ""#357C3C""> emitido </font> una nueva requisición de materiales, con los siguientes datos: </h3>" & "<font color= ""#666666""> <b>  Folio: </b>" & folio & "</font>" & "<br>" & "<font color= ""#666666""> <b>  Solicita: </b><br>" & nombre & "</font>" & "<br>" & "<font color= ""#666666""> <b> Departamento: </b><br>" & nombre1 & "</font>" & " <br> <br><h3><b> Lista de productos que han sido solicitados</b></h3>" & message & "<br> <font color= ""#1C658C""> Es necesario completar la requisición, favor de revisar en el software de <b> REQUISICIONES </b>"
+                        .Body = "<h1>  <font color= ""#FDA856"">HOLA, " & nombreAutoriza & "</font> </h1>" & "<h3> <font color= ""#1C658C""> Se ha <font color= ""#357C3C""> emitido </font> una nueva requisición de materiales, con los siguientes datos: </h3>" & "<font color= ""#666666""> <b>  Folio: </b>" & folio & "</font>" & "<br>" & "<font color= ""#666666""> <b>  Solicita: </b><br>" & nombre & "</font>" & "<br>" & "<font color= ""#666666""> <b> Departamento: </b><br>" & nombre1 & "</font>" & " <br> <br><h3><b> Lista de productos que han sido solicitados</b></h3>" & message & "<br> <font color= ""#1C658C""> Es necesario completar la requisición, favor de revisar en el software de <b> REQUISICIONES </b>"
                         .IsBodyHtml = True
                         .Priority = MailPriority.Normal
                     End With
