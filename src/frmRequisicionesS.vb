@@ -502,10 +502,10 @@ Public Class frmRequisicionesS
     ''' and no photo.
     ''' </summary>
     Private Sub cargar_dgvDetalle()
-        Dim detalle As Integer
-        detalle = (dgv_Requisiciones.Rows(dgv_Requisiciones.CurrentRow.Index).Cells(1).Value)
+        Dim requi As Integer
+        requi = (dgv_Requisiciones.Rows(dgv_Requisiciones.CurrentRow.Index).Cells(1).Value)
         Dim Command As SqlClient.SqlCommand = New SqlClient.SqlCommand("select id_detalle, cantidad, producto, motivo from requisicion_detalle where id_requi= @idRequi", conexion)
-        Command.Parameters.AddWithValue("@idRequi", detalle)
+        Command.Parameters.AddWithValue("@idRequi", requi)
         Dim dr As SqlClient.SqlDataReader = Command.ExecuteReader
 
         While dr.Read
