@@ -714,10 +714,9 @@ Partial Public Class frmRecepcionPedido
                     'carga los datos en el datagridview
                     formato_DgvArchivos()
                     cargar_dgvArchivos()
-                    Dim otroFormulario As Form = Me
                     ' Close does not end this method, so the item grid below is still rebuilt
                     ' before the form goes away.
-                    If shouldClose = 1 Then otroFormulario.Close()
+                    If shouldClose = 1 Then Me.Close()
                 End If
 
             End If
@@ -847,8 +846,7 @@ Partial Public Class frmRecepcionPedido
                 formato_DgvDetalle()
                 Cargar_DgvDetalle()
 
-                Dim otroFormulario As Form = Me
-                If shouldClose = 1 Then otroFormulario.Close()
+                If shouldClose = 1 Then Me.Close()
 
                 ' The bounds check matters because the reloaded list may hold fewer rows than
                 ' before.
