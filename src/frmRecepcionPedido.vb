@@ -231,7 +231,7 @@ Partial Public Class frmRecepcionPedido
             Dim dmontoTotal As Double = 0
             Dim dMontoTotalGeneral As Double = 0
             Dim fechaEntrega As String = "NO ASIGNADO"
-            Dim fechaEstimada As String = ""
+            Dim diasRestantes As String = ""
             Dim porcentaje As Integer = 0
 
             Dim Icontador As Integer = 0
@@ -276,18 +276,18 @@ Partial Public Class frmRecepcionPedido
                     fechaEntrega = resultado3(1)
                     ' Days from today to the promised date, stored as text: a date 10 days ahead
                     ' gives '10', and one 3 days past gives '-3'.
-                    fechaEstimada = DateDiff(DateInterval.Day, Today(), resultado3(1))
+                    diasRestantes = DateDiff(DateInterval.Day, Today(), resultado3(1))
                 End While
                 resultado3.Close()
                 End Using
 
                 Icontador = Icontador + 1
                 ' A completed order shows this text instead of a day count.
-                If scompleta = "COMPLETA" Then fechaEstimada = "Entrega Almacen"
+                If scompleta = "COMPLETA" Then diasRestantes = "Entrega Almacen"
 
                 ' Column 6 receives the requisition id idRequi, not a value from this order's row.
                 ' The stored percentage goes to 'pct' for the painted bar.
-                dgvListaCompra.Rows.Add(Icontador, IId_ListaCompra, proveedor, Format(dmontoTotal, "$###,###,###.##"), fechaEntrega, fechaEstimada, idRequi, scompleta, Ipct)
+                dgvListaCompra.Rows.Add(Icontador, IId_ListaCompra, proveedor, Format(dmontoTotal, "$###,###,###.##"), fechaEntrega, diasRestantes, idRequi, scompleta, Ipct)
                 ' Defaults are restored so the next order row does not inherit this one's supplier
                 ' and date.
                 proveedor = "NO ASIGNADO"
