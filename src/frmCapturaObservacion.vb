@@ -202,18 +202,17 @@ Public Class frmCapturaObservacion
 
         message.IsBodyHtml = True
         message.Priority = MailPriority.Normal
-        Dim mailMessage As MailMessage = message
 
         'Direccionamiento a quien aprueba el metodo o area primaria
         ' An empty or malformed requester address cannot take the mail: the requester is left out
         ' and nothing is queued for that address, since the rejection above is already stored.
         Try
-            mailMessage.To.Add(correo)
+            message.To.Add(correo)
         Catch ex As Exception
             correo = String.Empty
         End Try
         If Not String.IsNullOrEmpty(correo_autorizante) Then
-            mailMessage.CC.Add(correo_autorizante)
+            message.CC.Add(correo_autorizante)
         End If
 
         ' Insert email obj to Database
@@ -222,9 +221,9 @@ Public Class frmCapturaObservacion
             ' "Attempt", and the confirmation box is shown once those records are written.
             Dim dbManager As New DbManager()
             ' Insert email obj to Database
-            If Not String.IsNullOrEmpty(correo) Then dbManager.InsertEmailFailed(correo, subject, mailMessage.Body, "Attempt")
+            If Not String.IsNullOrEmpty(correo) Then dbManager.InsertEmailFailed(correo, subject, message.Body, "Attempt")
             If Not String.IsNullOrEmpty(correo_autorizante) Then
-                dbManager.InsertEmailFailed(correo_autorizante, subject, mailMessage.Body, "Attempt")
+                dbManager.InsertEmailFailed(correo_autorizante, subject, message.Body, "Attempt")
             End If
 
 
@@ -234,9 +233,9 @@ Public Class frmCapturaObservacion
             ' as the status. An exception thrown here leaves the handler.
             Dim dbManager As New DbManager()
             ' Insert email failed to Database
-            If Not String.IsNullOrEmpty(correo) Then dbManager.InsertEmailFailed(correo, subject, mailMessage.Body, ex.Message)
+            If Not String.IsNullOrEmpty(correo) Then dbManager.InsertEmailFailed(correo, subject, message.Body, ex.Message)
             If Not String.IsNullOrEmpty(correo_autorizante) Then
-                dbManager.InsertEmailFailed(correo_autorizante, subject, mailMessage.Body, ex.Message)
+                dbManager.InsertEmailFailed(correo_autorizante, subject, message.Body, ex.Message)
             End If
         End Try
     End Sub
