@@ -283,7 +283,7 @@ Partial Public Class frmNuevaRequisicion
                 MsgBox("Formato de archivo incorrecto")
             End If
         Else
-            Dim result As Object = MsgBox("No seleccionaste nada")
+            MsgBox("No seleccionaste nada")
         End If
     End Sub
 
