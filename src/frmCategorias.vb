@@ -121,10 +121,10 @@ Public Class frmCategorias
 
         Using commandLink As New SqlClient.SqlCommand(squery, conexion)
             commandLink.Parameters.AddWithValue("@texto", "%" & txt & "%")
-            Dim adaptadorClientesLink As New SqlClient.SqlDataAdapter(commandLink)
-            Dim tablaClientesLink As New DataTable()
-            adaptadorClientesLink.Fill(tablaClientesLink)
-            dgvSimilares.DataSource = tablaClientesLink
+            Dim adaptadorCategorias As New SqlClient.SqlDataAdapter(commandLink)
+            Dim tablaCategorias As New DataTable()
+            adaptadorCategorias.Fill(tablaCategorias)
+            dgvSimilares.DataSource = tablaCategorias
 
             dgvSimilares.Columns("NOMBRE").Width = 145
             dgvSimilares.Columns("DESCRIPCION").Width = 80
@@ -185,7 +185,7 @@ Public Class frmCategorias
                     Button1.Text = "EDITAR"
                 ElseIf dgvSimilares.Columns("Eliminar") IsNot Nothing And e.ColumnIndex = dgvSimilares.Columns("Eliminar").Index Then
 
-                    Dim idClienteEliminar As Integer = dgvSimilares.Rows(e.RowIndex).Cells("ID").Value
+                    Dim idCategoriaEliminar As Integer = dgvSimilares.Rows(e.RowIndex).Cells("ID").Value
 
                     Dim confirmacion = MessageBox.Show("¿Está seguro que desea eliminar esta categoría?", "Confirmación", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
@@ -194,7 +194,7 @@ Public Class frmCategorias
                         ' Counts every subcategory row that points at this category, whatever its
                         ' own state; any count above zero blocks the deletion.
                         Dim command = New SqlCommand("SELECT COUNT(*) FROM Producto_Subcategorias WHERE id_CategoriaProducto = @ID", conexion)
-                        command.Parameters.AddWithValue("@ID", idClienteEliminar)
+                        command.Parameters.AddWithValue("@ID", idCategoriaEliminar)
 
                         Dim resultado As Integer = Convert.ToInt32(command.ExecuteScalar())
 
@@ -204,7 +204,7 @@ Public Class frmCategorias
                             ' Deletion only sets IsDisabled, so the row stays in the table but
                             ' drops out of the search, which filters on isDisabled = 0.
                             Using comando As New SqlCommand("UPDATE Producto_Categorias SET IsDisabled = 1 WHERE id_ProductoCategoria = @id_productoCategoria", conexion)
-                                comando.Parameters.AddWithValue("@id_productoCategoria", idClienteEliminar)
+                                comando.Parameters.AddWithValue("@id_productoCategoria", idCategoriaEliminar)
                                 comando.ExecuteNonQuery()
                             End Using
                             MsgBox("La categoria fue eliminada.")
