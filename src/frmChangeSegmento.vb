@@ -86,7 +86,7 @@ Public Class frmChangeSegmento
     Private Sub llenar_segmentoNegocioAgro()
         ' SelectedItem is a DataRowView from the bound table; with no business unit rows it is
         ' Nothing and this lookup throws.
-        Dim UnifiedNegocioSelected As Object = cbUnidadNegocio.SelectedItem("id_unidadNegocio")
+        Dim idUnidadNegocioSelected As Object = cbUnidadNegocio.SelectedItem("id_unidadNegocio")
         Dim valorSegmentoPorUsuario As Object
         Dim queryValueSegmento As String = "SELECT id_departamento FROM Usuarios WHERE id_usuario=@UsuarioID"
 
@@ -124,7 +124,7 @@ Public Class frmChangeSegmento
             queryDepartamento = "SELECT * FROM Departamento WHERE id_departamento = @idDepartamento AND id_UnidadNegocio = @idUnidadNegocio AND id_departamento <> 14 AND id_departamento <> 39"
         End If
         Dim dataAdapter As New SqlDataAdapter(queryDepartamento, conexion)
-        dataAdapter.SelectCommand.Parameters.AddWithValue("@idUnidadNegocio", UnifiedNegocioSelected)
+        dataAdapter.SelectCommand.Parameters.AddWithValue("@idUnidadNegocio", idUnidadNegocioSelected)
         ' When no department was found, @idDepartamento is NULL, so the last branch's
         ' id_departamento = @idDepartamento matches no row and the list is empty.
         dataAdapter.SelectCommand.Parameters.AddWithValue("@idDepartamento", If(valorSegmentoPorUsuario, DBNull.Value))
