@@ -323,8 +323,7 @@ Public Class frmInsertarFactura_v3
         If dgFacturasLista.CurrentRow IsNot Nothing Then
             Dim val As Object = dgFacturasLista.CurrentRow.Cells("Xml_Id").Value
             If Not val Is DBNull.Value Then
-                Dim xmlId = Convert.ToInt32(val)
-                Return xmlId
+                Return Convert.ToInt32(val)
             End If
         End If
         Return selected
