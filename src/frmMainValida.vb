@@ -312,8 +312,8 @@ Partial Public Class frmMainValida
             Dim row As DataGridViewRow = dgvPartidas.CurrentRow
             If row IsNot Nothing Then
 
-                Dim nuevaPrioridad As Object = dgvPartidas.CurrentRow.Cells("id_partida").Value
-                Dim form As New frmChangeFechaRecepcion(nuevaPrioridad)
+                Dim idPartida As Object = dgvPartidas.CurrentRow.Cells("id_partida").Value
+                Dim form As New frmChangeFechaRecepcion(idPartida)
                 If form.ShowDialog() = DialogResult.OK Then
                     RefreshPage()
                 End If
