@@ -195,12 +195,12 @@ Partial Public Class frmMainValida
         End If
 
         ' Proceed with valid comment
-        Dim id_ListaCompra = dgvPartidas.CurrentRow.Cells("id_partida").Value
+        Dim idDetalle = dgvPartidas.CurrentRow.Cells("id_partida").Value
         Try
             Using sqlCmd As New SqlCommand("SHOP_MoveRevision", conexion)
                 sqlCmd.CommandType = CommandType.StoredProcedure
 
-                sqlCmd.Parameters.Add("@idDetalle", SqlDbType.Int).Value = id_ListaCompra
+                sqlCmd.Parameters.Add("@idDetalle", SqlDbType.Int).Value = idDetalle
                 ' Size -1 maps to nvarchar(max), so the reason has no length limit on this side.
                 sqlCmd.Parameters.Add("@Motivo", SqlDbType.NVarChar, -1).Value = revisionComment
                 sqlCmd.Parameters.Add("@IdUserCreated", SqlDbType.Int).Value = usuarioID
@@ -214,14 +214,14 @@ Partial Public Class frmMainValida
     End Sub
 
     Private Sub RemoveRevision(sender As Object, e As EventArgs)
-        Dim id_ListaCompra = dgvPartidas.CurrentRow.Cells("id_partida").Value
+        Dim idDetalle = dgvPartidas.CurrentRow.Cells("id_partida").Value
         Try
             Using sqlCmd As New SqlCommand("SHOP_RemoveRevision", conexion)
                 sqlCmd.CommandType = CommandType.StoredProcedure
 
                 ' The name differs from SHOP_MoveRevision (@id_Detalle against @idDetalle). Each
                 ' must match its own procedure's parameter, or the call fails.
-                sqlCmd.Parameters.Add("@id_Detalle", SqlDbType.Int).Value = id_ListaCompra
+                sqlCmd.Parameters.Add("@id_Detalle", SqlDbType.Int).Value = idDetalle
                 sqlCmd.Parameters.Add("@IdUserModified", SqlDbType.Int).Value = usuarioID
 
                 sqlCmd.ExecuteNonQuery() ' Execute the stored procedure
