@@ -482,8 +482,8 @@ Partial Public Class frmMainValida
 
         Dim Imagen As String = ""
         Dim nombreProducto As String = ""
-        Dim Reqq As String = dgvPartidas.CurrentRow.Cells("FOLIOOC").Value.ToString()
-        Dim Lstom As String = dgvPartidas.CurrentRow.Cells("id_lista").Value.ToString()
+        Dim folioRequi As String = dgvPartidas.CurrentRow.Cells("FOLIOOC").Value.ToString()
+        Dim idLista As String = dgvPartidas.CurrentRow.Cells("id_lista").Value.ToString()
 
         Formato_dgvListas()
         Formato_dgvAlmacen()
@@ -491,12 +491,12 @@ Partial Public Class frmMainValida
         Using cmd As New SqlCommand("SELECT R.observacion_solicita, RD.motivo FROM requisicion_detalle RD LEFT JOIN Requisicion R ON R.id_requi = RD.id_requi WHERE id_detalle = @IdDetalle", conexion)
             cmd.Parameters.AddWithValue("@IdDetalle", id_partida)
             Try
-                Using rdrLugarEntrega As SqlDataReader = cmd.ExecuteReader()
-                    If rdrLugarEntrega.Read() Then
+                Using rdrObservacion As SqlDataReader = cmd.ExecuteReader()
+                    If rdrObservacion.Read() Then
                         Dim observacionRequi As String = ""
                         ' A null column interpolates as empty text. A null observation with reason
                         ' X shows ", Motivo: X.".
-                        observacionRequi = $"{rdrLugarEntrega("observacion_solicita")}, Motivo: {rdrLugarEntrega("motivo")}."
+                        observacionRequi = $"{rdrObservacion("observacion_solicita")}, Motivo: {rdrObservacion("motivo")}."
                         txtObservacionSolicitante.Text = observacionRequi
                     Else
                         txtObservacionSolicitante.Text = "No se encontró la requisición."
@@ -622,7 +622,7 @@ Partial Public Class frmMainValida
                 ' Rows.Add fills cells by position, so this order must follow the column order of
                 ' dgvListas. The "C" format uses the machine's culture symbol, not the requisition
                 ' currency; that currency is shown separately through simbolo.
-                dgvListas.Rows.Add(idDetalleRequi, Reqq, id_detalleSubRequi, nombreProducto, id_ListaCompra, cantidad, precio_unitario.ToString("C", System.Globalization.CultureInfo.CurrentCulture), importe.ToString("C", System.Globalization.CultureInfo.CurrentCulture), simbolo, importe_mx.ToString("C", System.Globalization.CultureInfo.CurrentCulture), If(fechaEntrega = "NA", "NA", CDate(fechaEntrega).ToString("dd/MM/yyyy HH:mm:ss")))
+                dgvListas.Rows.Add(idDetalleRequi, folioRequi, id_detalleSubRequi, nombreProducto, id_ListaCompra, cantidad, precio_unitario.ToString("C", System.Globalization.CultureInfo.CurrentCulture), importe.ToString("C", System.Globalization.CultureInfo.CurrentCulture), simbolo, importe_mx.ToString("C", System.Globalization.CultureInfo.CurrentCulture), If(fechaEntrega = "NA", "NA", CDate(fechaEntrega).ToString("dd/MM/yyyy HH:mm:ss")))
                 If Not String.IsNullOrEmpty(Imagen) Then
                     ' The setting is joined directly to prod_foto with no separator added, so it
                     ' must end with a path separator when photo names do not start with one.
@@ -638,7 +638,7 @@ Partial Public Class frmMainValida
             reqReader.Close()
             End Using
         End Using
-        folioAnterior = Lstom
+        folioAnterior = idLista
         ' This needs a dgvListas column named id_partida holding the detail id. The first matching
         ' row is selected and scrolled into view, and the loop stops there.
         For Each gridRoDatagridRow As DataGridViewRow In dgvListas.Rows
