@@ -366,9 +366,9 @@ Partial Public Class frmMainValida
         ' The date filters combine as bit values: emission is 1, delivery date is 2, and both are
         ' 3. The value 0 means no date filter, so reloads then call dvPartidas_Load with no
         ' arguments.
-        Dim CampanaVisual As Integer
-        If chkEmision.Checked Then CampanaVisual += 1
-        If chkFechaEntrega.Checked Then CampanaVisual += 2
+        Dim fechasFilter As Integer
+        If chkEmision.Checked Then fechasFilter += 1
+        If chkFechaEntrega.Checked Then fechasFilter += 2
         Dim date1 As Date = DTFecha1.Value
         Dim date2 As Date = DTFecha2.Value
 
@@ -392,7 +392,7 @@ Partial Public Class frmMainValida
         ' The action is chosen by the clicked cell's text, so these strings must match the button
         ' captions exactly.
         If dgvPartidas.CurrentCell.Value.Equals("Lista compra") Then
-            OpenListaCompra(CampanaVisual, date1, date2)
+            OpenListaCompra(fechasFilter, date1, date2)
         ElseIf dgvPartidas.CurrentCell.Value.Equals("Recotizar") Then
             ' Requoting is only allowed for status 5 or higher, which is in transit or later.
             If (Not (id_status > 4)) Then
@@ -410,8 +410,8 @@ Partial Public Class frmMainValida
                 If (management._result) Then
                     ' After a successful change the grid reloads with the same date filter and
                     ' search text.
-                    If (CampanaVisual > 0) Then
-                        dvPartidas_Load(date1, date2, CampanaVisual, txtBuscar.Text)
+                    If (fechasFilter > 0) Then
+                        dvPartidas_Load(date1, date2, fechasFilter, txtBuscar.Text)
                     Else
                         dvPartidas_Load()
                     End If
@@ -440,7 +440,7 @@ Partial Public Class frmMainValida
             Dim id_det As Object = dgvPartidas.CurrentRow.Cells("id_partida").Value
             Dim modifica As New frmChangePartidaProduct(id_det)
             If modifica.ShowDialog = Windows.Forms.DialogResult.OK Then
-                dvPartidas_Load(date1, date2, CampanaVisual, txtBuscar.Text)
+                dvPartidas_Load(date1, date2, fechasFilter, txtBuscar.Text)
             End If
             modifica.Dispose()
         ElseIf dgvPartidas.CurrentCell.Value.Equals("Eliminar") Then
@@ -452,8 +452,8 @@ Partial Public Class frmMainValida
                 management.DeletePartida(id_det)
 
                 If (management._result) Then
-                    If (CampanaVisual > 0) Then
-                        dvPartidas_Load(date1, date2, CampanaVisual, txtBuscar.Text)
+                    If (fechasFilter > 0) Then
+                        dvPartidas_Load(date1, date2, fechasFilter, txtBuscar.Text)
                     Else
                         dvPartidas_Load()
                     End If
@@ -473,8 +473,8 @@ Partial Public Class frmMainValida
             ' Unchecking makes no database change. The reload only puts the checkbox back to the
             ' stored value.
             If (Not autorizado) Then
-                If (CampanaVisual > 0) Then
-                    dvPartidas_Load(date1, date2, CampanaVisual, txtBuscar.Text)
+                If (fechasFilter > 0) Then
+                    dvPartidas_Load(date1, date2, fechasFilter, txtBuscar.Text)
                 Else
                     dvPartidas_Load()
                 End If
@@ -489,8 +489,8 @@ Partial Public Class frmMainValida
                     management.AuthorizeRequi(id_detalle, autorizado, usuarioID)
                     If (management._result) Then
                         SendCorreo()
-                        If (CampanaVisual > 0) Then
-                            dvPartidas_Load(date1, date2, CampanaVisual, txtBuscar.Text)
+                        If (fechasFilter > 0) Then
+                            dvPartidas_Load(date1, date2, fechasFilter, txtBuscar.Text)
                         Else
                             dvPartidas_Load()
                         End If
