@@ -283,12 +283,12 @@ Partial Public Class frmMainValida
                     ' received quantity. For example, 10 ordered and 4 received gives 6 pending.
                     cantPendientes = cantidad - cantRecibida
 
-                    Dim fechaRecibido As Boolean
+                    Dim recibido As Boolean
                     If Not reader("recibido") Is DBNull.Value Then
-                        fechaRecibido = reader("recibido")
+                        recibido = reader("recibido")
                     End If
 
-                    If fechaRecibido Then
+                    If recibido Then
                         ' If the promised date is "NA" or cannot be converted, the exception is
                         ' caught. Atraso then stays 0, while fechaRecepcion keeps the value
                         ' already formatted.
