@@ -314,8 +314,8 @@ Partial Public Class frmMainValida
                         ' An item not yet received counts its delay from the promised date to
                         ' today. With no promised date there is no delay.
                         If Not String.IsNullOrEmpty(fechaEntrega) AndAlso fechaEntrega <> "NA" Then
-                            If CType(fechaEntrega, Date) < CType(Date.Today, Date) Then
-                                atraso = DateDiff(DateInterval.Day, CType(fechaEntrega, Date), CType(Date.Today, Date))
+                            If CType(fechaEntrega, Date) < Date.Today Then
+                                atraso = DateDiff(DateInterval.Day, CType(fechaEntrega, Date), Date.Today)
                             End If
                         End If
                     End If
