@@ -234,7 +234,7 @@ Partial Public Class frmMainValida
             ' for all three arguments, which loads the full history. The other callers pass the
             ' dates even when enumDateType is 0.
             If enumDateType > 0 Then
-                dvPartidas_Load(CType(fechaInicio, Nullable(Of Date)), CType(fechaFin, Nullable(Of Date)), enumDateType, "")
+                dvPartidas_Load(fechaInicio, fechaFin, enumDateType, "")
             Else
                 'MANDAMOS LOS ENUMS SIN FECHAS PARA SELECCIONAR TODO EL HISTORIAL
                 dvPartidas_Load(Nothing, Nothing, Nothing, "")
