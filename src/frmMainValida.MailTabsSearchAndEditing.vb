@@ -250,8 +250,8 @@ Partial Public Class frmMainValida
         If e.RowIndex = -1 Then
             e.PaintBackground(e.CellBounds, False)
 
-            Dim ColorYellow As Color = ColorTranslator.FromHtml("#344C64")
-            Using backBrush = New SolidBrush(ColorYellow)
+            Dim colorEncabezado As Color = ColorTranslator.FromHtml("#344C64")
+            Using backBrush = New SolidBrush(colorEncabezado)
                 e.Graphics.FillRectangle(backBrush, e.CellBounds)
             End Using
 
@@ -272,8 +272,8 @@ Partial Public Class frmMainValida
         If e.RowIndex = -1 Then
             e.PaintBackground(e.CellBounds, False)
 
-            Dim ColorYellow As Color = ColorTranslator.FromHtml("#61677A")
-            Using backBrush = New SolidBrush(ColorYellow)
+            Dim colorEncabezado As Color = ColorTranslator.FromHtml("#61677A")
+            Using backBrush = New SolidBrush(colorEncabezado)
                 e.Graphics.FillRectangle(backBrush, e.CellBounds)
             End Using
 
@@ -299,8 +299,8 @@ Partial Public Class frmMainValida
         If e.RowIndex = -1 Then
             e.PaintBackground(e.CellBounds, False)
 
-            Dim ColorYellow As Color = ColorTranslator.FromHtml("#61677A")
-            Using backBrush = New SolidBrush(ColorYellow)
+            Dim colorEncabezado As Color = ColorTranslator.FromHtml("#61677A")
+            Using backBrush = New SolidBrush(colorEncabezado)
                 e.Graphics.FillRectangle(backBrush, e.CellBounds)
             End Using
 
