@@ -161,23 +161,21 @@ Partial Public Class frmMainValida
         eMailMsg.IsBodyHtml = True ' Indicamos que el cuerpo del correo contiene HTML
         eMailMsg.Priority = MailPriority.Normal
 
-        Dim mail As MailMessage = eMailMsg
-
         Dim AdpManager As New DbManager
         ' Each non-empty address gets its own queued row with the same HTML body. An empty address
         ' means no row, so zero to three rows result.
         If Not String.IsNullOrEmpty(EmailRepDir) Then
-            AdpManager.InsertEmailFailed(EmailRepDir, $"REQ AUTORIZADA FOLIO #{idRequi}", mail.Body, "Attempt")
+            AdpManager.InsertEmailFailed(EmailRepDir, $"REQ AUTORIZADA FOLIO #{idRequi}", eMailMsg.Body, "Attempt")
         End If
         If Not String.IsNullOrEmpty(EmailEmisor) Then
-            AdpManager.InsertEmailFailed(EmailEmisor, $"REQ AUTORIZADA FOLIO #{idRequi}", mail.Body, "Attempt")
+            AdpManager.InsertEmailFailed(EmailEmisor, $"REQ AUTORIZADA FOLIO #{idRequi}", eMailMsg.Body, "Attempt")
         End If
         ' The chief's row is skipped when the address equals the creator's, so that person gets
         ' one copy, not two. Equals is an ordinal, case-sensitive comparison. EmailEmisor is never
         ' Nothing here, because it starts as String.Empty and is only assigned from ToString.
         ' It is also skipped when it equals EmailRepDir.
         If Not String.IsNullOrEmpty(EmailJefeArea) And Not EmailEmisor.Equals(EmailJefeArea) And Not EmailRepDir.Equals(EmailJefeArea) Then
-            AdpManager.InsertEmailFailed(EmailJefeArea, $"REQ AUTORIZADA FOLIO #{idRequi} ", mail.Body, "Attempt")
+            AdpManager.InsertEmailFailed(EmailJefeArea, $"REQ AUTORIZADA FOLIO #{idRequi} ", eMailMsg.Body, "Attempt")
         End If
 
     End Sub
