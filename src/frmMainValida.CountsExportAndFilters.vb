@@ -136,7 +136,7 @@ Partial Public Class frmMainValida
 
     Private Sub ContarEstatus()
         Dim pendientes As Integer = 0
-        Dim Busqueda As Integer = 0
+        Dim revisiones As Integer = 0
         Dim cotizacion As Integer = 0
         Dim transito As Integer = 0
         Dim almacen As Integer = 0
@@ -169,7 +169,7 @@ Partial Public Class frmMainValida
 
                 ' Contar las filas que tienen 'isRevision' en verdadero
                 If isRevision Then
-                    Busqueda += 1 ' Aumenta el contador si 'isRevision' es verdadero
+                    revisiones += 1 ' Aumenta el contador si 'isRevision' es verdadero
                 End If
 
             End If
@@ -183,7 +183,7 @@ Partial Public Class frmMainValida
         lblNumDelivers.Enabled = delivers <> 0
 
         lblNumPendientes.Text = $"⏳ Pendiente: {pendientes}"
-        lblRevision.Text = $"⏳ Revision: {Busqueda}"
+        lblRevision.Text = $"⏳ Revision: {revisiones}"
         lblNumCotizacion.Text = $"💰 En Cotización: {cotizacion}"
         lblNumTransito.Text = $"🚚 En Tránsito: {transito}"
         lblNumAlmacen.Text = $"📦 En Almacén: {almacen}"
