@@ -311,7 +311,7 @@ Public Class frmRequiValidadaV
         Dim montoTotal As Double = 0
         Dim Montototal1 As Double = 0
 
-        Dim proveedor2 As String = "NO ASIGNADO"
+        Dim fechaEntregaEstimada As String = "NO ASIGNADO"
 
         Dim estadoLista As Integer = 0
         Dim num As Integer = 0
@@ -350,7 +350,7 @@ Public Class frmRequiValidadaV
             lectura2 = consulta.ExecuteReader()
             While lectura2.Read()
                 proveedor = lectura2(0)
-                proveedor2 = lectura2(1)
+                fechaEntregaEstimada = lectura2(1)
                 ' Days from today to the delivery date. With delivery on the 15th and today the
                 ' 10th this is "5"; past dates give negative numbers.
                 dias = CStr(DateDiff(DateInterval.Day, Today, CDate(lectura2(1))))
@@ -365,13 +365,13 @@ Public Class frmRequiValidadaV
             ' Cell order must match the columns built in formato_DgvListaCompra. The format drops
             ' trailing zeros and uses the current culture's separators, so 1234.5 becomes
             ' "$1,234.5".
-            dgvListaCompra.Rows.Add(New Object() {num, IId_ListaCompra, proveedor, Format(montoTotal, "$###,###,###.##"), proveedor2, dias, idRequi, estad, porcentaje}) 'llenando dgvListaCompra
+            dgvListaCompra.Rows.Add(New Object() {num, IId_ListaCompra, proveedor, Format(montoTotal, "$###,###,###.##"), fechaEntregaEstimada, dias, idRequi, estad, porcentaje}) 'llenando dgvListaCompra
 
             ' Reset so the next order does not inherit this one's supplier or date.
             proveedor = "NO ASIGNADO"
             Montototal1 = Montototal1 + montoTotal
             montoTotal = 0
-            proveedor2 = "NO ASIGNADO"
+            fechaEntregaEstimada = "NO ASIGNADO"
             dias = ""
         End While
 
