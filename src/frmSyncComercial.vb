@@ -141,8 +141,8 @@ Public Class frmSyncComercial
         If Not Succes Then
             messageError += CStr(d)
         ElseIf ValdiateForm() Then
-            Dim objInserToPool = AddMaterialEmpaque()
-            If String.IsNullOrEmpty(objInserToPool) Then
+            Dim errorAlta = AddMaterialEmpaque()
+            If String.IsNullOrEmpty(errorAlta) Then
                 FlagMovimientos()
                 ' The list is marked only after every one of its lines has been flagged, not just
                 ' the lines of this invoice.
@@ -153,7 +153,7 @@ Public Class frmSyncComercial
                     MessageBox.Show("Compra capturada correctamente.")
                 End If
             Else
-                messageError += objInserToPool
+                messageError += errorAlta
             End If
         Else
             messageError += "Hay datos incompletos."
