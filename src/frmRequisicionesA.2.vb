@@ -797,16 +797,16 @@ Public Class frmRequisicionesA
         End Using
 
         ' Revision and authorization dates are both set to the same moment of authorization.
-        Using Comando77 As New SqlCommand("UPDATE fechas_requisicion SET fecha_autorizacion=@fechaAutorizacion, fecha_revision=@fechaAutorizacion WHERE id_requi = @idRequi", conexion)
-            Comando77.Parameters.AddWithValue("@fechaAutorizacion", fechaActual)
-            Comando77.Parameters.AddWithValue("@idRequi", idRequi)
-            Comando77.ExecuteNonQuery()
+        Using comandoFecha As New SqlCommand("UPDATE fechas_requisicion SET fecha_autorizacion=@fechaAutorizacion, fecha_revision=@fechaAutorizacion WHERE id_requi = @idRequi", conexion)
+            comandoFecha.Parameters.AddWithValue("@fechaAutorizacion", fechaActual)
+            comandoFecha.Parameters.AddWithValue("@idRequi", idRequi)
+            comandoFecha.ExecuteNonQuery()
         End Using
 
         ' Every detail line of the requisition moves to status 3 along with the header.
-        Using comando___ As New SqlCommand("UPDATE requisicion_detalle SET status_partida=3 WHERE id_requi = @idRequi", conexion)
-            comando___.Parameters.AddWithValue("@idRequi", idRequi)
-            comando___.ExecuteNonQuery()
+        Using comandoUpdateDetalle As New SqlCommand("UPDATE requisicion_detalle SET status_partida=3 WHERE id_requi = @idRequi", conexion)
+            comandoUpdateDetalle.Parameters.AddWithValue("@idRequi", idRequi)
+            comandoUpdateDetalle.ExecuteNonQuery()
         End Using
 
         Dim idSolicita As Integer = 0
