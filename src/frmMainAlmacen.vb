@@ -849,9 +849,7 @@ Public Class frmMainAlmacen
                 Try
                     Using reader As SqlDataReader = cmd.ExecuteReader()
                         If reader.Read() Then
-                            Dim observacion As String = ""
-                            observacion = String.Format("{0}, Motivo: {1}.", reader("observacion_solicita"), reader("motivo"))
-                            lblObservacion.Text = observacion
+                            lblObservacion.Text = String.Format("{0}, Motivo: {1}.", reader("observacion_solicita"), reader("motivo"))
                         Else
                             lblObservacion.Text = "No se encontró la requisición."
                         End If
