@@ -493,11 +493,9 @@ Partial Public Class frmMainValida
             Try
                 Using rdrObservacion As SqlDataReader = cmd.ExecuteReader()
                     If rdrObservacion.Read() Then
-                        Dim observacionRequi As String = ""
                         ' A null column interpolates as empty text. A null observation with reason
                         ' X shows ", Motivo: X.".
-                        observacionRequi = $"{rdrObservacion("observacion_solicita")}, Motivo: {rdrObservacion("motivo")}."
-                        txtObservacionSolicitante.Text = observacionRequi
+                        txtObservacionSolicitante.Text = $"{rdrObservacion("observacion_solicita")}, Motivo: {rdrObservacion("motivo")}."
                     Else
                         txtObservacionSolicitante.Text = "No se encontró la requisición."
                     End If
