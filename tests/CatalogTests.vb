@@ -52,14 +52,14 @@ Public Class CatalogTests
     ' without match empties the list.
     <Fact>
     Public Sub CatalogoMuestraFotoYVaciaSinCoincidencias()
-        Dim foto = "/Requisiciones/FOTOS PRODUCTOS/J47.png"
+        Dim foto = "/Requisiciones/FOTOS PRODUCTOS/CATALOGO.png"
         Png(Raiz & foto)
-        Producto("PRODUCTO J47 CATALOGO", foto, True)
+        Producto("PRODUCTO CATALOGO CON FOTO", foto, True)
         Dim nuevo As Object = Nothing, ancho = 0, filas = -1
         Using m = Principal(Of frmMainAlmacen)("almacen")
             Luego(Of frmBuscarProducto)(Sub(f)
                                            Dim g = Control(Of DataGridView)(f, "dgv_Productos")
-                                           Escribir(Control(Of TextBox)(f, "txtBuscarProducto"), "J47 CATALOGO" & vbCr)
+                                           Escribir(Control(Of TextBox)(f, "txtBuscarProducto"), "CATALOGO CON FOTO" & vbCr)
                                            nuevo = g.Rows(0).Cells("ProductoNuevo").Value
                                            ClicCelda(g, 0, Columna(g, "NOMBRE"))
                                            Dim imagen = Control(Of PictureBox)(f, "ImagenArticulo").Image
@@ -79,9 +79,9 @@ Public Class CatalogTests
     ' the subcategory's key. Each stock box has its own caption just above it.
     <Fact>
     Public Sub NuevoProductoGuardaDosConCodigosSeguidos()
-        Dim cat = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA J48', 'TJA'); SELECT SCOPE_IDENTITY()"))
-        Valor("INSERT INTO Producto_SubCategorias (Nombre, Descripcion, id_categoriaProducto, ClaveCompras) VALUES ('SUB J48', ' ', @p0, 'TJA-101-00000')", cat)
-        Dim archivo = Png(Path.Combine(Path.GetTempPath(), "j48.png"))
+        Dim cat = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA PRODUCTO NUEVO', 'TJA'); SELECT SCOPE_IDENTITY()"))
+        Valor("INSERT INTO Producto_SubCategorias (Nombre, Descripcion, id_categoriaProducto, ClaveCompras) VALUES ('SUB PRODUCTO NUEVO', ' ', @p0, 'TJA-101-00000')", cat)
+        Dim archivo = Png(Path.Combine(Path.GetTempPath(), "productonuevo.png"))
         Dim rotulos As New List(Of String)
         Using m = Principal(Of frmMainAlmacen)("almacen")
             Luego(Of frmProductos)(Sub(f)
@@ -90,7 +90,7 @@ Public Class CatalogTests
                                       Next
                                       Control(Of ComboBox)(f, "chkCategories").SelectedValue = cat
                                       Clic(f, "Button2")
-                                      For Each nombre In {"PRODUCTO J48 UNO", "PRODUCTO J48 DOS"}
+                                      For Each nombre In {"PRODUCTO NUEVO UNO", "PRODUCTO NUEVO DOS"}
                                           Control(Of TextBox)(f, "txtNombreProducto").Text = nombre
                                           Clic(f, "Button1")
                                       Next
@@ -100,30 +100,30 @@ Public Class CatalogTests
             Ejecutar(Sub() Clic(m, "Button6"))
         End Using
         Assert.Equal({"STOCK MIN", "STOCK MAX"}, rotulos)
-        Assert.Equal("TJA-101-00001", Valor("SELECT prod_codigo FROM productos WHERE prod_nombre = 'PRODUCTO J48 UNO'"))
-        Assert.Equal("TJA-101-00002", Valor("SELECT prod_codigo FROM productos WHERE prod_nombre = 'PRODUCTO J48 DOS'"))
-        Assert.Equal(0, CInt(Valor("SELECT prod_nuevo FROM productos WHERE prod_nombre = 'PRODUCTO J48 DOS'")))
-        Assert.True(File.Exists(Raiz & CStr(Valor("SELECT prod_foto FROM productos WHERE prod_nombre = 'PRODUCTO J48 DOS'"))))
+        Assert.Equal("TJA-101-00001", Valor("SELECT prod_codigo FROM productos WHERE prod_nombre = 'PRODUCTO NUEVO UNO'"))
+        Assert.Equal("TJA-101-00002", Valor("SELECT prod_codigo FROM productos WHERE prod_nombre = 'PRODUCTO NUEVO DOS'"))
+        Assert.Equal(0, CInt(Valor("SELECT prod_nuevo FROM productos WHERE prod_nombre = 'PRODUCTO NUEVO DOS'")))
+        Assert.True(File.Exists(Raiz & CStr(Valor("SELECT prod_foto FROM productos WHERE prod_nombre = 'PRODUCTO NUEVO DOS'"))))
     End Sub
 
     ' Purchasing (department 8) edits a product from the catalog ("Editar", GUARDAR), leaves a second edit with
     ' CANCELAR, then disables it ("Eliminar").
     <Fact>
     Public Sub EditarProductoGuardaCancelaYElimina()
-        Dim foto = "/Requisiciones/FOTOS PRODUCTOS/J49.png"
+        Dim foto = "/Requisiciones/FOTOS PRODUCTOS/EDITAR.png"
         Png(Raiz & foto)
-        Dim id = Producto("PRODUCTO J49 EDITAR", foto, False)
+        Dim id = Producto("PRODUCTO PARA EDITAR", foto, False)
         Using m = Principal(Of frmMainValida)("compras")
             Luego(Of frmBuscarProducto)(Sub(f)
                                            Dim g = Control(Of DataGridView)(f, "dgv_Productos")
-                                           Escribir(Control(Of TextBox)(f, "txtBuscarProducto"), "J49 EDITAR" & vbCr)
+                                           Escribir(Control(Of TextBox)(f, "txtBuscarProducto"), "PARA EDITAR" & vbCr)
                                            ClicCelda(g, 0, Columna(g, "Editar"))
                                            ClicCelda(g, 0, Columna(g, "Editar"))
                                            ClicCelda(g, 0, Columna(g, "Eliminar"))
                                            f.Close()
                                        End Sub)
             Luego(Of frmEditarProducto)(Sub(e)
-                                           Control(Of TextBox)(e, "txtModelo").Text = "MODELO J49"
+                                           Control(Of TextBox)(e, "txtModelo").Text = "MODELO EDITADO"
                                            Clic(e, "Button1")
                                        End Sub)
             Luego(Of frmEditarProducto)(Sub(e)
@@ -133,7 +133,7 @@ Public Class CatalogTests
             Responder("Yes", "eliminar este artículo")
             Ejecutar(Sub() Clic(m, "Button10"))
         End Using
-        Assert.Equal("MODELO J49", Valor("SELECT prod_modelo FROM productos WHERE id_producto = @p0", id))
+        Assert.Equal("MODELO EDITADO", Valor("SELECT prod_modelo FROM productos WHERE id_producto = @p0", id))
         Assert.Equal(foto, Valor("SELECT prod_foto FROM productos WHERE id_producto = @p0", id))
         Assert.Equal(1, CInt(Valor("SELECT IsDisabled FROM productos WHERE id_producto = @p0", id)))
     End Sub
@@ -145,14 +145,14 @@ Public Class CatalogTests
         Using m = Principal(Of frmPanelAdministrador)("admin")
             Luego(Of frmCategorias)(Sub(f)
                                        Dim g = Control(Of DataGridView)(f, "dgvSimilares")
-                                       Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA J50")
+                                       Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA AGREGADA")
                                        Escribir(Control(Of TextBox)(f, "txtDescripcion"), "TJB")
                                        Clic(f, "Button1")
-                                       Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA J50 ")
+                                       Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA AGREGADA ")
                                        ClicCelda(g, 0, Columna(g, "Editar"))
                                        Control(Of TextBox)(f, "txtDescripcion").Text = "TJC"
                                        Clic(f, "Button1")
-                                       Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA J50 ")
+                                       Escribir(Control(Of TextBox)(f, "txtNombre"), "CATEGORIA AGREGADA ")
                                        ClicCelda(g, 0, Columna(g, "Eliminar"))
                                        Luego(f, Sub() Clic(f, "Button3"))
                                    End Sub)
@@ -161,8 +161,8 @@ Public Class CatalogTests
             Cuando(Of FrmSubCategorias)(Sub(s) s.Close())
             Ejecutar(Sub() Clic(m, "btnSubCategorias"))
         End Using
-        Assert.Equal("TJC", Valor("SELECT Descripcion FROM Producto_Categorias WHERE Nombre = 'CATEGORIA J50'"))
-        Assert.Equal(1, CInt(Valor("SELECT IsDisabled FROM Producto_Categorias WHERE Nombre = 'CATEGORIA J50'")))
+        Assert.Equal("TJC", Valor("SELECT Descripcion FROM Producto_Categorias WHERE Nombre = 'CATEGORIA AGREGADA'"))
+        Assert.Equal(1, CInt(Valor("SELECT IsDisabled FROM Producto_Categorias WHERE Nombre = 'CATEGORIA AGREGADA'")))
     End Sub
 
     ' The admin adds a subcategory (key TJD-101-00000) and moves it to another category through "Editar" (key
@@ -170,23 +170,23 @@ Public Class CatalogTests
     ' the next one.
     <Fact>
     Public Sub SubcategoriaSeAgregaYCambiaDeCategoria()
-        Dim a = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA J51 A', 'TJD'); SELECT SCOPE_IDENTITY()"))
-        Dim b = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA J51 B', 'TJE'); SELECT SCOPE_IDENTITY()"))
+        Dim a = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA ORIGEN', 'TJD'); SELECT SCOPE_IDENTITY()"))
+        Dim b = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA DESTINO', 'TJE'); SELECT SCOPE_IDENTITY()"))
         Dim clave As Object = Nothing, quedan = -1
         Using m = Principal(Of frmPanelAdministrador)("admin")
             Luego(Of FrmSubCategorias)(Sub(f)
                                           Dim g = Control(Of DataGridView)(f, "dgvSimilares")
                                           Control(Of ComboBox)(f, "cboCategoria").SelectedValue = a
-                                          Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA J51")
+                                          Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA MOVIDA")
                                           Clic(f, "Button1")
-                                          clave = Valor("SELECT ClaveCompras FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA J51'")
-                                          Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA J51 ")
+                                          clave = Valor("SELECT ClaveCompras FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA MOVIDA'")
+                                          Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA MOVIDA ")
                                           ClicCelda(g, 0, Columna(g, "Editar"))
                                           Control(Of ComboBox)(f, "cboCategoria").SelectedValue = b
                                           Clic(f, "Button1")
-                                          Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA J51")
+                                          Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA MOVIDA")
                                           ClicCelda(g, 0, Columna(g, "Eliminar"))
-                                          Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA J51")
+                                          Escribir(Control(Of TextBox)(f, "txtNombre"), "SUBCATEGORIA MOVIDA")
                                           quedan = g.Rows.Count
                                           Luego(f, Sub() Clic(f, "Button3"))
                                       End Sub)
@@ -196,30 +196,30 @@ Public Class CatalogTests
             Ejecutar(Sub() Clic(m, "btnCategorias"))
         End Using
         Assert.Equal("TJD-101-00000", clave)
-        Assert.Equal("TJE-101-00000", Valor("SELECT ClaveCompras FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA J51'"))
-        Assert.Equal(b, CInt(Valor("SELECT id_categoriaProducto FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA J51'")))
+        Assert.Equal("TJE-101-00000", Valor("SELECT ClaveCompras FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA MOVIDA'"))
+        Assert.Equal(b, CInt(Valor("SELECT id_categoriaProducto FROM Producto_SubCategorias WHERE Nombre = 'SUBCATEGORIA MOVIDA'")))
         Assert.Equal(0, quedan)
     End Sub
 
     ' Purchasing modifies a pending product ("PRODUCTOS NUEVOS"): it is validated and its photo still loads.
     <Fact>
     Public Sub VerificarModificaYValidaConservandoFoto()
-        Dim foto = "/Requisiciones/FOTOS PRODUCTOS/J52.png"
+        Dim foto = "/Requisiciones/FOTOS PRODUCTOS/VERIFICAR.png"
         Png(Raiz & foto)
-        Dim id = Producto("PRODUCTO J52 VERIFICAR", foto, True)
+        Dim id = Producto("PRODUCTO POR VERIFICAR", foto, True)
         Using m = Principal(Of frmMainValida)("compras")
             Luego(Of frmVerficarProductos)(Sub(f)
                                               Dim g = Control(Of DataGridView)(f, "dgvDetalle1")
                                               ClicCelda(g, g.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = id).Index, 3)
                                               Clic(f, "Button5")
-                                              Control(Of TextBox)(f, "txtModelo").Text = "MODELO J52"
+                                              Control(Of TextBox)(f, "txtModelo").Text = "MODELO VERIFICADO"
                                               Clic(f, "Button5")
                                               f.Close()
                                           End Sub)
             Responder("Yes", "deseas modificar")
             Ejecutar(Sub() Clic(m, "Button8"))
         End Using
-        Assert.Equal("MODELO J52", Valor("SELECT prod_modelo FROM productos WHERE id_producto = @p0", id))
+        Assert.Equal("MODELO VERIFICADO", Valor("SELECT prod_modelo FROM productos WHERE id_producto = @p0", id))
         Assert.True(IsDBNull(Valor("SELECT prod_nuevo FROM productos WHERE id_producto = @p0", id)))
         Assert.True(File.Exists(Raiz & CStr(Valor("SELECT prod_foto FROM productos WHERE id_producto = @p0", id))))
     End Sub
@@ -228,12 +228,12 @@ Public Class CatalogTests
     ' same search then finds nothing and leaves the list empty, without an error.
     <Fact>
     Public Sub EliminarProveedorLoQuitaDeLaLista()
-        Dim id = Proveedor("PROVEEDOR J53 ELIMINAR")
+        Dim id = Proveedor("PROVEEDOR POR ELIMINAR")
         Dim quedan = -1, vacia = -1
         Using m = Principal(Of frmMainAlmacen)("almacen")
             Luego(Of frmBuscarProveedor)(Sub(f)
                                             Dim g = Control(Of DataGridView)(f, "dgv_BuscarProveedor")
-                                            Escribir(Control(Of TextBox)(f, "txtBuscar"), "J53 ELIMINAR" & vbCr)
+                                            Escribir(Control(Of TextBox)(f, "txtBuscar"), "POR ELIMINAR" & vbCr)
                                             ClicCelda(g, 0, Columna(g, "btnDelete"))
                                             quedan = g.Rows.Cast(Of DataGridViewRow).Count(Function(r) CInt(r.Cells("Provider_ID").Value) = id)
                                             Escribir(Control(Of TextBox)(f, "txtBuscar"), vbCr)
@@ -254,7 +254,7 @@ Public Class CatalogTests
         Using m = Principal(Of frmMainAlmacen)("almacen")
             Luego(Of frmBuscarProveedor)(Sub(f) Clic(f, "Button5"))
             Luego(Of frmProveedores)(Sub(p)
-                                        Control(Of TextBox)(p, "txtNombre").Text = "PROVEEDOR J54"
+                                        Control(Of TextBox)(p, "txtNombre").Text = "PROVEEDOR NUEVO"
                                         Control(Of TextBox)(p, "txtCiudad").Text = "URUAPAN"
                                         Clic(p, "btnGuardar")
                                     End Sub)
@@ -266,25 +266,25 @@ Public Class CatalogTests
                                         Clic(p, "btnGuardar")
                                     End Sub)
             Ejecutar(Sub()
-                       Escribir(Control(Of TextBox)(b, "txtBuscar"), "PROVEEDOR J54" & vbCr)
+                       Escribir(Control(Of TextBox)(b, "txtBuscar"), "PROVEEDOR NUEVO" & vbCr)
                        ClicCelda(g, 0, Columna(g, "btnEdit"))
                    End Sub)
             b.Close()
         End Using
-        Assert.Equal("ZAMORA", Valor("SELECT City FROM [BD_RenveMex].[dbo].[UTIL_Provider] WHERE ProviderName = 'PROVEEDOR J54'"))
+        Assert.Equal("ZAMORA", Valor("SELECT City FROM [BD_RenveMex].[dbo].[UTIL_Provider] WHERE ProviderName = 'PROVEEDOR NUEVO'"))
     End Sub
 
     ' A unit-4 warehouse user sees a supplier's movements ("Ver Movimientos").
     <Fact>
     Public Sub HistorialProveedorMuestraSusPartidas()
         Valor("INSERT INTO Usuarios (nombre_usuario, contraseña_usuario, nombre_completo, correo, IdTipoUsuario, id_departamento, id_unidadNegocio) VALUES ('almacen4', '1234', 'ALMACEN UNIDAD 4', 'almacen4@empresa.example', 4, 33, 4)")
-        Dim prov = Proveedor("PROVEEDOR J55 HISTORIAL")
+        Dim prov = Proveedor("PROVEEDOR CON HISTORIAL")
         Dim detalle = CInt(Valor("INSERT INTO requisicion (id_usuario, status_requi, terminado) VALUES (4, 1, 1); INSERT INTO requisicion_detalle (id_requi, producto, cantidad, id_proveedor, status_partida, id_segmentoNegocio) VALUES (SCOPE_IDENTITY(), 1, 3, @p0, 5, 17); SELECT SCOPE_IDENTITY()", prov))
         Dim partidas As New List(Of Integer)
         Using m = Principal(Of frmMainAlmacen)("almacen4")
             Luego(Of frmBuscarProveedor)(Sub(f)
                                             Dim g = Control(Of DataGridView)(f, "dgv_BuscarProveedor")
-                                            Escribir(Control(Of TextBox)(f, "txtBuscar"), "J55 HISTORIAL" & vbCr)
+                                            Escribir(Control(Of TextBox)(f, "txtBuscar"), "CON HISTORIAL" & vbCr)
                                             ClicCelda(g, 0, Columna(g, "btnHistory"))
                                             f.Close()
                                         End Sub)
@@ -300,9 +300,9 @@ Public Class CatalogTests
     ' A category with subcategories, or a subcategory with products, is not deleted.
     <Fact>
     Public Sub BorrarCategoriaOSubcategoriaEnUsoSeRechaza()
-        Dim cat = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA R1 EN USO', 'TRA'); SELECT SCOPE_IDENTITY()"))
-        Dim subcat = CInt(Valor("INSERT INTO Producto_SubCategorias (Nombre, Descripcion, id_categoriaProducto, ClaveCompras) VALUES ('SUBCATEGORIA R1 EN USO', ' ', @p0, 'TRA-101-00000'); SELECT SCOPE_IDENTITY()", cat))
-        Valor("INSERT INTO productos (prod_codigo, prod_nombre, id_categoriaProducto, id_SubCategoria) VALUES ('TRA-101-00001', 'PRODUCTO R1', @p0, @p1)", cat, subcat)
+        Dim cat = CInt(Valor("INSERT INTO Producto_Categorias (Nombre, Descripcion) VALUES ('CATEGORIA EN USO', 'TRA'); SELECT SCOPE_IDENTITY()"))
+        Dim subcat = CInt(Valor("INSERT INTO Producto_SubCategorias (Nombre, Descripcion, id_categoriaProducto, ClaveCompras) VALUES ('SUBCATEGORIA EN USO', ' ', @p0, 'TRA-101-00000'); SELECT SCOPE_IDENTITY()", cat))
+        Valor("INSERT INTO productos (prod_codigo, prod_nombre, id_categoriaProducto, id_SubCategoria) VALUES ('TRA-101-00001', 'PRODUCTO DE LA SUBCATEGORIA', @p0, @p1)", cat, subcat)
         Dim avisos As New List(Of String)
         Using m = Principal(Of frmPanelAdministrador)("admin")
             For Each paso In {"btnCategorias", "btnSubCategorias"}
@@ -313,10 +313,10 @@ Public Class CatalogTests
                                    f.Close()
                                End Sub
                 If paso = "btnCategorias" Then
-                    Luego(Of frmCategorias)(Sub(f) eliminar(f, "CATEGORIA R1 EN USO "))
+                    Luego(Of frmCategorias)(Sub(f) eliminar(f, "CATEGORIA EN USO "))
                     Responder("Yes", "eliminar esta categoría")
                 Else
-                    Luego(Of FrmSubCategorias)(Sub(f) eliminar(f, "SUBCATEGORIA R1 EN USO "))
+                    Luego(Of FrmSubCategorias)(Sub(f) eliminar(f, "SUBCATEGORIA EN USO "))
                     Responder("Yes", "eliminar esta subcategoría")
                 End If
                 Ejecutar(Sub() Clic(m, paso))
@@ -332,8 +332,8 @@ Public Class CatalogTests
     ' first replaced in its requisitions through frmChangeProduct, then disabled.
     <Fact>
     Public Sub EliminarEnVerificacionDeshabilitaOReemplaza()
-        Dim libre = Producto("PRODUCTO R2 SIN USO", "", True)
-        Dim usado = Producto("PRODUCTO R2 EN USO", "", True)
+        Dim libre = Producto("PRODUCTO SIN USO", "", True)
+        Dim usado = Producto("PRODUCTO EN USO", "", True)
         Dim detalle = CInt(Valor("INSERT INTO requisicion (id_usuario, status_requi, terminado) VALUES (4, 1, 1); INSERT INTO requisicion_detalle (id_requi, producto, cantidad, id_segmentoNegocio) VALUES (SCOPE_IDENTITY(), @p0, 2, 17); SELECT SCOPE_IDENTITY()", usado))
         Using m = Principal(Of frmMainValida)("compras")
             Luego(Of frmVerficarProductos)(Sub(f)
