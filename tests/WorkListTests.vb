@@ -22,7 +22,7 @@ Public Class WorkListTests
     <Fact>
     Public Sub PurchasingGridListsEveryLine()
         Dim requi As Integer
-        Dim vieja = Linea(3, "PRUEBA J4", requi)
+        Dim vieja = Linea(3, "PRUEBA LINEA VIEJA", requi)
         Dim folio As Integer
         Using m = Principal(Of frmMainAlmacen)("almacen")
             Cuando(Of frmNuevaRequisicion)(Sub(f)
@@ -55,14 +55,14 @@ Public Class WorkListTests
     <Fact>
     Public Sub LineClickShowsPurchaseAndWarehouseData()
         Dim requi As Integer
-        Dim detalle = Linea(5, "PRUEBA J5", requi)
+        Dim detalle = Linea(5, "PRUEBA DETALLE", requi)
         Using m = Principal(Of frmMainAlmacen)("almacen")
             Dim g = Control(Of DataGridView)(m, "dgvPartidas")
             Assert.False(Control(Of CheckBox)(m, "CheckBoxTransito").Checked)
             Ejecutar(Sub() ClicCelda(g, Ids(g).IndexOf(detalle), g.Columns("Estatus").Index))
             Assert.Equal({detalle}, Ids(Control(Of DataGridView)(m, "dgvListas")))
             Assert.Equal({detalle}, Ids(Control(Of DataGridView)(m, "dgvAlmacen")))
-            Assert.Equal("PRUEBA LISTA, Motivo: PRUEBA J5.", Control(Of Label)(m, "lblObservacion").Text)
+            Assert.Equal("PRUEBA LISTA, Motivo: PRUEBA DETALLE.", Control(Of Label)(m, "lblObservacion").Text)
         End Using
     End Sub
 
@@ -70,7 +70,7 @@ Public Class WorkListTests
     <Fact>
     Public Sub PurchasingLineClickWithoutNotesShowsItsData()
         Dim requi As Integer
-        Dim detalle = Linea(5, "PRUEBA J5 SIN NOTAS", requi)
+        Dim detalle = Linea(5, "PRUEBA DETALLE SIN NOTAS", requi)
         Valor("UPDATE requisicion_detalle SET Descripcion = NULL, RevisionCommentary = NULL WHERE id_detalle = @p0", detalle)
         Using m = Principal(Of frmMainValida)("compras")
             Dim g = Control(Of DataGridView)(m, "dgvPartidas")
@@ -84,7 +84,7 @@ Public Class WorkListTests
     <Fact>
     Public Sub ExportWritesTheListedLines()
         Dim requi As Integer
-        Dim detalle = Linea(3, "PRUEBA J6 EXPORTAR", requi)
+        Dim detalle = Linea(3, "PRUEBA EXPORTAR", requi)
         Dim desde = Date.Now.AddSeconds(-1)
         Using m = Principal(Of frmMainValida)("compras")
             Dim buscar = Control(Of TextBox)(m, "txtBuscar")
@@ -97,7 +97,7 @@ Public Class WorkListTests
         Using wb As New XLWorkbook(libro.FullName)
             Dim celdas = wb.Worksheet(1).CellsUsed().Select(Function(c) c.GetString()).ToList()
             Assert.Contains(requi & "-" & detalle, celdas)
-            Assert.Contains("PRUEBA J6 EXPORTAR", celdas)
+            Assert.Contains("PRUEBA EXPORTAR", celdas)
             Assert.Contains("Cantidad Faltante", celdas)
         End Using
     End Sub
