@@ -251,8 +251,8 @@ Public Class RequisitionTests
     ' "Imprimir" by a requester who has stored no signature yet: the PDF is still written.
     <Fact>
     Public Sub PrintWithoutSignatureWritesPdf()
-        Dim usuario = CInt(Valor("INSERT INTO Usuarios (nombre_usuario, [contraseña_usuario], nombre_completo, correo, IdTipoUsuario, id_departamento, id_unidadNegocio) VALUES ('almacen14', '1234', 'ALMACEN SIN FIRMA', 'almacen14@empresa.example', 4, 33, 1); SELECT SCOPE_IDENTITY()"))
-        Assert.Single(Imprimir("almacen14", Requisicion(usuario)))
+        Dim usuario = CInt(Valor("INSERT INTO Usuarios (nombre_usuario, [contraseña_usuario], nombre_completo, correo, IdTipoUsuario, id_departamento, id_unidadNegocio) VALUES ('almacensinfirma', '1234', 'ALMACEN SIN FIRMA', 'almacensinfirma@empresa.example', 4, 33, 1); SELECT SCOPE_IDENTITY()"))
+        Assert.Single(Imprimir("almacensinfirma", Requisicion(usuario)))
     End Sub
 
     ' almacen's Cambiar Firma: the drawn signature is stored as a PNG and named in USUARIOS.firma_usuario.
