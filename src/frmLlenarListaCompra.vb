@@ -912,12 +912,12 @@ Public Class frmLlenarListaCompra
         Try
             Dim TotalPartida As Double = 0
             Dim Total As Double = 0
-            Dim precio_unitario As Double = 0
+            Dim cantidad As Double = 0
             For Each dr As DataGridViewRow In DgvDetalle.Rows
-                precio_unitario = DgvDetalle.Item(1, dr.Index).Value
+                cantidad = DgvDetalle.Item(1, dr.Index).Value
                 ' The line total is quantity (column 1) times unit price (column 5). For example,
                 ' 4 × 12.5 = 50, shown as "50".
-                TotalPartida = DgvDetalle.Item(5, dr.Index).Value * precio_unitario
+                TotalPartida = DgvDetalle.Item(5, dr.Index).Value * cantidad
                 DgvDetalle.Item(6, dr.Index).Value = Format(TotalPartida, "###,###,###.##")
 
                 Total = Total + TotalPartida
@@ -1405,11 +1405,11 @@ Public Class frmLlenarListaCompra
         If e.ColumnIndex = 6 Then Exit Sub
         Dim TotalPartida As Double = 0.0
         Dim Total As Double = 0.0
-        Dim precio_unitario As Double = 0.0
+        Dim cantidad As Double = 0.0
 
         For Each dr As DataGridViewRow In DgvDetalle.Rows
-            precio_unitario = DgvDetalle.Item(1, dr.Index).Value
-            TotalPartida = DgvDetalle.Item(5, dr.Index).Value * precio_unitario
+            cantidad = DgvDetalle.Item(1, dr.Index).Value
+            TotalPartida = DgvDetalle.Item(5, dr.Index).Value * cantidad
             DgvDetalle.Item(6, dr.Index).Value = Format(TotalPartida, "###,###,###.##")
             Total = Total + TotalPartida
         Next
