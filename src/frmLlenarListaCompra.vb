@@ -245,7 +245,7 @@ Public Class frmLlenarListaCompra
             Dim fechamodificacion As Date
             Dim idproveedor As Integer = 0
             Dim proveedor As String = ""
-            Dim html As String = ""
+            Dim Descripcionproducto As String = ""
             Dim fechaentregacotizada As Date
             Dim fechainsert As Date
 
@@ -275,7 +275,7 @@ Public Class frmLlenarListaCompra
                 End If
                 ' Descripcion is assigned straight to a String. A NULL in that column raises an
                 ' exception, and the Catch below stops loading the remaining lines.
-                html = reader.Item(8)
+                Descripcionproducto = reader.Item(8)
                 ' Price and total start at zero for every line. A freshly loaded list therefore
                 ' shows no prices, and the running importe stays 0 until the buyer types them.
                 precio_unitario = 0
@@ -295,7 +295,7 @@ Public Class frmLlenarListaCompra
 
                 ' Row values must follow the column order built in formato_DgvDetalle. Index 5 is
                 ' the editable price and index 8 is the delivery date.
-                DgvDetalle.Rows.Add(ID_DETALLE, cantidad, producto, unidad, producto_foto, precio_unitario, total, ID_PRODUCTO, fechaentregaproducto.ToShortDateString(), html)
+                DgvDetalle.Rows.Add(ID_DETALLE, cantidad, producto, unidad, producto_foto, precio_unitario, total, ID_PRODUCTO, fechaentregaproducto.ToShortDateString(), Descripcionproducto)
 
 
                 importe = importe + total
@@ -617,7 +617,7 @@ Public Class frmLlenarListaCompra
             Dim tipoMoneda As Integer = 0
             Dim importemx As Double = 0
             Dim fechaEntregaPartida As Date
-            Dim fechaentregacotizada As String = ""
+            Dim Descripcionproducto As String = ""
 
             ' A check cell that was never set holds Nothing, which converts to False here.
             For Each dr As DataGridViewRow In dgv_Archivos.Rows
@@ -661,7 +661,7 @@ Public Class frmLlenarListaCompra
                     precio_unitario = reader2.Item(1)
                     importe = reader2.Item(2)
                     fechaEntregaPartida = reader2.Item(3)
-                    fechaentregacotizada = reader2.Item(4)
+                    Descripcionproducto = reader2.Item(4)
                     ' The rate comes from the id_tipoCambio stored with the quotation when it was
                     ' inserted, not from the latest rate. With moneda 2 and a stored rate of 20, a
                     ' line importe of 50 becomes 1000. With moneda 1 it stays 50.
@@ -692,7 +692,7 @@ Public Class frmLlenarListaCompra
                     ' default date text before it is sent. Only the date and the time digits reach
                     ' the server.
                     comando3.Parameters.AddWithValue("@FechaEntrega", fechaEntregaPartida.ToString().Replace(" a. m.", "").Replace(" p. m.", ""))
-                    comando3.Parameters.AddWithValue("@Descripcion", fechaentregacotizada)
+                    comando3.Parameters.AddWithValue("@Descripcion", Descripcionproducto)
                     comando3.Parameters.AddWithValue("@IdDetalle", id_detalle)
                     comando3.ExecuteNonQuery()
                 Loop
@@ -790,7 +790,7 @@ Public Class frmLlenarListaCompra
             Dim cotizacion As Date
             Dim id_archivo As Integer = 0
             Dim importemx As Double = 0.0
-            Dim fechaentregacotizada As String = ""
+            Dim Descripcionproducto As String = ""
 
             If txtImporte.Text = "" Then
                 MsgBox("AGREGAR DATOS NECESARIOS")
@@ -863,7 +863,7 @@ Public Class frmLlenarListaCompra
                     id_detalle = DgvDetalle.Item(0, dr.Index).Value
                     fecha_entrega = DgvDetalle.Item(8, dr.Index).Value
                     fecha_entrega = DgvDetalle.Item(8, dr.Index).Value
-                    fechaentregacotizada = DgvDetalle.Item(9, dr.Index).Value
+                    Descripcionproducto = DgvDetalle.Item(9, dr.Index).Value
 
 
                     ' One cotizacion_detalle row is written per grid line, linking the line's
@@ -877,7 +877,7 @@ Public Class frmLlenarListaCompra
                         comando.Parameters.AddWithValue("@importe_temporal", importe)
                         comando.Parameters.AddWithValue("@id_detalle", id_detalle)
                         comando.Parameters.AddWithValue("@fechaEntrega", fecha_entrega.ToString("dd/MM/yyyy HH:mm:ss"))
-                        comando.Parameters.AddWithValue("@descripcion", fechaentregacotizada)
+                        comando.Parameters.AddWithValue("@descripcion", Descripcionproducto)
 
                         comando.ExecuteNonQuery()
                     End Using
