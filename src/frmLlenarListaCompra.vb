@@ -299,12 +299,11 @@ Public Class frmLlenarListaCompra
 
 
                 importe = importe + total
-                Dim selectedIndex As Integer = 0
+                Dim idProveedorSeleccionado As Integer = 0
 
-                ' selectedIndex holds the supplier ID from SelectedValue, not a list position. It
-                ' is set only while "Precios proveedor seleccionado" is checked.
+                ' The supplier ID is taken only while "Precios proveedor seleccionado" is checked.
                 If cbProveedores.SelectedValue IsNot Nothing And rdBtnProviderPrices.Checked Then
-                    selectedIndex = Convert.ToInt32(cbProveedores.SelectedValue)
+                    idProveedorSeleccionado = Convert.ToInt32(cbProveedores.SelectedValue)
                 End If
 
                 ' Keeps only the newest price for each product and supplier. ROW_NUMBER restarts
@@ -338,7 +337,7 @@ Public Class frmLlenarListaCompra
                 ' The supplier filter is added only when a supplier ID above zero was taken from
                 ' cbProveedores. Otherwise the latest price from every supplier is listed for the
                 ' product.
-                If selectedIndex > 0 Then
+                If idProveedorSeleccionado > 0 Then
                     query += " AND id_proveedor = @ProviderId"
                 End If
 
@@ -350,8 +349,8 @@ Public Class frmLlenarListaCompra
                 Dim Command As New SqlCommand(query, conexion)
                 Command.Parameters.AddWithValue("@IIDProducto", ID_PRODUCTO)
 
-                If selectedIndex > 0 Then
-                    Command.Parameters.AddWithValue("@ProviderId", selectedIndex)
+                If idProveedorSeleccionado > 0 Then
+                    Command.Parameters.AddWithValue("@ProviderId", idProveedorSeleccionado)
                 End If
 
 
