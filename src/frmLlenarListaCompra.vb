@@ -151,8 +151,8 @@ Public Class frmLlenarListaCompra
         Dim importe As Double = 0
         Dim fecha_entrega As Date
         Dim ruta_archivo As String = ""
-        Dim conversionMoneda As Integer = 0
-        Dim id_moneda As Integer = 0
+        Dim idMoneda As Integer = 0
+        Dim tipo_archivo As Integer = 0
         Dim nombre_moneda As String = ""
 
 
@@ -172,7 +172,7 @@ Public Class frmLlenarListaCompra
             ' BOpcPrincipal is a form field, so after loading it holds the flag of the last row
             ' read.
             BOpcPrincipal = reader.Item(7)
-            conversionMoneda = reader.Item(8)
+            idMoneda = reader.Item(8)
             Dim comando2 As New SqlCommand("select ProviderName from [BD_RenveMex].[dbo].[UTIL_Provider] where Provider_Id= @IdProveedor", conexion)
             comando2.Parameters.AddWithValue("@IdProveedor", idProveedor)
             Dim reader2 As SqlDataReader = comando2.ExecuteReader
@@ -185,12 +185,12 @@ Public Class frmLlenarListaCompra
             comando3.Parameters.AddWithValue("@IdTipoArchivo", idTipoArchivo)
             Dim reader3 As SqlDataReader = comando3.ExecuteReader
             If reader3.Read Then
-                id_moneda = reader3.Item(0)
+                tipo_archivo = reader3.Item(0)
             End If
             reader3.Close()
 
             Dim comando4 As New SqlCommand("select simbologia from Moneda where id_moneda=@IdMoneda", conexion)
-            comando4.Parameters.AddWithValue("@IdMoneda", conversionMoneda)
+            comando4.Parameters.AddWithValue("@IdMoneda", idMoneda)
             Dim reader4 As SqlDataReader = comando4.ExecuteReader
             If reader4.Read Then
                 nombre_moneda = reader4.Item(0)
@@ -199,7 +199,7 @@ Public Class frmLlenarListaCompra
 
             ' The "###,###.##" format shows 1234.5 as "1,234.5" and 0 as an empty string, so a
             ' zero importe appears as "$ ".
-            dgv_Archivos.Rows.Add(ids, id_moneda, nombre_archivo, proveedor, "$ " & Format(importe, "###,###.##"), nombre_moneda, fecha_entrega.ToString("dd/MM/yyyy HH:mm:ss"), ruta_archivo, BOpcPrincipal)
+            dgv_Archivos.Rows.Add(ids, tipo_archivo, nombre_archivo, proveedor, "$ " & Format(importe, "###,###.##"), nombre_moneda, fecha_entrega.ToString("dd/MM/yyyy HH:mm:ss"), ruta_archivo, BOpcPrincipal)
 
         Loop
         reader.Close()
