@@ -210,12 +210,12 @@ Public Class frmLlenarListaCompra
         Try
             Dim query As String = "SELECT id_tipoArchivo, tipo_Archivo FROM TipoArchivo"
             Dim adapter As New SqlDataAdapter(query, conexion)
-            Dim tblEstadoRequi As New DataTable("Documentos")
+            Dim tblDocumentos As New DataTable("Documentos")
 
-            adapter.Fill(tblEstadoRequi)
+            adapter.Fill(tblDocumentos)
 
             With cmbTipoDocumento
-                .DataSource = tblEstadoRequi
+                .DataSource = tblDocumentos
                 .DisplayMember = "tipo_Archivo"
                 .ValueMember = "id_TipoArchivo"
             End With
