@@ -552,7 +552,7 @@ Public Class frmLlenarListaCompra
 
                 ' Millisecond is 0 to 999, so the mask leaves it unchanged. With idRequi 120,
                 ' usuarioID 7 and millisecond 345, the name is "COT120-7345.pdf".
-                Dim randomNumber As Integer = CInt(DateTime.Now.Millisecond) And Int32.MaxValue
+                Dim randomNumber As Integer = DateTime.Now.Millisecond And Int32.MaxValue
 
                 SnombreFinal = "COT" & idRequi & "-" & usuarioID & randomNumber & SExtensionFinal
                 SRutaFinal = SRuta & SnombreFinal
