@@ -450,7 +450,7 @@ Public Class frmRequiRevisionS
             ' The comparison ignores case, so a file ending in .PDF is accepted, as the dialog
             ' lists it.
             If String.Equals(extension, ".pdf", StringComparison.OrdinalIgnoreCase) Then
-                Dim random As Integer = CType(DateTime.Now.Millisecond, Integer) 'numero random
+                Dim random As Integer = DateTime.Now.Millisecond 'numero random
                 ' The name follows the pattern date_idRequi_usuarioID_millisecond.pdf. For
                 ' example, idRequi 120, usuarioID 7 and millisecond 483 give
                 ' "<ddMMyy>_120_7_483.pdf". The millisecond part (0–999) is the only thing that
