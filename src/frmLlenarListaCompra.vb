@@ -17,9 +17,7 @@ Public Class frmLlenarListaCompra
         Dim pattern As String = "[^\d]"
         Dim replacement As String = ""
         Dim regex As New Regex(pattern)
-        Dim Resultado As String = regex.Replace(input, replacement)
-
-        Return Resultado
+        Return regex.Replace(input, replacement)
 
     End Function
 
