@@ -407,20 +407,20 @@ Public Class frmVerficarProductos
         Dim Id As Object = dgvDetalle1.CurrentRow.Cells(0).Value
         Dim Cmd As SqlClient.SqlCommand
 
-        ' Any requisicion_detalle row referencing the product sets aJSON. It stays Nothing only
-        ' when no requisition uses the item.
+        ' Any requisicion_detalle row referencing the product sets productoUsado. It stays Nothing
+        ' only when no requisition uses the item.
         Cmd = New SqlClient.SqlCommand("SELECT producto FROM requisicion_detalle WHERE producto= @producto", conexion)
         Cmd.Parameters.AddWithValue("@producto", If(Id, String.Empty))
         Dim Reader As SqlClient.SqlDataReader
         Reader = Cmd.ExecuteReader()
-        Dim aJSON As Int32?
+        Dim productoUsado As Int32?
         Do While Reader.Read
-            aJSON = Reader(0)
+            productoUsado = Reader(0)
         Loop
 
         ' Unused items are disabled directly. Items already in requisitions go to frmChangeProduct
         ' so they can be replaced first.
-        If aJSON Is Nothing Then
+        If productoUsado Is Nothing Then
             ' Sent before the UPDATE and LoadData for the same reason: the mail reads the current
             ' row.
             enviarCorreo(1)
