@@ -579,10 +579,9 @@ Public Class frmVerficarProductos
     ''' CellClick, LoadData or cmbCategories rewrites txtCodigo with a generated code.
     ''' </summary>
     Private Sub cboSubCategoria_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboSubCategoria.SelectedIndexChanged
-        ' Despite its name, categoriaId holds the subcategory id here.
-        Dim categoriaId = cboSubCategoria.SelectedItem("id_ProductoSubCategoria")
+        Dim subCategoriaId = cboSubCategoria.SelectedItem("id_ProductoSubCategoria")
 
-        If categoriaId Is Nothing Then
+        If subCategoriaId Is Nothing Then
             Exit Sub
         End If
 
@@ -592,7 +591,7 @@ Public Class frmVerficarProductos
         Dim querylen As String = "SELECT FORMAT(COUNT(*) + 1, '00000') FROM Productos WHERE id_SubCategoria=@id_SubCategoria"
 
         Using cmd As New SqlCommand(querylen, conexion)
-            cmd.Parameters.AddWithValue("@id_SubCategoria", categoriaId)
+            cmd.Parameters.AddWithValue("@id_SubCategoria", subCategoriaId)
             Dim resultado As Object = cmd.ExecuteScalar()
 
             ' Verificar si el resultado es DBNull antes de asignarlo a la variable cantidadProductos
@@ -605,7 +604,7 @@ Public Class frmVerficarProductos
         Dim querylenProductoCategoria As String = "SELECT ClaveCompras FROM Producto_SubCategorias WHERE id_ProductoSubCategoria=@id_ProductoSubCategoria"
 
         Using cmd As New SqlCommand(querylenProductoCategoria, conexion)
-            cmd.Parameters.AddWithValue("@id_ProductoSubCategoria", categoriaId)
+            cmd.Parameters.AddWithValue("@id_ProductoSubCategoria", subCategoriaId)
             Dim resultado As Object = cmd.ExecuteScalar()
 
             ' Verificar si el resultado es DBNull antes de asignarlo a la variable cantidadProductosDos
