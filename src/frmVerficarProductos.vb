@@ -600,22 +600,22 @@ Public Class frmVerficarProductos
             End If
         End Using
 
-        Dim cantidadProductosDos As String = ""
+        Dim claveCompras As String = ""
         Dim querylenProductoCategoria As String = "SELECT ClaveCompras FROM Producto_SubCategorias WHERE id_ProductoSubCategoria=@id_ProductoSubCategoria"
 
         Using cmd As New SqlCommand(querylenProductoCategoria, conexion)
             cmd.Parameters.AddWithValue("@id_ProductoSubCategoria", subCategoriaId)
             Dim resultado As Object = cmd.ExecuteScalar()
 
-            ' Verificar si el resultado es DBNull antes de asignarlo a la variable cantidadProductosDos
+            ' Verificar si el resultado es DBNull antes de asignarlo a la variable claveCompras
             If Not IsDBNull(resultado) Then
-                cantidadProductosDos = CStr(resultado)
+                claveCompras = CStr(resultado)
             End If
         End Using
 
         ' The subcategory's ClaveCompras acts as a template whose "00000" is replaced by the next
         ' sequence number. For example, "FER-00000" with 41 products becomes "FER-00042". A key
         ' without "00000" is copied unchanged, and a NULL key leaves txtCodigo empty.
-        txtCodigo.Text = cantidadProductosDos.Replace("00000", cantidadProductos)
+        txtCodigo.Text = claveCompras.Replace("00000", cantidadProductos)
     End Sub
 End Class
