@@ -375,7 +375,7 @@ Public Class frmSynContpaq
             If Not Succes Then
                 MessageBox.Show(ResultadoConexion)
             ElseIf dgvOrdenMaterial.SelectedRows.Count > 0 Then
-                Dim ModuloError = New StringBuilder()
+                Dim SqlListasSincronizadas = New StringBuilder()
                 For Each row As DataGridViewRow In dgvOrdenMaterial.Rows
                     If Not row.IsNewRow Then
                         Dim Id_ListaCompra = row.Cells("id_ListaCompra").Value.ToString
@@ -397,7 +397,7 @@ Public Class frmSynContpaq
                                     ' List-level updates are gathered and run as one batch after
                                     ' the loop, while line flags are written right away for each
                                     ' order. CInt keeps the interpolated value to digits.
-                                    ModuloError.AppendLine($"UPDATE ListaCompra SET IsCompraSyncContpaq = 1 WHERE id_ListaCompra = {CInt(Id_ListaCompra)};")
+                                    SqlListasSincronizadas.AppendLine($"UPDATE ListaCompra SET IsCompraSyncContpaq = 1 WHERE id_ListaCompra = {CInt(Id_ListaCompra)};")
                                 End If
                             Else
                                 Errores += ResultadoMovimiento
@@ -408,7 +408,7 @@ Public Class frmSynContpaq
                     End If
                 Next
 
-                Dim Query = ModuloError.ToString
+                Dim Query = SqlListasSincronizadas.ToString
 
                 'Verificamos si se sincronizaron todos los movimientos
                 If Not String.IsNullOrEmpty(Query) Then
