@@ -683,7 +683,6 @@ Public Class frmSynContpaq
     Private Function IsListaCompleted(idListaCompra As Integer)
         Dim TotalMovimientos As Integer = 0
         Dim MovimientosCapturados As Integer = 0
-        Dim Flag As Boolean = False
 
         Using sql As New SqlClient.SqlCommand("SELECT COUNT(*) FROM requisicion_detalle WHERE id_ListaCompra = @id", conexion)
             sql.Parameters.AddWithValue("@id", idListaCompra)
@@ -695,8 +694,7 @@ Public Class frmSynContpaq
             MovimientosCapturados = Convert.ToInt32(sql.ExecuteScalar())
         End Using
 
-        Flag = (TotalMovimientos > 0 AndAlso TotalMovimientos = MovimientosCapturados)
-        Return Flag
+        Return TotalMovimientos > 0 AndAlso TotalMovimientos = MovimientosCapturados
 
     End Function
 
