@@ -1336,14 +1336,13 @@ Public Class frmRequiRevisionS
 
     ''' <summary>
     ''' Opens frmChangeSegmento for the whole folio and passes the segment name text from column 5
-    ''' of the first row. The local variable shadows the form field of the same name, so the field
-    ''' is not changed. At least one row is needed, and on OK the grid rows are cleared and
+    ''' of the first row. At least one row is needed, and on OK the grid rows are cleared and
     ''' reloaded.
     ''' </summary>
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
-        Dim idSegmentoNegocioSelected As String = dgv_Detalle.Rows(0).Cells(5).Value
+        Dim nombreSegmento As String = dgv_Detalle.Rows(0).Cells(5).Value
         Dim requiIDSelected = lblFolio.Text
-        Dim changeSegmento As New frmChangeSegmento(requiIDSelected, idSegmentoNegocioSelected)
+        Dim changeSegmento As New frmChangeSegmento(requiIDSelected, nombreSegmento)
         Dim result = changeSegmento.ShowDialog()
         If result = DialogResult.OK Then
 
