@@ -203,11 +203,11 @@ Public Class frmRequisicionMaterialEmpaque
     Private Sub cargar_cbMoneda()
         Try
             Dim sqlselect As String = "SELECT * FROM moneda"
-            Dim personasSQLdataAdapter As New SqlDataAdapter(sqlselect, conexion)
-            Dim datatablePersonas As New DataTable("moneda")
-            personasSQLdataAdapter.Fill(datatablePersonas)
+            Dim adaptador As New SqlDataAdapter(sqlselect, conexion)
+            Dim tabla As New DataTable("moneda")
+            adaptador.Fill(tabla)
             With cbTipoMoneda
-                .DataSource = datatablePersonas
+                .DataSource = tabla
                 .ValueMember = "id_moneda"
                 .DisplayMember = "nombre_moneda"
             End With
@@ -218,11 +218,11 @@ Public Class frmRequisicionMaterialEmpaque
     Private Sub cargar_cbUnidades()
         Try
             Dim sqlselect As String = "SELECT * FROM [Unidades]"
-            Dim personasSQLdataAdapter As New SqlDataAdapter(sqlselect, conexion)
-            Dim datatablePersonas As New DataTable("unidades")
-            personasSQLdataAdapter.Fill(datatablePersonas)
+            Dim adaptador As New SqlDataAdapter(sqlselect, conexion)
+            Dim tabla As New DataTable("unidades")
+            adaptador.Fill(tabla)
             With cboUnidadMedida
-                .DataSource = datatablePersonas
+                .DataSource = tabla
                 .ValueMember = "id_unidad"
                 .DisplayMember = "unidad_tipo"
             End With
@@ -239,11 +239,11 @@ Public Class frmRequisicionMaterialEmpaque
         If unidadNegocioUsuario <> 1 Then
             sqlselect = String.Format("SELECT * FROM unidadNegocio WHERE id_unidadNegocio = {0}", unidadNegocioUsuario)
         End If
-        Dim personasSQLdataAdapter As New SqlDataAdapter(sqlselect, conexion)
-        Dim datatablePersonas As New DataTable("UnidadNegocio")
-        personasSQLdataAdapter.Fill(datatablePersonas)
+        Dim adaptador As New SqlDataAdapter(sqlselect, conexion)
+        Dim tabla As New DataTable("UnidadNegocio")
+        adaptador.Fill(tabla)
         With cbUnidadNegocio
-            .DataSource = datatablePersonas
+            .DataSource = tabla
             .ValueMember = "id_unidadNegocio"
             .DisplayMember = "nombre_unidadNegocio"
         End With
@@ -273,13 +273,13 @@ Public Class frmRequisicionMaterialEmpaque
                 unidadNegocioCommand = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio"
             End If
 
-            Dim personasSQLdataAdapter As New SqlDataAdapter(unidadNegocioCommand, conexion)
-            personasSQLdataAdapter.SelectCommand.Parameters.AddWithValue("@idUnidadNegocio", unidadID)
-            Dim datatablePersonas As New DataTable("Departmento")
-            personasSQLdataAdapter.Fill(datatablePersonas)
-            datatablePersonas.Columns.Add("DisplayColumn", GetType(String), "segmento_Negocio + ' - ' + nombre_departamento")
+            Dim adaptador As New SqlDataAdapter(unidadNegocioCommand, conexion)
+            adaptador.SelectCommand.Parameters.AddWithValue("@idUnidadNegocio", unidadID)
+            Dim tabla As New DataTable("Departmento")
+            adaptador.Fill(tabla)
+            tabla.Columns.Add("DisplayColumn", GetType(String), "segmento_Negocio + ' - ' + nombre_departamento")
             With cbSegmentoNegocio
-                .DataSource = datatablePersonas
+                .DataSource = tabla
                 .ValueMember = "id_departamento"
                 .DisplayMember = "DisplayColumn"
             End With
@@ -396,13 +396,13 @@ Public Class frmRequisicionMaterialEmpaque
             unidadNegocioCommand = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio"
         End If
 
-        Dim personasSQLdataAdapter As New SqlDataAdapter(unidadNegocioCommand, conexion)
-        personasSQLdataAdapter.SelectCommand.Parameters.AddWithValue("@idUnidadNegocio", unidadID)
-        Dim datatablePersonas As New DataTable("Departmento")
-        personasSQLdataAdapter.Fill(datatablePersonas)
-        datatablePersonas.Columns.Add("DisplayColumn", GetType(String), "segmento_Negocio + ' - ' + nombre_departamento")
+        Dim adaptador As New SqlDataAdapter(unidadNegocioCommand, conexion)
+        adaptador.SelectCommand.Parameters.AddWithValue("@idUnidadNegocio", unidadID)
+        Dim tabla As New DataTable("Departmento")
+        adaptador.Fill(tabla)
+        tabla.Columns.Add("DisplayColumn", GetType(String), "segmento_Negocio + ' - ' + nombre_departamento")
         With cbSegmentoNegocio
-            .DataSource = datatablePersonas
+            .DataSource = tabla
             .ValueMember = "id_departamento"
             .DisplayMember = "DisplayColumn"
         End With
