@@ -258,22 +258,22 @@ Public Class frmRequisicionMaterialEmpaque
             Dim unidadID = cbUnidadNegocio.SelectedItem("id_unidadNegocio")
 
             ' Consultar si es auxiliar de compras
-            Dim spTodosDepartamentos As Integer
+            Dim idDepartamentoUsuario As Integer
             Dim queryEsAuxiliar As String = $"SELECT id_departamento FROM Usuarios WHERE id_usuario={usuarioID}"
             Using command As New SqlCommand(queryEsAuxiliar, conexion)
-                Dim jefeCompras = command.ExecuteScalar()
+                Dim resultado = command.ExecuteScalar()
                 ' When no user row exists, ExecuteScalar returns Nothing, which is not DBNull, and
                 ' CInt(Nothing) gives 0.
-                If Not IsDBNull(jefeCompras) Then
-                    spTodosDepartamentos = CInt(jefeCompras)
+                If Not IsDBNull(resultado) Then
+                    idDepartamentoUsuario = CInt(resultado)
                 End If
             End Using
-            Dim unidadNegocioCommand As String = ""
-            If spTodosDepartamentos = 8 Or spTodosDepartamentos = 33 Then
-                unidadNegocioCommand = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio"
+            Dim sqlDepartamentos As String = ""
+            If idDepartamentoUsuario = 8 Or idDepartamentoUsuario = 33 Then
+                sqlDepartamentos = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio"
             End If
 
-            Dim adaptador As New SqlDataAdapter(unidadNegocioCommand, conexion)
+            Dim adaptador As New SqlDataAdapter(sqlDepartamentos, conexion)
             adaptador.SelectCommand.Parameters.AddWithValue("@idUnidadNegocio", unidadID)
             Dim tabla As New DataTable("Departmento")
             adaptador.Fill(tabla)
@@ -383,20 +383,20 @@ Public Class frmRequisicionMaterialEmpaque
         Dim unidadID = cbUnidadNegocio.SelectedItem("id_unidadNegocio")
 
         ' Consultar si es auxiliar de compras
-        Dim spTodosDepartamentos As Integer
+        Dim idDepartamentoUsuario As Integer
         Dim queryEsAuxiliar As String = $"SELECT id_departamento FROM Usuarios WHERE id_usuario={usuarioID}"
         Using command As New SqlCommand(queryEsAuxiliar, conexion)
-            Dim jefeCompras = command.ExecuteScalar()
-            If Not IsDBNull(jefeCompras) Then
-                spTodosDepartamentos = CInt(jefeCompras)
+            Dim resultado = command.ExecuteScalar()
+            If Not IsDBNull(resultado) Then
+                idDepartamentoUsuario = CInt(resultado)
             End If
         End Using
-        Dim unidadNegocioCommand As String = ""
-        If spTodosDepartamentos = 8 Or spTodosDepartamentos = 33 Then
-            unidadNegocioCommand = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio"
+        Dim sqlDepartamentos As String = ""
+        If idDepartamentoUsuario = 8 Or idDepartamentoUsuario = 33 Then
+            sqlDepartamentos = "SELECT * FROM Departamento WHERE id_UnidadNegocio = @idUnidadNegocio"
         End If
 
-        Dim adaptador As New SqlDataAdapter(unidadNegocioCommand, conexion)
+        Dim adaptador As New SqlDataAdapter(sqlDepartamentos, conexion)
         adaptador.SelectCommand.Parameters.AddWithValue("@idUnidadNegocio", unidadID)
         Dim tabla As New DataTable("Departmento")
         adaptador.Fill(tabla)
