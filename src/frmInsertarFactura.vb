@@ -28,9 +28,9 @@ Public Class frmInsertarFactura
         Dim idListaCompra As Integer = 0
         Dim flag As Boolean = False
         Dim porcentaje As Double
-        Dim porcentaje2 As Double = 0
+        Dim sumCantidadRecibida As Double = 0
         Dim porcentaje3 As Double = 0
-        Dim sumPorcentaje As Double = 0
+        Dim sumCantidadRequerida As Double = 0
         Dim suma_Porcentaje As Double = 0
         Dim ponderacion As Double = 0
         Dim NFactura As String = txtNoFactura.Text
@@ -80,8 +80,8 @@ Public Class frmInsertarFactura
             ' The required quantities and received quantities of every detail row for this list
             ' are summed separately.
             While CantReadercmd.Read = True ' CONTINUAR MIENTRAS EXISTAN REGISTROS EN LA CONSULTA
-                sumPorcentaje += CantReadercmd(0) ' CANTIDAD REQUERIDA
-                porcentaje2 += CantReadercmd(1) 'CANTIDAD RECIBIDA
+                sumCantidadRequerida += CantReadercmd(0) ' CANTIDAD REQUERIDA
+                sumCantidadRecibida += CantReadercmd(1) 'CANTIDAD RECIBIDA
             End While
             CantReadercmd.Close()
 
@@ -100,8 +100,8 @@ Public Class frmInsertarFactura
             ' Received quantity is worth up to 90 points and the invoice is worth 10. For example,
             ' 7 received of 12 gives 630/12 = 52.5, and CInt rounds half to even, so this becomes
             ' 52 + 10 = 62. With no detail rows the divisor is 0, so only the invoice points count.
-            If sumPorcentaje <> 0 Then
-                porcentaje = CInt((porcentaje2 * 90) / sumPorcentaje) + porcentaje3
+            If sumCantidadRequerida <> 0 Then
+                porcentaje = CInt((sumCantidadRecibida * 90) / sumCantidadRequerida) + porcentaje3
             Else
                 porcentaje = porcentaje3
             End If
