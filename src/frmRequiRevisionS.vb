@@ -277,10 +277,10 @@ Public Class frmRequiRevisionS
         Dim newIdDetalle As Integer
         ' Written to status_partida: 1 for a normal insert, 3 while Modulo.isShoppingEditingRequi
         ' is set.
-        Dim recibidoEnFirmado As Integer = 1
+        Dim statusPartida As Integer = 1
 
         If isShoppingEditingRequi = True Then
-            recibidoEnFirmado = 3
+            statusPartida = 3
         End If
 
         Try
@@ -325,7 +325,7 @@ Public Class frmRequiRevisionS
                 cmd.Parameters.AddWithValue("@id_prioridad", cbPrioridad.SelectedValue)
 
                 'status_partida
-                cmd.Parameters.AddWithValue("@status_partida", recibidoEnFirmado)
+                cmd.Parameters.AddWithValue("@status_partida", statusPartida)
 
                 ' Ejecuta la consulta de inserción y recupera el último ID insertado
                 newIdDetalle = Convert.ToInt32(cmd.ExecuteScalar())
