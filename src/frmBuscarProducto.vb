@@ -305,11 +305,6 @@ Public Class frmBuscarProducto
     Private Sub GetProductos()
         _seeAll = chkTodos.Checked
 
-        Dim top As String = "TOP 50"
-        If _seeAll Then
-            top = ""
-        End If
-
         Dim checkedMaterial As Boolean = chkMaterialEmpaque.Checked
         Dim isChkMiscellaneousAgro As Boolean = chkMiscellaneousAgro.Checked
         Dim isChkMiscellaneousBrarotra As Boolean = chkMiscellaneousBrarotra.Checked
@@ -353,8 +348,6 @@ Public Class frmBuscarProducto
         ' Enter sends both text boxes together, so a name search also applies whatever is in the
         ' code box, and the reverse. If the query fails, the grid keeps its previous rows.
         If e.KeyChar = Chr(Keys.Enter) Then
-            Dim rutaGlobal As String = ConfigurationManager.AppSettings("FilePath")
-
             Dim db As New DbManager
             db.GerProductos(_seeAll, chkMaterialEmpaque.Checked, chkMiscellaneousAgro.Checked, chkMiscellaneousBrarotra.Checked, chkMiscellaneousEmpacadora.Checked, txtBuscarProducto.Text, txtCodigo.Text)
 
@@ -417,8 +410,6 @@ Public Class frmBuscarProducto
     ''' </summary>
     Private Sub txtCodigo_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtCodigo.KeyPress
         If e.KeyChar = Chr(Keys.Enter) Then
-            Dim rutaGlobal As String = ConfigurationManager.AppSettings("FilePath")
-
             Dim db As New DbManager
             db.GerProductos(_seeAll, chkMaterialEmpaque.Checked, chkMiscellaneousAgro.Checked, chkMiscellaneousBrarotra.Checked, chkMiscellaneousEmpacadora.Checked, txtBuscarProducto.Text, txtCodigo.Text)
 
