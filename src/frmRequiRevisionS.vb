@@ -436,7 +436,6 @@ Public Class frmRequiRevisionS
     ''' and records it in Archivos with the requisition id.
     ''' </summary>
     Private Sub insertar_Archivo()
-        Dim reporte As String
         Dim reportePath As String = ""
         ' Desplegar menu para buscar archivo a subir
         OpenFileDialog1.Title = "Seleccione archivo PDF"
@@ -457,8 +456,6 @@ Public Class frmRequiRevisionS
                 ' tells apart two uploads by the same user on the same day.
                 Dim reporteServidor As String = fechaActual & "_" & idRequi & "_" & usuarioID & "_" & random & ".pdf"
                 reportePath = "/Requisiciones/" & reporteServidor
-
-                Dim ftpServerPath = ConfigurationManager.AppSettings("FilePath")
 
                 Try
                     Dim ftpHelper = New FTP_Helper
