@@ -123,7 +123,7 @@ Public Class PDFRequi_Helper
             ' Create a table for the main header information
             Dim headerInfoTable As Table = New Table(UnitValue.CreatePercentArray(New Single() {1, 1})).UseAllAvailableWidth().SetMarginBottom(10)
 
-            ' Join segment ids from the dictionary
+            ' Join the requisition ids (the dictionary's keys)
             Dim concatenatedFoliosIds As String = String.Join(", ", segmentosIdRequi.Keys)
 
             ' Then, do the same for segments if needed
