@@ -333,7 +333,7 @@ Public Class DbManager
                                 _message = dataReader("SqlMessage").ToString
                                 ' Only the first row is read. A DBNull InsertedId is stored as -1,
                                 ' so callers can test for -1 rather than DBNull.
-                                _insertedId = If(IsDBNull(dataReader("InsertedId")), -1, Convert.ToInt32(dataReader("InsertedId"))) 'se añadio el if(paso 12)
+                                _insertedId = If(IsDBNull(dataReader("InsertedId")), -1, Convert.ToInt32(dataReader("InsertedId")))
                             End If
                         End Using
 
@@ -389,7 +389,7 @@ Public Class DbManager
                             If dataReader.Read Then
                                 _result = Convert.ToBoolean(dataReader("Result"))
                                 _message = dataReader("SqlMessage").ToString
-                                _insertedId = If(IsDBNull(dataReader("InsertedId")), -1, Convert.ToInt32(dataReader("InsertedId"))) 'se añadio el if(paso 12)
+                                _insertedId = If(IsDBNull(dataReader("InsertedId")), -1, Convert.ToInt32(dataReader("InsertedId")))
                             End If
                         End Using
 
@@ -437,7 +437,7 @@ Public Class DbManager
                             If dataReader.Read Then
                                 _result = Convert.ToBoolean(dataReader("Result"))
                                 _message = dataReader("SqlMessage").ToString
-                                _insertedId = If(IsDBNull(dataReader("InsertedId")), -1, Convert.ToInt32(dataReader("InsertedId"))) 'se añadio el if(paso 12)
+                                _insertedId = If(IsDBNull(dataReader("InsertedId")), -1, Convert.ToInt32(dataReader("InsertedId")))
                             End If
                         End Using
 
@@ -548,7 +548,7 @@ Public Class DbManager
                             If dataReader.Read Then
                                 _result = Convert.ToBoolean(dataReader("Result"))
                                 _message = dataReader("SqlMessage").ToString
-                                _insertedId = If(IsDBNull(dataReader("InsertedId")), -1, Convert.ToInt32(dataReader("InsertedId"))) 'se añadio el if(paso 12)
+                                _insertedId = If(IsDBNull(dataReader("InsertedId")), -1, Convert.ToInt32(dataReader("InsertedId")))
                             End If
                         End Using
 
@@ -860,7 +860,7 @@ Public Class DbManager
                             If dataReader.Read Then
                                 _result = Convert.ToBoolean(dataReader("Result"))
                                 _message = dataReader("SqlMessage").ToString
-                                _insertedId = If(IsDBNull(dataReader("InsertedId")), -1, Convert.ToInt32(dataReader("InsertedId"))) 'se añadio el if(paso 12)
+                                _insertedId = If(IsDBNull(dataReader("InsertedId")), -1, Convert.ToInt32(dataReader("InsertedId")))
                             End If
                         End Using
 
@@ -1347,7 +1347,7 @@ Public Class DbManager
                             If dataReader.Read Then
                                 _result = Convert.ToBoolean(dataReader("Result"))
                                 _message = dataReader("SqlMessage").ToString
-                                _insertedId = If(IsDBNull(dataReader("InsertedId")), -1, Convert.ToInt32(dataReader("InsertedId"))) 'se añadio el if(paso 12)
+                                _insertedId = If(IsDBNull(dataReader("InsertedId")), -1, Convert.ToInt32(dataReader("InsertedId")))
                             End If
                         End Using
 
