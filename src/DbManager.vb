@@ -910,9 +910,9 @@ Public Class DbManager
         ' Dates go to the procedure as text in year/day/month order, not as Date values. The
         ' procedure's conversion of these strings has to use the same order. In a custom format,
         ' "/" is replaced by the current culture's date separator, so the text depends on the
-        ' machine's culture. fechafinal holds the start date and fechanulo holds the end date.
-        Dim fechafinal As String = fechaInicio.ToString("yyyy/dd/MM")
-        Dim fechanulo As String = fechaFin.ToString("yyyy/dd/MM")
+        ' machine's culture.
+        Dim fechaInicio2 As String = fechaInicio.ToString("yyyy/dd/MM")
+        Dim fechaFin2 As String = fechaFin.ToString("yyyy/dd/MM")
 
         Using sqlConnection = OpenSqlConnection()
 
@@ -920,8 +920,8 @@ Public Class DbManager
 
                 Using sqlCommand = New SqlCommand("SHOP_GetRequisByDpt", sqlConnection)
                     sqlCommand.CommandType = CommandType.StoredProcedure
-                    sqlCommand.Parameters.AddWithValue("@fechaInicio", fechafinal)
-                    sqlCommand.Parameters.AddWithValue("@fechaFin", fechanulo)
+                    sqlCommand.Parameters.AddWithValue("@fechaInicio", fechaInicio2)
+                    sqlCommand.Parameters.AddWithValue("@fechaFin", fechaFin2)
                     ' A Nothing id_unidadNegocio sends no value, so the procedure sees the unit
                     ' filter as omitted.
                     sqlCommand.Parameters.AddWithValue("@id_unidadNegocio", id_unidadNegocio)
