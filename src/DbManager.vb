@@ -1419,9 +1419,7 @@ Public Class DbManager
                                     columnList.Add("AttemptedOn", sqlDataReader("AttemptedOn"))
 
 
-                                    Dim item As Dictionary(Of String, Object) = columnList
-
-                                    myListEmailFailed.Add(item)
+                                    myListEmailFailed.Add(columnList)
 
                                     ' The dictionary just added to the list is the same object as
                                     ' columnList, so a new one is needed for each row. Reusing it
