@@ -223,14 +223,14 @@ Public Class frmChangePartidaProduct
             Dim commando As New SqlCommand("select ID_PRODUCTO from PRODUCTOS where id_PRODUCTO= @id", conexion)
             commando.Parameters.AddWithValue("@id", idProducto)
 
-            Dim cmd As SqlDataReader = commando.ExecuteReader()
+            Dim dr As SqlDataReader = commando.ExecuteReader()
 
             Dim idEncontrado As Object = Nothing
-            If cmd.Read = True Then
-                idEncontrado = cmd(0)
+            If dr.Read = True Then
+                idEncontrado = dr(0)
             End If
             ' Frees the connection for the query in SelectedIndexChanged and for the save.
-            cmd.Close()
+            dr.Close()
             If idEncontrado IsNot Nothing Then
                 cboProducts.SelectedValue = idEncontrado
             End If
