@@ -279,9 +279,9 @@ Public Class frmEditarProducto
             ' photo should carry the new code.
             Dim codigoProducto As String = txtCodigo.Text
 
-            Dim SelectedFile As String = System.IO.Path.GetExtension(OpenFileDialog1.FileName)
+            Dim SelectedFileExtension As String = System.IO.Path.GetExtension(OpenFileDialog1.FileName)
             ' Only all-lowercase or all-uppercase extensions pass, so ".Jpg" is rejected.
-            If SelectedFile = ".jpg" Or SelectedFile = ".png" Or SelectedFile = ".jpeg" Or SelectedFile = ".JPG" Or SelectedFile = ".PNG" Or SelectedFile = ".JPEG" Then
+            If SelectedFileExtension = ".jpg" Or SelectedFileExtension = ".png" Or SelectedFileExtension = ".jpeg" Or SelectedFileExtension = ".JPG" Or SelectedFileExtension = ".PNG" Or SelectedFileExtension = ".JPEG" Then
                 ' Millisecond is 0–999, so the And leaves it unchanged. For example, code
                 ' "ABC-00042" at 317 ms gives "ABC-00042_317.jpg", always with a .jpg extension.
                 Dim numeroAleatorio As Integer = DateTime.Now.Millisecond And Integer.MaxValue
