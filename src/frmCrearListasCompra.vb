@@ -895,13 +895,13 @@ Public Class frmCrearListasCompra
                 Dim Scampo_CON As String = Sdepartamento
                 Dim SNumero_Serie As String = ""
 
-                Dim moneda As String
+                Dim unidadNegocioOC As String
                 Dim dbManager As New DbManager
 
                 ' Obtener un DataTable con los datos
                 Dim dataTable As DataTable = dbManager.GetOrdenCompra(IId_ListaCompra)
                 ' Rows(0) requires GetOrdenCompra to return at least one row for the list.
-                moneda = dataTable.Rows(0)("UNIDAD DE NEGOCIO").ToString()
+                unidadNegocioOC = dataTable.Rows(0)("UNIDAD DE NEGOCIO").ToString()
 
                 Dim numero As String
 
@@ -991,11 +991,11 @@ Public Class frmCrearListasCompra
                 DrVerCuerpoCompra.Close()
 
                 Mensaje4 += "</table>"
-                Dim moneda1 As String = $"COTIZACIÓN {unidadNegocio} - FOLIO  {numero}"
+                Dim asuntoCotizacion As String = $"COTIZACIÓN {unidadNegocio} - FOLIO  {numero}"
                 Dim A_numero1 As String = numero
 
                 If AGREGAR_UN = True Then
-                    moneda1 = $"COTIZACIÓN {moneda}_{A_numero}"
+                    asuntoCotizacion = $"COTIZACIÓN {unidadNegocioOC}_{A_numero}"
                     A_numero1 = A_numero
                 End If
 
@@ -1003,7 +1003,7 @@ Public Class frmCrearListasCompra
                 ' user adds recipients and sends it from Outlook.
                 With Mail
                     .To = Para
-                    .Subject = moneda1
+                    .Subject = asuntoCotizacion
 
                     .HTMLBody = "<h1>  <font color= " & Chr(34) & "#FDA856" & Chr(34) & ">Estimado proveedor,  </font> </h1><h3> <font color= " & Chr(34) & "#1C658C" & Chr(34) & "> </h3><h3> <font color= " & Chr(34) & "#1C658C" & Chr(34) & "> Se ha <font color= " & Chr(34) & "#357C3C" & Chr(34) & "> emitido </font> una requisición de materiales, con los siguientes datos: </h3>" & "<font color= " & Chr(34) & "#666666" & Chr(34) & "> <b>  Folio: </b>" & A_numero1 & "</font><br>" & "<font color= " & Chr(34) & "#666666" & Chr(34) & "> <b> Departamento: </b>" & Scampo_CON & "</font><br>" & "<font color= " & Chr(34) & "#666666" & Chr(34) & "> <b> Unidad negocio: </b> <font color= " & Chr(34) & "#f00505" & Chr(34) & ">" & unidadNegocio & "</font></font><h3><b> Lista de productos que se solicita cotización </b></h3>" + Mensaje4
                     .Display()
