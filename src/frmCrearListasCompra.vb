@@ -811,7 +811,7 @@ Public Class frmCrearListasCompra
         Dim nombreProducto As String = ""
         Dim tipoUnidad As String = ""
         Dim RutaProductos As String
-        Dim ID_UNIDAD_NEGOCIO As Integer = 0
+        Dim ID_SEGMENTO_NEGOCIO As Integer = 0
         Dim AGREGAR_UN As Boolean
         Dim DESCRIPCION As String = ""
         Dim idCategoria As Integer = 0
@@ -836,7 +836,7 @@ Public Class frmCrearListasCompra
             Cantidad = DrVerCompra.Item(1)
             Producto = DrVerCompra.Item(2)
             Precio = DrVerCompra.Item(3)
-            ID_UNIDAD_NEGOCIO = DrVerCompra.Item(4)
+            ID_SEGMENTO_NEGOCIO = DrVerCompra.Item(4)
             If DrVerCompra.Item(5) IsNot Nothing And Not IsDBNull(DrVerCompra.Item(5)) Then
                 DfechaSol = DrVerCompra.Item(5)
             End If
@@ -872,7 +872,7 @@ Public Class frmCrearListasCompra
         ' The value passed is id_segmentoNegocio of the last detail line read, looked up as a
         ' department. With no lines it is 0, the query finds nothing, and unidadNegocio stays
         ' empty.
-        cmd_VerCompra.Parameters.AddWithValue("@idDepartamento", ID_UNIDAD_NEGOCIO)
+        cmd_VerCompra.Parameters.AddWithValue("@idDepartamento", ID_SEGMENTO_NEGOCIO)
         DrVerCompra = cmd_VerCompra.ExecuteReader
 
         If DrVerCompra.Read() Then
