@@ -313,7 +313,7 @@ Public Class frmCrearListasCompra
         Dim Departamento As String
 
         Dim Cantidad As Integer = 0
-        Dim Producto As Decimal = 0
+        Dim CantidadProducto As Decimal = 0
         Dim Sproducto As String = ""
         Dim Sproveedor As String = ""
         Dim fechaEntrega As Date
@@ -479,7 +479,7 @@ Public Class frmCrearListasCompra
 
                 DrVerCuerpoCompra = cmd_VerCuerpoCompra.ExecuteReader
                 Do While DrVerCuerpoCompra.Read
-                    Producto = DrVerCuerpoCompra.Item(0)
+                    CantidadProducto = DrVerCuerpoCompra.Item(0)
                     idProducto = DrVerCuerpoCompra.Item(1)
                     idProveedor = DrVerCuerpoCompra.Item(2)
                     IId_ListaCompra = DrVerCuerpoCompra.Item(3)
@@ -515,7 +515,7 @@ Public Class frmCrearListasCompra
 
                     ' Agregar una nueva fila a la tabla con los datos
                     Mensaje4 += "<tr style='border: 1px solid #ccc;'>" &
-                        "<td style='border: 1px solid #ccc; padding: 5px;'>" & Producto & " " & tipoUnidad & "</td>" &
+                        "<td style='border: 1px solid #ccc; padding: 5px;'>" & CantidadProducto & " " & tipoUnidad & "</td>" &
                         "<td style='border: 1px solid #ccc; padding: 5px;'>" & Sproducto & "</td>" &
                         "<td style='border: 1px solid #ccc; padding: 5px;'>" & Sproveedor & "</td>" &
                         "<td style='border: 1px solid #ccc; padding: 5px;'>" & fechaEntrega & "</td>" &
