@@ -67,12 +67,11 @@ Public Class frmEnAlmacen
 
                 If DtReader3.Read() Then
                     nombreProducto = CStr(DtReader3(0))
-                    ' Despite its name, img2 holds the unit id used by the next lookup.
-                    Dim img2 As Integer = CInt(DtReader3(2))
+                    Dim idUnidad As Integer = CInt(DtReader3(2))
                     Dim codprod As String = CStr(DtReader3(3))
 
                     Dim CommandoUnidad As SqlCommand = New SqlCommand("SELECT unidad_tipo FROM unidades WHERE id_unidad = @unidadId", conexion)
-                    CommandoUnidad.Parameters.AddWithValue("@unidadId", img2)
+                    CommandoUnidad.Parameters.AddWithValue("@unidadId", idUnidad)
 
                     DtereaderUnidad = CommandoUnidad.ExecuteReader()
                     Dim unidad As String = ""
