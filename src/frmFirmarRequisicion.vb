@@ -126,7 +126,7 @@ Public Class frmFirmarRequisicion
                 comandoProducto.Parameters.AddWithValue("@productoId", productoId)
                 ' A second reader is opened while registro is still open on the same connection.
                 ' SqlClient allows that only when the connection has MultipleActiveResultSets
-                ' enabled, and the same holds for the nested reader at 1063.
+                ' enabled.
                 Dim registroProducto As SqlDataReader = comandoProducto.ExecuteReader
 
                 ' A line whose product row is missing is skipped, so the grid can hold fewer rows
@@ -336,8 +336,8 @@ Public Class frmFirmarRequisicion
                 End If
             End Using
         End Using
-        ' This overwrites the nombreSolicita read at 998 from usuarioRequi. The requester taken
-        ' from the requisicion row at 988 is the name that reaches the mail.
+        ' This overwrites the nombreSolicita read above from usuarioRequi. The requester taken
+        ' from the requisicion row above is the name that reaches the mail.
         Using cmd As New SqlCommand("SELECT nombre_completo FROM Usuarios WHERE id_usuario = @usuarioRequi", conexion)
             cmd.Parameters.AddWithValue("@usuarioRequi", idUsuarioSolicita)
             Using reader As SqlDataReader = cmd.ExecuteReader()
@@ -373,8 +373,8 @@ Public Class frmFirmarRequisicion
                     Dim cantidad As Integer = reader("cantidad")
                     Dim idProducto As Integer = reader("producto")
                     Dim motivo As String = reader("motivo")
-                    ' This uses an INNER JOIN to unidades, while the grid query at 844 uses a LEFT
-                    ' JOIN. A product with no unit appears in the grid but is left out of the mail
+                    ' This uses an INNER JOIN to unidades, while the grid query in cargar_dgvDetalle
+                    ' uses a LEFT JOIN. A product with no unit appears in the grid but is left out of the mail
                     ' table.
                     Using cmdProducto As New SqlCommand("SELECT prod_nombre, UNIDAD_TIPO, prod_descripcion FROM productos INNER JOIN unidades ON productos.id_unidad = unidades.id_unidad WHERE id_producto = @idProducto", conexion)
                         cmdProducto.Parameters.AddWithValue("@idProducto", idProducto)
