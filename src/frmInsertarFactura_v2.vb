@@ -88,12 +88,12 @@ Public Class frmInsertarFactura_v2
 
             ' When asociarFacturaServicio is True, the Asociar column opens frmAsociarOrden (service order).
             If asociarFacturaServicio = False Then
-                Dim btnAsociarOrden As New DataGridViewButtonColumn()
-                btnAsociarOrden.HeaderText = ""
-                btnAsociarOrden.Name = "btnAsociarRequi"
-                btnAsociarOrden.Text = "Asociar"
-                btnAsociarOrden.UseColumnTextForButtonValue = True
-                dgv_Facturas.Columns.Add(btnAsociarOrden)
+                Dim btnAsociarRequi As New DataGridViewButtonColumn()
+                btnAsociarRequi.HeaderText = ""
+                btnAsociarRequi.Name = "btnAsociarRequi"
+                btnAsociarRequi.Text = "Asociar"
+                btnAsociarRequi.UseColumnTextForButtonValue = True
+                dgv_Facturas.Columns.Add(btnAsociarRequi)
             Else
                 dgv_Facturas.Columns.Add(New DataGridViewButtonColumn() With {.HeaderText = "", .Name = "btnAsociarOrden", .Text = "Asociar", .UseColumnTextForButtonValue = True})
             End If
