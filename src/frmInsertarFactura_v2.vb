@@ -193,7 +193,6 @@ Public Class frmInsertarFactura_v2
                 End If
             End If
         Catch ex As Exception
-            Dim resp As String = "hola"
             MessageBox.Show($"Error. {ex.Message}")
         End Try
 
