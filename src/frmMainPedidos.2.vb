@@ -1267,7 +1267,7 @@ Public Class frmMainPedidos
         Dim leida As Integer = 0
         Dim date_emision As Date
         Dim Nombre_usuario As String = ""
-        Dim idProveedor As Integer = 0
+        Dim idRequisicion As Integer = 0
         Dim proveedor As String = ""
         Dim porcent As Double = 0
 
@@ -1286,12 +1286,11 @@ Public Class frmMainPedidos
             Dim drProv As SqlClient.SqlDataReader = cmdProv.ExecuteReader
             ' Three readers are open at once here (drProv, drCompras, dra), all on conexion.
             While drProv.Read
-                ' Column 0 is id_requi; it is passed below as @idRequi.
-                idProveedor = drProv(0)
+                idRequisicion = drProv(0)
 
                 Dim cmdCompras As New SqlClient.SqlCommand("select requisicion.id_requi, consecutivo, id_usuario, status_requi, requi_leida, fecha_emision, porcentaje from requisicion INNER JOIN fechas_requisicion on requisicion.id_requi=fechas_requisicion.id_requi WHERE STATUS_REQUI=@status  and requisicion.id_requi = @idRequi", conexion)
                 cmdCompras.Parameters.AddWithValue("@status", cmbFiltro.SelectedValue)
-                cmdCompras.Parameters.AddWithValue("@idRequi", idProveedor)
+                cmdCompras.Parameters.AddWithValue("@idRequi", idRequisicion)
 
                 Dim drCompras As SqlClient.SqlDataReader = cmdCompras.ExecuteReader
                 While drCompras.Read
