@@ -232,8 +232,8 @@ Public Class frmRequiRevision
         mail.Priority = MailPriority.Normal
         '
         'Se optiene el email de la persona que validó (compras)
-        Dim fromEmail As String = ConfigurationManager.AppSettings("EmailShopping")
-        mail.To.Add(fromEmail)
+        Dim buyerMail As String = ConfigurationManager.AppSettings("EmailShopping")
+        mail.To.Add(buyerMail)
         '
         'Se actualiza el status de la requisición
         Using cmd As New SqlClient.SqlCommand("UPDATE REQUISICION SET OBSERVACION_AUTORIZA='NA', status_requi=3, check_autoriza='1', check_valida='0' WHERE id_requi = @idRequi", conexion)
@@ -259,12 +259,12 @@ Public Class frmRequiRevision
         ' same row.
         Try
             Dim db As New DbManager()
-            db.InsertEmailFailed(fromEmail, $"Se ha autorizado una requisición con Folio: #{idRequi}", mail.Body, "Attempt")
+            db.InsertEmailFailed(buyerMail, $"Se ha autorizado una requisición con Folio: #{idRequi}", mail.Body, "Attempt")
             MessageBox.Show("Su mensaje de correo ha sido enviado.", "Correo enviado", MessageBoxButtons.OK)
         Catch ex As Exception
             MessageBox.Show("No se pudo registrar el correo: " & ex.Message, "Correo no enviado", MessageBoxButtons.OK)
             Dim db As New DbManager()
-            db.InsertEmailFailed(fromEmail, $"Se ha autorizado una requisición con Folio: #{idRequi}", mail.Body, "Attempt")
+            db.InsertEmailFailed(buyerMail, $"Se ha autorizado una requisición con Folio: #{idRequi}", mail.Body, "Attempt")
         End Try
     End Sub
 
