@@ -445,10 +445,10 @@ Public Class RecepcionOrdenesCompra
 
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         Dim SFactura_Status As Boolean = False
-        Dim Parciales_monto As Double = 0.0
-        Dim sumFactura As Double = 0.0
+        Dim cantidadRecibidaSumatoria As Double = 0.0
+        Dim cantidadSumatoria As Double = 0.0
         Dim porcentaje As Double = 0.0
-        Dim Flag_DosSolicitudes As Double = 0.0
+        Dim porcentajeFactura As Double = 0.0
         Dim porcentaje_Requi As Double = 0.0
         Dim porcentaje_Suma As Double = 0.0
         Dim cont As Double = 0.0
@@ -485,15 +485,15 @@ Public Class RecepcionOrdenesCompra
             End If
 
 
-            Parciales_monto = 0.0
+            cantidadRecibidaSumatoria = 0.0
 
 
             Dim comando As New SqlCommand("select cantidad, cantidad_recibida from requisicion_detalle where id_listaCompra= @id_ListaCompra", conexion)
             comando.Parameters.AddWithValue("@id_ListaCompra", IId_ListaCompra)
             Dim leer As SqlDataReader = comando.ExecuteReader
             While leer.Read
-                sumFactura = sumFactura + leer(0)
-                Parciales_monto = Parciales_monto + leer(1)
+                cantidadSumatoria = cantidadSumatoria + leer(0)
+                cantidadRecibidaSumatoria = cantidadRecibidaSumatoria + leer(1)
             End While
             leer.Close()
 
@@ -504,18 +504,18 @@ Public Class RecepcionOrdenesCompra
             ' that case this count is at least 1 and the 10 is added.
             Dim Flag_FacturaPago As Integer = comando2.ExecuteScalar.ToString
             If Flag_FacturaPago > 0 Then
-                Flag_DosSolicitudes = 10
+                porcentajeFactura = 10
             Else
-                Flag_DosSolicitudes = 0
+                porcentajeFactura = 0
             End If
 
             ' Received quantity earns up to 90 points and an invoice earns the other 10. Example:
             ' ordered 10 and 10, received 5 and 10, so 15 * 90 / 20 = 67.5. CInt rounds half to
             ' even, giving 68, plus 10 is 78. With no ordered quantity only the invoice points count.
-            If sumFactura <> 0 Then
-                porcentaje = CInt((Parciales_monto * 90) / sumFactura) + Flag_DosSolicitudes
+            If cantidadSumatoria <> 0 Then
+                porcentaje = CInt((cantidadRecibidaSumatoria * 90) / cantidadSumatoria) + porcentajeFactura
             Else
-                porcentaje = Flag_DosSolicitudes
+                porcentaje = porcentajeFactura
             End If
 
 
@@ -551,11 +551,11 @@ Public Class RecepcionOrdenesCompra
     End Sub
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
-        Dim parciales_monto As Double = 0.0
-        Dim sumFactura As Double = 0.0
+        Dim cantidadRecibidaSumatoria As Double = 0.0
+        Dim cantidadSumatoria As Double = 0.0
         Dim porcentaje As Double = 0.0
         Dim path As String = ""
-        Dim Flag_DosSolicitudes As Double = 0.0
+        Dim porcentajeFactura As Double = 0.0
 
         Dim porcentaje_Requi As Double = 0.0
         Dim porcentaje_Suma As Double = 0.0
@@ -586,13 +586,13 @@ Public Class RecepcionOrdenesCompra
                     System.IO.File.Delete(path)
                 End If
 
-                parciales_monto = 0.0
+                cantidadRecibidaSumatoria = 0.0
                 Dim cmdRecalculoPorcentaje As New SqlCommand("select cantidad, cantidad_recibida from requisicion_detalle where id_listaCompra= @id_ListaCompra", conexion)
                 cmdRecalculoPorcentaje.Parameters.AddWithValue("@id_ListaCompra", IId_ListaCompra)
                 Dim readerRecalculoPorct As SqlDataReader = cmdRecalculoPorcentaje.ExecuteReader
                 While readerRecalculoPorct.Read
-                    sumFactura = sumFactura + readerRecalculoPorct.Item(0)
-                    parciales_monto = parciales_monto + readerRecalculoPorct.Item(1)
+                    cantidadSumatoria = cantidadSumatoria + readerRecalculoPorct.Item(0)
+                    cantidadRecibidaSumatoria = cantidadRecibidaSumatoria + readerRecalculoPorct.Item(1)
                 End While
                 readerRecalculoPorct.Close()
                 Dim cmdVerificacionCount As New SqlCommand("Select count(*) from archivos where id_requi= @id_requi and id_listaCompra=@id_ListaCompra and id_tipoARchivo=2", conexion)
@@ -603,19 +603,19 @@ Public Class RecepcionOrdenesCompra
                 Dim Flag_FacturaPago As Integer = cmdVerificacionCount.ExecuteScalar.ToString
                 Dim comando As SqlCommand
                 If Flag_FacturaPago > 0 Then
-                    Flag_DosSolicitudes = 10
+                    porcentajeFactura = 10
                 Else
-                    Flag_DosSolicitudes = 0
+                    porcentajeFactura = 0
                     comando = New SqlCommand("UPDATE ListaCompra SET FacturaRecibida=0 where id_listaCompra= @id_ListaCompra", conexion)
                     comando.Parameters.AddWithValue("@id_ListaCompra", IId_ListaCompra)
                     comando.ExecuteNonQuery()
                 End If
                 ' This uses the same 90 + 10 split as inserting an invoice. Here the 10 depends on
                 ' whether any type 2 files remain for this order, not on the FacturaRecibida flag.
-                If sumFactura <> 0 Then
-                    porcentaje = CInt((parciales_monto * 90) / sumFactura) + Flag_DosSolicitudes
+                If cantidadSumatoria <> 0 Then
+                    porcentaje = CInt((cantidadRecibidaSumatoria * 90) / cantidadSumatoria) + porcentajeFactura
                 Else
-                    porcentaje = Flag_DosSolicitudes
+                    porcentaje = porcentajeFactura
                 End If
 
                 comando = New SqlCommand("UPDATE ListaCompra SET porcentaje=@porcentaje where id_listaCompra= @id_ListaCompra", conexion)
