@@ -72,7 +72,7 @@ Public Class RecepcionOrdenesCompra
         Dim IID_product = 0
         Dim IID_requi = 0
         Dim Sunidad As String = ""
-        Dim Sbranch = ""
+        Dim Sproducto = ""
         Dim ID_detalle = 0
         Dim cantidad = 0.0
         Dim producto = 0
@@ -106,7 +106,7 @@ Public Class RecepcionOrdenesCompra
             ' Read is not checked. Every detail row must point to an existing product, unit and
             ' provider, or Item(0) raises an exception.
             leer2.Read()
-            Sbranch = leer2.Item(0)
+            Sproducto = leer2.Item(0)
             IId_Unidad_ = leer2.Item(1)
             leer2.Close()
 
@@ -126,10 +126,10 @@ Public Class RecepcionOrdenesCompra
             ' The price column shows the warehouse price when it is above zero, and otherwise the
             ' requisition unit price.
             If precioAlmacen = 0 Then
-                Me.dgv_detalle.Rows.Add(ID_detalle, cantidad, cantidad_recibida, precioUnitario, Sbranch, SunidadCompuesta, motivo, Iproveedor_name, recibido, precioAlmacen)
+                Me.dgv_detalle.Rows.Add(ID_detalle, cantidad, cantidad_recibida, precioUnitario, Sproducto, SunidadCompuesta, motivo, Iproveedor_name, recibido, precioAlmacen)
             End If
             If precioAlmacen > 0 Then
-                Me.dgv_detalle.Rows.Add(ID_detalle, cantidad, cantidad_recibida, precioAlmacen, Sbranch, SunidadCompuesta, motivo, Iproveedor_name, recibido, precioAlmacen)
+                Me.dgv_detalle.Rows.Add(ID_detalle, cantidad, cantidad_recibida, precioAlmacen, Sproducto, SunidadCompuesta, motivo, Iproveedor_name, recibido, precioAlmacen)
             End If
         End While
         leer.Close()
