@@ -247,7 +247,7 @@ Public Class RecepcionOrdenesCompra
     End Sub
 
     Private Sub cargar_dgvArchivos()
-        Dim cont As Integer = 0
+        Dim idArchivo As Integer = 0
         Dim idTipo As Integer = 0
         Dim sTipo As String = ""
 
@@ -265,7 +265,7 @@ Public Class RecepcionOrdenesCompra
 
         While read.Read
 
-            cont = read(0)
+            idArchivo = read(0)
             idTipo = read(1)
             nombre = read(2)
             ' Column 4 keeps this combined path. Button5 reads it back to delete the file from
@@ -288,7 +288,7 @@ Public Class RecepcionOrdenesCompra
             read3.Close()
 
             ' With a culture that uses comma grouping, 1234.5 shows as "$ 1,234.5".
-            Me.dgv_Archivos.Rows.Add(cont, sTipo, nombre, sProveedor, rutaArchivo, Format(Montos_Factura, "$ ###,###,###.##"))
+            Me.dgv_Archivos.Rows.Add(idArchivo, sTipo, nombre, sProveedor, rutaArchivo, Format(Montos_Factura, "$ ###,###,###.##"))
 
         End While
         read.Close()
