@@ -592,7 +592,7 @@ Public Class frmCrearListasCompra
         Dim nombreProducto As String = ""
         Dim tipoUnidad As String = ""
         Dim RutaProductos As String
-        Dim icons As Integer = 0
+        Dim idPartida As Integer = 0
 
         Dim cmd_VerCompra As New SqlClient.SqlCommand("select id_detalle, cantidad, producto, precio_unitario, importe from requisicion_detalle where id_listaCompra= @idListaCompra ", conexion)
         cmd_VerCompra.Parameters.AddWithValue("@idListaCompra", IId_ListaCompra)
@@ -600,7 +600,7 @@ Public Class frmCrearListasCompra
 
         DrVerCompra = cmd_VerCompra.ExecuteReader
         Do While DrVerCompra.Read
-            icons = DrVerCompra.Item(0)
+            idPartida = DrVerCompra.Item(0)
             Cantidad = DrVerCompra.Item(1)
             Producto = DrVerCompra.Item(2)
             Precio = DrVerCompra.Item(3)
@@ -615,7 +615,7 @@ Public Class frmCrearListasCompra
             nombreProducto = Dr_AgregarA.Item(0)
             tipoUnidad = Dr_AgregarA.Item(1)
             fotoProducto = ConfigurationManager.AppSettings("FilePath") & Dr_AgregarA.Item(2)
-            DgvDetalle.Rows.Add(icons, Cantidad, nombreProducto, tipoUnidad, fotoProducto, Precio, importe)
+            DgvDetalle.Rows.Add(idPartida, Cantidad, nombreProducto, tipoUnidad, fotoProducto, Precio, importe)
 
             Dr_AgregarA.Close()
             suma = suma + importe
@@ -824,7 +824,7 @@ Public Class frmCrearListasCompra
         ' selected list.
         If dgvListaCompra.CurrentRow Is Nothing Then Exit Sub
         IId_ListaCompra = dgvListaCompra.Rows(dgvListaCompra.CurrentRow.Index).Cells(1).Value
-        Dim icons As Integer
+        Dim idPartida As Integer
 
         Dim cmd_VerCompra As New SqlClient.SqlCommand("select id_detalle, cantidad, producto, precio_unitario, id_segmentoNegocio, FechaEntregaSolicitada, E.Eco from requisicion_detalle R LEFT JOIN BD_TRM.dbo.TRM_Eco E ON E.idEco = R.IdEco where id_listaCompra= @idListaCompra ", conexion)
         cmd_VerCompra.Parameters.AddWithValue("@idListaCompra", IId_ListaCompra)
@@ -832,7 +832,7 @@ Public Class frmCrearListasCompra
 
         DrVerCompra = cmd_VerCompra.ExecuteReader
         Do While DrVerCompra.Read
-            icons = DrVerCompra.Item(0)
+            idPartida = DrVerCompra.Item(0)
             Cantidad = DrVerCompra.Item(1)
             Producto = DrVerCompra.Item(2)
             Precio = DrVerCompra.Item(3)
@@ -858,7 +858,7 @@ Public Class frmCrearListasCompra
                 ' to the values read from GetOrdenCompra below.
                 If AGREGAR_UN = False And idCategoria = 28 Then AGREGAR_UN = Dr_AgregarA.Item(3)
                 fotoProducto = ConfigurationManager.AppSettings("FilePath") & Dr_AgregarA.Item(2)
-                DgvDetalle.Rows.Add(icons, Cantidad, nombreProducto, tipoUnidad, fotoProducto, Format(Precio, "$###,###,###.##"))
+                DgvDetalle.Rows.Add(idPartida, Cantidad, nombreProducto, tipoUnidad, fotoProducto, Format(Precio, "$###,###,###.##"))
             End If
             Dr_AgregarA.Close()
         Loop
