@@ -100,7 +100,7 @@ Public Class frmCrearListasCompra
             Dim Dmt As Double = 0
             Dim DFECHA As String = "NO ASIGNADO"
             Dim idMoneda As Integer = 0
-            Dim icons As Integer = 0
+            Dim cont As Integer = 0
             Dim nombreMoneda As String = ""
 
             ' ISNULL shows a list with no amount as 0.
@@ -138,12 +138,12 @@ Public Class frmCrearListasCompra
                 Dr_SIMP.Close()
 
 
-                icons = icons + 1
+                cont = cont + 1
                 ' Values are positional: seven values fill the first seven columns. The button
                 ' columns show their fixed text because UseColumnTextForButtonValue is set. An
                 ' amount of 1234.5 reads "$ 1,234.5", with separators taken from the current
                 ' culture.
-                dgvListaCompra.Rows.Add(icons, IId_ListaCompra, NombreProveedor, Format(Dmonto, "$ ###,###,###.##"), nombreMoneda, DFECHA, idRequi)
+                dgvListaCompra.Rows.Add(cont, IId_ListaCompra, NombreProveedor, Format(Dmonto, "$ ###,###,###.##"), nombreMoneda, DFECHA, idRequi)
                 NombreProveedor = "NO ASIGNADO"
                 Dmt = Dmt + Dmonto
                 Dmonto = 0
