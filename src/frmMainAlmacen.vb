@@ -338,7 +338,7 @@ Public Class frmMainAlmacen
             IId_ListaCompraRecepcion = ID_ListaCompra
             idRequi = _IdRequi
 
-            If (frmRecepcionPedido.ShowDialog() = DialogResult.OK) Or 3 Then
+            If (frmRecepcionPedido.ShowDialog() = DialogResult.OK) Or DialogResult.Abort Then
 
             End If
         ElseIf ColName.Equals("btnImprimir") Then
@@ -992,7 +992,7 @@ Public Class frmMainAlmacen
 
         ' Double-clicking a row opens the same reception dialog as the Recepcion button, with the
         ' same module-level values.
-        If (frmRecepcionPedido.ShowDialog() = DialogResult.OK) Or 3 Then
+        If (frmRecepcionPedido.ShowDialog() = DialogResult.OK) Or DialogResult.Abort Then
 
         End If
 

@@ -428,7 +428,7 @@ Partial Public Class frmMainValida
             Dim idListaCompra As Integer = Convert.ToInt32(dgvPartidas.CurrentRow.Cells("id_lista").Value)
             IId_ListaCompraRecepcion = idListaCompra
             idRequi = id_requi
-            If (frmRecepcionPedido.ShowDialog() = DialogResult.OK) Or 3 Then
+            If (frmRecepcionPedido.ShowDialog() = DialogResult.OK) Or DialogResult.Abort Then
             End If
 
         ElseIf dgvPartidas.CurrentCell.Value.Equals("Detalles") Then
