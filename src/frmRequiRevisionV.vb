@@ -348,9 +348,9 @@ Public Class frmRequiRevisionV
         ' warning; the user can still confirm and send.
         If dgv_Archivos.RowCount <= 0 Or txtProveedor.Text = "" Or txtMonto.Text = "" Then
             Dim respuesta As Integer = MsgBox("Aun faltan datos importantes ¿Desea enviar requisición de todas formas?", MsgBoxStyle.OkCancel, "Requisiciones")
-            ' MsgBox returns 1 for OK, so only OK sends. The form then closes with DialogResult.OK
+            ' Only OK sends. The form then closes with DialogResult.OK
             ' only if completar_requisicion got past its amount check.
-            If respuesta = 1 Then
+            If respuesta = MsgBoxResult.Ok Then
                 'completar requi
                 completar_requisicion()
                 If txtMonto.Text <> "" AndAlso txtMonto.Text <> 0 Then
@@ -360,7 +360,7 @@ Public Class frmRequiRevisionV
             End If
         Else
             Dim respuesta As Integer = MsgBox("¿Desea enviar requisición?", MsgBoxStyle.OkCancel, "Requisiciones")
-            If respuesta = 1 Then
+            If respuesta = MsgBoxResult.Ok Then
                 'completar requi
                 completar_requisicion()
                 If txtMonto.Text <> "" AndAlso txtMonto.Text <> 0 Then
