@@ -39,7 +39,7 @@ Public Class FTP_Helper
             Dim strMensaje As String = String.Format("Error al conectar y subir archivos al servidor FTP: {0} Fecha: {1}.", ex.Message, DateTime.Now)
             Dim clienteSmtp As New SmtpClient("mail.empresa.example")
             clienteSmtp.Port = 587
-            clienteSmtp.Credentials = New NetworkCredential("notificaciones@empresa.example", "SMTP_PASSWORD")
+            clienteSmtp.Credentials = New NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example"))
             clienteSmtp.EnableSsl = True
             clienteSmtp.Timeout = 10000
             Dim mail As New MailMessage

@@ -178,7 +178,7 @@ Public Class frmCapturaObservacion
         Dim SmtpClient As New Net.Mail.SmtpClient("mail.empresa.example")
         ' With EnableSsl, SmtpClient upgrades this port through STARTTLS.
         SmtpClient.Port = 587
-        SmtpClient.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", "SMTP_PASSWORD")
+        SmtpClient.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", System.Configuration.ConfigurationManager.AppSettings("notificaciones@empresa.example"))
         SmtpClient.EnableSsl = True
         ' Milliseconds, so 10 seconds.
         SmtpClient.Timeout = 10000
@@ -278,7 +278,7 @@ Public Class frmCapturaObservacion
         With SmtpClient
             .Port = 25
             .Host = "mail.empresa.example"
-            .Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", "SMTP_PASSWORD")
+            .Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", System.Configuration.ConfigurationManager.AppSettings("notificaciones@empresa.example"))
             .EnableSsl = True
             .Timeout = 10000
         End With

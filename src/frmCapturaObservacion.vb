@@ -173,7 +173,7 @@ Public Class frmCapturaObservacion
         Dim smtp As New SmtpClient("mail.empresa.example")
 
         smtp.Port = 587
-        smtp.Credentials = New NetworkCredential("notificaciones@empresa.example", "<SMTP_PASSWORD>")
+        smtp.Credentials = New NetworkCredential("notificaciones@empresa.example", System.Configuration.ConfigurationManager.AppSettings("notificaciones@empresa.example"))
         smtp.EnableSsl = True
         smtp.Timeout = 10000
 
@@ -284,7 +284,7 @@ Public Class frmCapturaObservacion
         With smtp
             .Port = 25
             .Host = "mail.empresa.example"
-            .Credentials = New NetworkCredential("notificaciones@empresa.example", "<SMTP_PASSWORD>")
+            .Credentials = New NetworkCredential("notificaciones@empresa.example", System.Configuration.ConfigurationManager.AppSettings("notificaciones@empresa.example"))
             .EnableSsl = True
             .Timeout = 10000
         End With

@@ -365,7 +365,7 @@ Public Class frmCrearListasCompra
             .Port = 25
             .Host = "mail.empresa.example"
 
-            .Credentials = New System.Net.NetworkCredential("SMTP_USUARIO", "SMTP_CONTRASENA") 'propiedades de la autenticacion
+            .Credentials = New System.Net.NetworkCredential("SMTP_USUARIO", ConfigurationManager.AppSettings("SMTP_USUARIO")) 'propiedades de la autenticacion
             .EnableSsl = True
         End With
 

@@ -353,7 +353,7 @@ Public Class frmFirmarRequisicion
 
         Dim objetoSMTP As New SmtpClient("mail.empresa.example")
         objetoSMTP.Port = 587
-        objetoSMTP.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", "SMTP_PASSWORD")
+        objetoSMTP.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example"))
         objetoSMTP.EnableSsl = True
         objetoSMTP.Timeout = 10000
 
@@ -640,7 +640,7 @@ Public Class frmFirmarRequisicion
         With objetoSMTP
             .Port = 25
             .Host = "mail.empresa.example"
-            .Credentials = New System.Net.NetworkCredential("requisiciones@empresa.example", "SMTP_PASSWORD")
+            .Credentials = New System.Net.NetworkCredential("requisiciones@empresa.example", ConfigurationManager.AppSettings("requisiciones@empresa.example"))
             .EnableSsl = True
         End With
 

@@ -361,7 +361,7 @@ Public Class frmFirmarRequisicion
 
         Dim emailsender As New SmtpClient("mail.empresa.example")
         emailsender.Port = 587
-        emailsender.Credentials = New NetworkCredential("notificaciones@empresa.example", "<SMTP_PASSWORD>")
+        emailsender.Credentials = New NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example"))
         emailsender.EnableSsl = True
         emailsender.Timeout = 10000
 
@@ -598,7 +598,7 @@ Public Class frmFirmarRequisicion
         With emailsender
             .Port = 25
             .Host = "mail.empresa.example"
-            .Credentials = New NetworkCredential("requisiciones@empresa.example", "<SMTP_PASSWORD>")
+            .Credentials = New NetworkCredential("requisiciones@empresa.example", ConfigurationManager.AppSettings("requisiciones@empresa.example"))
             .EnableSsl = True
         End With
 

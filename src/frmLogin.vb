@@ -205,7 +205,7 @@ Public Class frmLogin
 
         Dim smtpClient As New SmtpClient("mail.empresa.example")
         smtpClient.Port = 587
-        smtpClient.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", "SMTP_PASSWORD")
+        smtpClient.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example"))
         smtpClient.EnableSsl = True
         smtpClient.Timeout = 20000
 

@@ -121,7 +121,7 @@ Partial Public Class frmMainValida
         Dim SmtpServer As New SmtpClient("mail.company.example")
 
         SmtpServer.Port = 587
-        SmtpServer.Credentials = New NetworkCredential("notificaciones@company.example", "<SMTP_PASSWORD>")
+        SmtpServer.Credentials = New NetworkCredential("notificaciones@company.example", System.Configuration.ConfigurationManager.AppSettings("notificaciones@company.example"))
         SmtpServer.EnableSsl = True
         SmtpServer.Timeout = 10000
 

@@ -146,7 +146,7 @@ Partial Public Class frmMainValida
         Dim eMailMsg As MailMessage
         SMTP = New SmtpClient("smtp.company.example")
         SMTP.Port = 587 ' "Puerto: 587"
-        SMTP.Credentials = New System.Net.NetworkCredential("notificaciones@company.example", "SMTP_PASSWORD_PLACEHOLDER")
+        SMTP.Credentials = New System.Net.NetworkCredential("notificaciones@company.example", System.Configuration.ConfigurationManager.AppSettings("notificaciones@company.example"))
         SMTP.EnableSsl = True
         SMTP.Timeout = 10000
         eMailMsg = New MailMessage

@@ -554,7 +554,7 @@ Partial Public Class frmNuevaRequisicion
         ' not support implicit TLS.
         clienteSmtp.Port = 587
 
-        clienteSmtp.Credentials = New NetworkCredential("notificaciones@empresa.example", "SMTP_PASSWORD")
+        clienteSmtp.Credentials = New NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example"))
         clienteSmtp.EnableSsl = True
         ' Timeout is in milliseconds, so 10000 gives the Send call 10 seconds.
         clienteSmtp.Timeout = 10000

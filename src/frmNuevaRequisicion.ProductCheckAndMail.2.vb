@@ -135,7 +135,7 @@ Partial Public Class frmNuevaRequisicion
         ' Configuracioin y credenciales
         Dim emailClient As New SmtpClient("mail.zalriro.example") With {
             .Port = 587,
-            .Credentials = New NetworkCredential("notificaciones@zalriro.example", "<SMTP_PASSWORD>"),
+            .Credentials = New NetworkCredential("notificaciones@zalriro.example", System.Configuration.ConfigurationManager.AppSettings("notificaciones@zalriro.example")),
             .EnableSsl = True,
             .Timeout = 10000
         }
@@ -290,7 +290,7 @@ Partial Public Class frmNuevaRequisicion
         ' Configuracioin y credenciales
         Dim emailClient As New SmtpClient("mail.zalriro.example") With {
             .Port = 587,
-            .Credentials = New NetworkCredential("notificaciones@zalriro.example", "<SMTP_PASSWORD>"),
+            .Credentials = New NetworkCredential("notificaciones@zalriro.example", System.Configuration.ConfigurationManager.AppSettings("notificaciones@zalriro.example")),
             .EnableSsl = True,
             .Timeout = 10000
         }
@@ -552,7 +552,7 @@ Partial Public Class frmNuevaRequisicion
         With sMail
             .Port = 587
             .Host = "mail.zalriro.example"
-            .Credentials = New NetworkCredential("requisiciones@zalriro.example", "<SMTP_PASSWORD>")
+            .Credentials = New NetworkCredential("requisiciones@zalriro.example", System.Configuration.ConfigurationManager.AppSettings("requisiciones@zalriro.example"))
             .EnableSsl = True
         End With
 

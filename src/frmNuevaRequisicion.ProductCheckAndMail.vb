@@ -151,7 +151,7 @@ Partial Public Class frmNuevaRequisicion
 
         Dim SmtpServer As New SmtpClient("mail.empresa.example")
         SmtpServer.Port = 587
-        SmtpServer.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", "<SMTP_PASSWORD>")
+        SmtpServer.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", System.Configuration.ConfigurationManager.AppSettings("notificaciones@empresa.example"))
         SmtpServer.EnableSsl = True
         SmtpServer.Timeout = 10000
 
@@ -300,7 +300,7 @@ Partial Public Class frmNuevaRequisicion
 
         Dim SmtpServer As New SmtpClient("mail.empresa.example")
         SmtpServer.Port = 587
-        SmtpServer.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", "<SMTP_PASSWORD>")
+        SmtpServer.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", System.Configuration.ConfigurationManager.AppSettings("notificaciones@empresa.example"))
         SmtpServer.EnableSsl = True
         SmtpServer.Timeout = 10000
 
@@ -560,7 +560,7 @@ Partial Public Class frmNuevaRequisicion
         With sc
             .Port = 587
             .Host = "mail.empresa.example"
-            .Credentials = New System.Net.NetworkCredential("requisiciones@empresa", "<SMTP_PASSWORD>")
+            .Credentials = New System.Net.NetworkCredential("requisiciones@empresa", System.Configuration.ConfigurationManager.AppSettings("requisiciones@empresa"))
             .EnableSsl = True
 
         End With

@@ -149,7 +149,7 @@ Partial Public Class frmNuevaRequisicion
             .Port = 25
             .Host = "mail.empresa.example"
 
-            .Credentials = New NetworkCredential("requisiciones@empresa.example", "<SMTP_PASSWORD>") 'inicio sesion de correo
+            .Credentials = New NetworkCredential("requisiciones@empresa.example", System.Configuration.ConfigurationManager.AppSettings("requisiciones@empresa.example")) 'inicio sesion de correo
             .EnableSsl = True
         End With
 

@@ -171,7 +171,7 @@ Partial Public Class frmNuevaRequisicion
         With SmtpServer
             .Port = 25
             .Host = "mail.empresa.example"
-            .Credentials = New System.Net.NetworkCredential("requisiciones@empresa.example", "<SMTP_PASSWORD>")
+            .Credentials = New System.Net.NetworkCredential("requisiciones@empresa.example", System.Configuration.ConfigurationManager.AppSettings("requisiciones@empresa.example"))
             .EnableSsl = True
         End With
 

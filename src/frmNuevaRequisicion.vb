@@ -485,7 +485,7 @@ Partial Public Class frmNuevaRequisicion
         Dim smtpClient = New SmtpClient("mail.empresa.example")
         ' On port 587 with EnableSsl, SmtpClient upgrades the connection with STARTTLS.
         smtpClient.Port = 587
-        smtpClient.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", "<SMTP_PASSWORD>")
+        smtpClient.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example"))
         smtpClient.EnableSsl = True
         ' 10 000 ms: Send blocks the calling thread for up to 10 seconds.
         smtpClient.Timeout = 10000

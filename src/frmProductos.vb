@@ -257,7 +257,7 @@ Public Class frmProductos
 
         Dim SmtpServer As New SmtpClient("mail.empresa.example")
         SmtpServer.Port = 587
-        SmtpServer.Credentials = New Net.NetworkCredential("notificaciones@empresa.example", "<SMTP_PASSWORD>")
+        SmtpServer.Credentials = New Net.NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example"))
         SmtpServer.EnableSsl = True
         SmtpServer.Timeout = 10000
 

@@ -232,7 +232,7 @@ Public Class frmRequiEspera
         ' Configuración del correo electrónico
         Dim smtp As New SmtpClient("mail.empresa.example")
         smtp.Port = 587
-        smtp.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", "<SMTP_PASSWORD>")
+        smtp.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example"))
         smtp.EnableSsl = True
         ' Timeout is in milliseconds, so 10000 is 10 seconds, during which Send blocks the form.
         smtp.Timeout = 10000

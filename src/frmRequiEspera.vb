@@ -258,7 +258,7 @@ Public Class frmRequiEspera
         ' Crear el cliente de correo
         Dim clienteSmtp As New SmtpClient("mail.empresa.example")
         clienteSmtp.Port = 587 ' El puerto varía según la configuración
-        clienteSmtp.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", "<SMTP_PASSWORD>")
+        clienteSmtp.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example"))
         clienteSmtp.EnableSsl = True
         ' Timeout is in milliseconds, so a send may block the UI thread for up to ten seconds.
         clienteSmtp.Timeout = 10000

@@ -184,7 +184,7 @@ Public Class frmRequiRevision
 
         Dim smtp As New SmtpClient("mail.notificaciones.example")
         smtp.Port = 587
-        smtp.Credentials = New Net.NetworkCredential("notificaciones@notificaciones.example", "SMTP_PASSWORD")
+        smtp.Credentials = New Net.NetworkCredential("notificaciones@notificaciones.example", ConfigurationManager.AppSettings("notificaciones@notificaciones.example"))
         smtp.EnableSsl = True
         smtp.Timeout = 10000
 

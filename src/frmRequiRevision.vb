@@ -163,7 +163,7 @@ Public Class frmRequiRevision
         'Configuración del servidor de correo
         Dim SmtpServer As New SmtpClient("mail.empresa.example")
         SmtpServer.Port = 587
-        SmtpServer.Credentials = New NetworkCredential("notificaciones@empresa.example", "YOUR_SMTP_PASSWORD")
+        SmtpServer.Credentials = New NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example"))
         SmtpServer.EnableSsl = True
         SmtpServer.Timeout = 10000
         '

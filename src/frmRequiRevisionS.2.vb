@@ -546,7 +546,7 @@ Public Class frmRequiRevisionS
         'Enviar el correo
         Dim smtp = New SmtpClient("mail.company.example")
         smtp.Port = 587
-        smtp.Credentials = New System.Net.NetworkCredential("notificaciones@company.example", "<SMTP_PASSWORD>")
+        smtp.Credentials = New System.Net.NetworkCredential("notificaciones@company.example", ConfigurationManager.AppSettings("notificaciones@company.example"))
         ' On port 587, EnableSsl makes SmtpClient upgrade the connection with STARTTLS.
         smtp.EnableSsl = True
         ' The timeout is in milliseconds, so 10000 is 10 seconds.

@@ -590,7 +590,7 @@ Public Class frmRequiRevisionS
 
         Smtp_Server.Port = 587
 
-        Smtp_Server.Credentials = New Net.NetworkCredential("notificaciones@empresa.example", "<SMTP_PASSWORD>")
+        Smtp_Server.Credentials = New Net.NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example"))
         Smtp_Server.EnableSsl = True
         Smtp_Server.Timeout = 10000
 

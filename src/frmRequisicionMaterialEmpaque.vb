@@ -939,7 +939,7 @@ Public Class frmRequisicionMaterialEmpaque
         ' Crear cliente SMTP reutilizable
         Dim smtpClient As New Net.Mail.SmtpClient("mail.empresa.example") With {
         .Port = 587,
-        .Credentials = New Net.NetworkCredential("notificaciones@empresa.example", "SMTP_PASSWORD"),
+        .Credentials = New Net.NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example")),
         .EnableSsl = True,
         .Timeout = 10000
     }

@@ -882,7 +882,7 @@ Public Class frmRequisicionesA
         Dim smtpClient As New SmtpClient("mail.empresa.example")
         With smtpClient
             .Port = 587
-            .Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", "<SMTP_PASSWORD>")
+            .Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example"))
             .EnableSsl = True
             .Timeout = 10000
         End With
@@ -988,7 +988,7 @@ Public Class frmRequisicionesA
         ' Crear el objeto SmtpClient
         Dim smtpClient As New SmtpClient("mail.empresa.example")
         smtpClient.Port = 587 ' Puerto del servidor SMTP
-        smtpClient.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", "<SMTP_PASSWORD>") ' Credenciales de autenticación
+        smtpClient.Credentials = New System.Net.NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example")) ' Credenciales de autenticación
         smtpClient.EnableSsl = True ' Habilitar SSL para seguridad
         smtpClient.Timeout = 10000 ' Timeout en milisegundos (10 segundos)
 

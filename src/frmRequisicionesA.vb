@@ -953,7 +953,7 @@ Public Class frmRequisicionesA
         ' Configurar el cliente SMTP
         Dim smtpClient As New SmtpClient("mail.empresa.example") With {
             .Port = 587,
-            .Credentials = New Net.NetworkCredential("notificaciones@empresa.example", "<SMTP_PASSWORD>"),
+            .Credentials = New Net.NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example")),
             .EnableSsl = True,
             .Timeout = 10000
         }

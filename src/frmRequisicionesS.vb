@@ -691,7 +691,7 @@ Public Class frmRequisicionesS
                     With clienteCorreo
                         .Port = 25
                         .Host = "smtp.correo.example"
-                        .Credentials = New System.Net.NetworkCredential("requisiciones@correo.example", "<SMTP_PASSWORD>")
+                        .Credentials = New System.Net.NetworkCredential("requisiciones@correo.example", System.Configuration.ConfigurationManager.AppSettings("requisiciones@correo.example"))
                         .EnableSsl = True
 
                     End With

@@ -484,7 +484,7 @@ Public Class frmVerficarProductos
 
         With smtpc
             .Port = 587
-            .Credentials = New Net.NetworkCredential("notificaciones@empresa.example", "<SMTP_PASSWORD>")
+            .Credentials = New Net.NetworkCredential("notificaciones@empresa.example", ConfigurationManager.AppSettings("notificaciones@empresa.example"))
             .EnableSsl = True
             .Timeout = 20000
         End With
