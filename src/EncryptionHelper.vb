@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Security.Cryptography
 
 Public Class EncryptionHelper
-    Private Shared ReadOnly Key As String = "CLAVE_AES_16BYTE"
+    Private Shared ReadOnly Key As String = System.Configuration.ConfigurationManager.AppSettings("EncryptionKey")
     Private Shared ReadOnly IV As String = "VECTOR_IV_16BYTE" ' This MUST be 16 bytes
 
     Public Shared Function Encrypt(plainText As String) As String
