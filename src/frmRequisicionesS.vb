@@ -746,12 +746,14 @@ Public Class frmRequisicionesS
     End Sub
     ''' <summary>
     ''' Fills the panel for the selected row. Dates and business unit come from the row's id
-    ''' (requi). The Solicitada por name and the department come from the logged-in user, and the
-    ''' first creator query reads the global idRequi, so callers set idRequi to the same row first.
+    ''' (requi). The Solicitada por name and the department come from the row's requester
+    ''' (id_usuario), and the first creator query reads the global idRequi, so callers set idRequi
+    ''' to the same row first.
     ''' </summary>
     Private Sub cargar_panelDatos()
         Dim fecha1 As Integer = 0
         Dim requi As Integer
+        Dim solicitante As Integer
 
         requi = (dgv_Requisiciones.Rows(dgv_Requisiciones.CurrentRow.Index).Cells(1).Value)
 
@@ -770,6 +772,7 @@ Public Class frmRequisicionesS
         Dim dr As SqlClient.SqlDataReader = cms.ExecuteReader
         While dr.Read
             lblFolio.Text = requi
+            solicitante = dr(5)
             If dr(0) IsNot DBNull.Value Then
                 lblFechaSolic.Text = Format(dr(0), "dd/MM/yyyy HH:mm:ss")
             End If
@@ -788,7 +791,7 @@ Public Class frmRequisicionesS
 
         ' cargar el nombre en vez del ID en los usuarios
         Dim cms2 As SqlClient.SqlCommand = New SqlClient.SqlCommand("SELECT nombre_completo, nombre_departamento FROM Usuarios INNER JOIN Departamento ON usuarios.id_departamento = Departamento.id_departamento where id_usuario=@usuarioID ", conexion)
-        cms2.Parameters.AddWithValue("@usuarioID", usuarioID)
+        cms2.Parameters.AddWithValue("@usuarioID", solicitante)
         Dim dr2 As SqlClient.SqlDataReader = cms2.ExecuteReader
         dr2.Read()
         If dr2(0) IsNot DBNull.Value Then

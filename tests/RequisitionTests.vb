@@ -164,6 +164,25 @@ Public Class RequisitionTests
         Assert.Contains(folio, folios)
     End Sub
 
+    ' autoriza's TUS REQUISICIONES, a requisition of a requester autoriza coordinates clicked: the panel shows that
+    ' requester's name and department.
+    <Fact>
+    Public Sub MyRequisitionsShowsTheRequesterOfACoordinatedOne()
+        Dim usuario = CInt(Valor("INSERT INTO Usuarios (nombre_usuario, [contraseña_usuario], nombre_completo, correo, IdTipoUsuario, id_departamento, id_unidadNegocio, CoordinadorAutorizante) VALUES ('solicitacoord', '1234', 'SOLICITA COORDINADO', 'solicitacoord@empresa.example', 1, 33, 1, 2); SELECT SCOPE_IDENTITY()"))
+        Dim folio = Requisicion(usuario)
+        Dim solicita = "", departamento = ""
+        Using m = Principal(Of frmMainAutoriza)("autoriza")
+            Luego(Of frmRequisicionesS)(Sub(f)
+                                            ClicCelda(f.dgv_Requisiciones, Fila(f.dgv_Requisiciones, "ID", folio), 3)
+                                            solicita = f.lblSolicita.Text
+                                            departamento = f.lblDepartamento.Text
+                                            f.Close()
+                                        End Sub)
+            Ejecutar(Sub() Clic(m, "btnMisRequisiciones"))
+        End Using
+        Assert.Equal({"SOLICITA COORDINADO", "EMPAQUE"}, {solicita, departamento})
+    End Sub
+
     ' solicita's TUS REQUISICIONES, "Editar": a line added and the requisition sent again.
     <Fact>
     Public Sub EditAddsLineAndResubmits()
