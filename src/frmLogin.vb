@@ -1,6 +1,8 @@
 Imports System.IO
 Imports System.Net.Mail
 Imports System.Configuration
+Imports System.Security.Cryptography
+Imports System.Text
 
 Public Class frmLogin
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
@@ -9,7 +11,7 @@ Public Class frmLogin
             If (pass.Equals(txtContraseña.Text)) Then
                 If CheckBox1.Checked Then
                     My.Settings.usuario = txtUsuario.Text
-                    My.Settings.password = txtContraseña.Text
+                    My.Settings.password = Proteger(txtContraseña.Text)
                     My.Settings.Save()
                 End If
                 Me.Hide()
@@ -72,7 +74,12 @@ Public Class frmLogin
             End If
 
             If My.Settings.password IsNot Nothing Then
-                txtContraseña.Text = My.Settings.password
+                Try
+                    txtContraseña.Text = Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(My.Settings.password), Nothing, DataProtectionScope.CurrentUser))
+                Catch ex As Exception
+                    ' A password saved before in plain text does not unprotect: it is read as it is.
+                    txtContraseña.Text = My.Settings.password
+                End Try
             End If
         End If
         CheckBox1.Checked = True
@@ -141,7 +148,7 @@ Public Class frmLogin
                     If (pass.Equals(txtContraseña.Text)) Then
                         If CheckBox1.Checked Then
                             My.Settings.usuario = txtUsuario.Text
-                            My.Settings.password = txtContraseña.Text
+                            My.Settings.password = Proteger(txtContraseña.Text)
                             My.Settings.Save()
                         End If
                         Me.Hide()
@@ -179,7 +186,7 @@ Public Class frmLogin
     Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox1.CheckedChanged
         If CheckBox1.Checked Then
             My.Settings.usuario = txtUsuario.Text
-            My.Settings.password = txtContraseña.Text
+            My.Settings.password = Proteger(txtContraseña.Text)
         Else
             My.Settings.password = Nothing
         End If
@@ -188,6 +195,11 @@ Public Class frmLogin
 
     Private Sub Button3_Click_1(sender As Object, e As EventArgs)
     End Sub
+
+    ' The remembered password is kept in the user settings protected for the current user, as Base64.
+    Private Function Proteger(texto As String) As String
+        Return Convert.ToBase64String(ProtectedData.Protect(Encoding.UTF8.GetBytes(texto), Nothing, DataProtectionScope.CurrentUser))
+    End Function
 
     Private Function IsProductionConnection(connectionString As String) As Boolean
         Return connectionString.ToLower().Contains("srvprod") Or connectionString.ToLower().Contains("192.168.2.100") Or connectionString.Contains("203.0.113.11,1433")

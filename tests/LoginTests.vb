@@ -79,6 +79,30 @@ Public Class LoginTests
         End Try
     End Sub
 
+    ' The remembered password (the box is ticked by default) is kept in the user settings protected, not as typed;
+    ' the next login still comes filled in with it, as it does from a password saved before in plain text.
+    <Fact>
+    Public Sub TheRememberedPasswordIsNotSavedAsTyped()
+        Using f As New frmLogin
+            Cuando(Of frmMainAutoriza)(Sub(m) m.Dispose())
+            Ejecutar(Sub()
+                         f.Show()
+                         Escribir(f, "autoriza", "1234")
+                         Clic(f, "Button1")
+                     End Sub)
+        End Using
+        Assert.NotEqual("1234", Global.REQUISICIONES.My.MySettings.Default.password)
+        Using f As New frmLogin
+            f.Show()
+            Assert.Equal("1234", Control(Of TextBox)(f, "txtContraseña").Text)
+        End Using
+        Global.REQUISICIONES.My.MySettings.Default.password = "1234"
+        Using f As New frmLogin
+            f.Show()
+            Assert.Equal("1234", Control(Of TextBox)(f, "txtContraseña").Text)
+        End Using
+    End Sub
+
     ' Leaving a main window asks "¿Esta seguro de salir del programa?"; No keeps it open (Yes ends the process).
     <Fact>
     Public Sub LeavingAsksAndNoKeepsTheWindow()
@@ -106,4 +130,5 @@ Public Class LoginTests
         Assert.Equal(1, CInt(Valor("SELECT Status FROM FailedEmails WHERE Subject = @p0", asunto)))
         Assert.Contains(Directory.GetFiles(Path.Combine("..", "mail"), "*.eml"), Function(p) File.ReadAllText(p).Contains(asunto))
     End Sub
+
 End Class
