@@ -246,7 +246,8 @@ Public Class frmLogin
                         mail.Body = "<p>HAY UN <strong>ERROR</strong> QUE IMPIDE ENVIAR CORREOS, REVISAR BASE DE DATOS PARA MAS DETALLES</p>"
                         mail.IsBodyHtml = True
                         mail.Priority = MailPriority.Normal
-                        mail.To.Add(email("EmailSupport"))
+                        mail.To.Add(ConfigurationManager.AppSettings("EmailSupport"))
+                        smtpClient.Send(mail)
                     End If
                 Catch
                 End Try

@@ -131,4 +131,24 @@ Public Class LoginTests
         Assert.Contains(Directory.GetFiles(Path.Combine("..", "mail"), "*.eml"), Function(p) File.ReadAllText(p).Contains(asunto))
     End Sub
 
+    ' A queued mail whose body holds a mailbox-full error (5.7.13) is not sent again: support gets an alert instead,
+    ' and the mail stays queued.
+    <Fact>
+    Public Sub QueuedMailboxFullErrorAlertsSupport()
+        abrirConexion()
+        Dim asunto = "PRUEBA BUZON " & Guid.NewGuid().ToString("N")
+        Dim antes = Directory.GetFiles(Path.Combine("..", "mail"), "*.eml")
+        Call New DbManager().InsertEmailFailed("compras@empresa.example", asunto, "<p>552 5.7.13 Mailbox is full</p>", "Attempt")
+        Try
+            Using f As New frmLogin
+                f.Show()
+            End Using
+            Dim nuevos = Directory.GetFiles(Path.Combine("..", "mail"), "*.eml").Except(antes).Select(Function(p) File.ReadAllText(p)).ToList()
+            Assert.Contains(nuevos, Function(t) t.Contains("REQUISICIONES - ERROR CORREOS") AndAlso t.Contains("sistemas@empresa.example"))
+            Assert.DoesNotContain(nuevos, Function(t) t.Contains(asunto))
+            Assert.Equal(0, CInt(Valor("SELECT Status FROM FailedEmails WHERE Subject = @p0", asunto)))
+        Finally
+            Valor("UPDATE FailedEmails SET Status = 1 WHERE Subject = @p0", asunto)   ' the next logins alert no more
+        End Try
+    End Sub
 End Class
