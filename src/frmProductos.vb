@@ -253,6 +253,7 @@ Public Class frmProductos
             categoria = dr("subcategoria")
             usuarioOrigen = dr("nombre_usuario")
             unidad = dr("unidad")
+            dr.Close()
         End Using
 
         Dim SmtpServer As New SmtpClient("mail.empresa.example")
