@@ -542,6 +542,7 @@ Public Class frmProductos
     ''' five-digit count. For example, a key ending "-00000" with 6 products becomes "-00007".
     ''' </summary>
     Private Sub cobSubCategorias_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cobSubCategorias.SelectedIndexChanged
+        If cobSubCategorias.SelectedItem Is Nothing Then Exit Sub
         Dim idCodigoSubcategory = cobSubCategorias.SelectedItem("id_ProductoSubCategoria")
 
         If idCodigoSubcategory Is Nothing Then Exit Sub
