@@ -579,6 +579,7 @@ Public Class frmVerficarProductos
     ''' CellClick, LoadData or cmbCategories rewrites txtCodigo with a generated code.
     ''' </summary>
     Private Sub cboSubCategoria_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboSubCategoria.SelectedIndexChanged
+        If cboSubCategoria.SelectedItem Is Nothing Then Exit Sub
         Dim subCategoriaId = cboSubCategoria.SelectedItem("id_ProductoSubCategoria")
 
         If subCategoriaId Is Nothing Then
