@@ -11,6 +11,11 @@ Public Class frmVerficarProductos
     ''' </summary>
     Dim modificarOpc As Int32
     ''' <summary>
+    ''' True while CellClick fills the fields from the clicked row, so the subcategory handler keeps
+    ''' the stored code.
+    ''' </summary>
+    Dim cargandoProducto As Boolean
+    ''' <summary>
     ''' Enters edit mode: the decision buttons are disabled while fields, combos, image upload and
     ''' cancel are unlocked.
     ''' </summary>
@@ -179,6 +184,7 @@ Public Class frmVerficarProductos
         If dgvDetalle1.RowCount <> 0 Then
             ' The id comes from CurrentRow, not from e.
             id_producto = dgvDetalle1.CurrentRow.Cells(0).Value
+            cargandoProducto = True
 
             Dim Cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand("select prod_codigo, prod_nombre, prod_modelo, prod_descripcion, id_unidad, prod_stockminimo, prod_stockmaximo, prod_foto, id_categoriaProducto, id_SubCategoria, idTipoGiroNegocio from PRODUCTOS where id_producto= @id_producto", conexion)
             Cmd.Parameters.AddWithValue("@id_producto", id_producto)
@@ -228,6 +234,7 @@ Public Class frmVerficarProductos
             Loop
 
             Reader.Close()
+            cargandoProducto = False
         End If
 
     End Sub
@@ -544,7 +551,8 @@ Public Class frmVerficarProductos
     End Sub
 
     ''' <summary>
-    ''' Rebinding cboSubCategoria here starts the subcategory handler, which regenerates txtCodigo.
+    ''' Rebinding cboSubCategoria here starts the subcategory handler, which regenerates txtCodigo
+    ''' unless CellClick is loading a row.
     ''' </summary>
     Private Sub cmbCategories_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbCategories.SelectedIndexChanged
 
@@ -576,13 +584,14 @@ Public Class frmVerficarProductos
 
     ''' <summary>
     ''' Setting DataSource or SelectedValue from code also raises this event. So every rebind in
-    ''' CellClick, LoadData or cmbCategories rewrites txtCodigo with a generated code.
+    ''' LoadData or cmbCategories rewrites txtCodigo with a generated code; while CellClick loads a
+    ''' row, the stored code stays.
     ''' </summary>
     Private Sub cboSubCategoria_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboSubCategoria.SelectedIndexChanged
         If cboSubCategoria.SelectedItem Is Nothing Then Exit Sub
         Dim subCategoriaId = cboSubCategoria.SelectedItem("id_ProductoSubCategoria")
 
-        If subCategoriaId Is Nothing Then
+        If subCategoriaId Is Nothing OrElse cargandoProducto Then
             Exit Sub
         End If
 

@@ -201,7 +201,7 @@ Public Class CatalogTests
         Assert.Equal(0, quedan)
     End Sub
 
-    ' Purchasing modifies a pending product ("PRODUCTOS NUEVOS"): it is validated and its photo still loads.
+    ' Purchasing modifies a pending product ("PRODUCTOS NUEVOS"): it is validated, keeps its code and its photo still loads.
     <Fact>
     Public Sub VerificarModificaYValidaConservandoFoto()
         Dim foto = "/Requisiciones/FOTOS PRODUCTOS/VERIFICAR.png"
@@ -220,6 +220,7 @@ Public Class CatalogTests
             Ejecutar(Sub() Clic(m, "Button8"))
         End Using
         Assert.Equal("MODELO VERIFICADO", Valor("SELECT prod_modelo FROM productos WHERE id_producto = @p0", id))
+        Assert.Equal("PAP-HOJ-00900", Valor("SELECT prod_codigo FROM productos WHERE id_producto = @p0", id))
         Assert.True(IsDBNull(Valor("SELECT prod_nuevo FROM productos WHERE id_producto = @p0", id)))
         Assert.True(File.Exists(Raiz & CStr(Valor("SELECT prod_foto FROM productos WHERE id_producto = @p0", id))))
     End Sub
