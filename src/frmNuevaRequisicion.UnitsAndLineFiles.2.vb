@@ -94,18 +94,34 @@ Partial Public Class frmNuevaRequisicion
             mostrarDeetalle.Close()
 
             tipoTablaEmail &= "</table>"
+            ' The draft goes to the requester's authorizer and names the requester and department, as
+            ' enviar_correo's mail does.
+            Dim consultarReceptor As New SqlCommand("SELECT correo, nombre_usuario FROM Usuarios where id_usuario=@idUsuario ", conexion)
+            consultarReceptor.Parameters.AddWithValue("@idUsuario", idAutorizante1(usuarioID))
+            Dim leerReceptor As SqlDataReader = consultarReceptor.ExecuteReader
+            leerReceptor.Read()
+            Dim correo_receptor As String = leerReceptor(0)
+            Dim nombre_receptor As String = leerReceptor(1)
+            leerReceptor.Close()
+            Dim consultarEmisor As New SqlCommand("SELECT nombre_completo, nombre_departamento FROM Usuarios inner join departamento on usuarios.id_departamento=departamento.id_departamento where id_usuario=@idUsuario ", conexion)
+            consultarEmisor.Parameters.AddWithValue("@idUsuario", usuarioID)
+            Dim leerEmisor As SqlDataReader = consultarEmisor.ExecuteReader
+            leerEmisor.Read()
+            Dim nombre_emisor As String = leerEmisor(0)
+            Dim departamento_usuario As String = leerEmisor(1)
+            leerEmisor.Close()
             With Msg
-                .To = "correo_receptor"
-                .Subject = "Se ha emitido una requisición con Folio: #folio"
+                .To = correo_receptor
+                .Subject = "Se ha emitido una requisición con Folio: #" & lblFolio.Text
                 'Message is the message body.
 
-                .HTMLBody = "<h1>  <font color= ""#FDA856""> Saludos, nombre_receptor</font> </h1>" & _
+                .HTMLBody = "<h1>  <font color= ""#FDA856""> Saludos, " & nombre_receptor & "</font> </h1>" & _
                             "<h3> <font color= ""#1C658C""> </h3>" & _
                             "<h3> <font color= ""#1C658C""> Se ha <font color= ""#357C3C""> emitido </font> una requisición de materiales, " & _
                             "con los siguientes datos: </h3>" & _
-                            "<font color= ""#666666""> <b>  Folio: </b>folio</font><br>" & _
-                            "<font color= ""#666666""> <b>  Solicita: </b>nombre_emisor</font><br>" & _
-                            "<font color= ""#666666""> <b> Departamento: </b>departamento_usuario</font>" & _
+                            "<font color= ""#666666""> <b>  Folio: </b>" & lblFolio.Text & "</font><br>" & _
+                            "<font color= ""#666666""> <b>  Solicita: </b>" & nombre_emisor & "</font><br>" & _
+                            "<font color= ""#666666""> <b> Departamento: </b>" & departamento_usuario & "</font>" & _
                             "<h3><b> Lista de productos que se solicita cotización </b></h3>" & tipoTablaEmail
             End With
             ' Display opens the draft for the user to edit and send. Nothing is sent

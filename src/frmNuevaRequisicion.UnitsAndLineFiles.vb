@@ -87,15 +87,32 @@ Partial Public Class frmNuevaRequisicion
             rowx.Close()
             tables &= "</table>"
 
+            ' The draft goes to the requester's authorizer and names the requester and department, as
+            ' enviar_correo's mail does.
+            Dim receptor As New SqlCommand("SELECT correo, nombre_usuario FROM Usuarios where id_usuario=@id_usuario ", conexion)
+            receptor.Parameters.AddWithValue("@id_usuario", idAutorizante1(usuarioID))
+            Dim rowReceptor As SqlDataReader = receptor.ExecuteReader
+            rowReceptor.Read()
+            Dim correo_receptor As String = rowReceptor(0)
+            Dim nombre_receptor As String = rowReceptor(1)
+            rowReceptor.Close()
+            Dim emisor As New SqlCommand("SELECT nombre_completo, nombre_departamento FROM Usuarios inner join departamento on usuarios.id_departamento=departamento.id_departamento where id_usuario=@id_usuario ", conexion)
+            emisor.Parameters.AddWithValue("@id_usuario", usuarioID)
+            Dim rowEmisor As SqlDataReader = emisor.ExecuteReader
+            rowEmisor.Read()
+            Dim nombre_emisor As String = rowEmisor(0)
+            Dim departamento_usuario As String = rowEmisor(1)
+            rowEmisor.Close()
+
             With correo
-                .To = "correo_receptor"
-                .Subject = "Se ha emitido una requisición con Folio: #folio"
-                .HTMLBody = "<h1> " & " " & "<font color= ""#FDA856"">" & " Saludos, nombre_receptor" & "</font> </h1>" _
+                .To = correo_receptor
+                .Subject = "Se ha emitido una requisición con Folio: #" & lblFolio.Text
+                .HTMLBody = "<h1> " & " " & "<font color= ""#FDA856"">" & " Saludos, " & nombre_receptor & "</font> </h1>" _
                     & "<h3> " & "<font color= ""#1C658C"">" & " </h3>" _
                     & "<h3> " & "<font color= ""#1C658C"">" & " Se ha " & "<font color= ""#357C3C"">" & " emitido " & "</font> una requisición de materiales, con los siguientes datos: " & "</h3>" _
-                    & "<font color= ""#666666"">" & " <b> " & " Folio: " & "</b>" & "folio" & "</font><br>" _
-                    & "<font color= ""#666666"">" & " <b> " & " Solicita: " & "</b>" & "nombre_emisor" & "</font><br>" _
-                    & "<font color= ""#666666"">" & " <b> " & "Departamento: " & "</b>" & "departamento_usuario" & "</font>" _
+                    & "<font color= ""#666666"">" & " <b> " & " Folio: " & "</b>" & lblFolio.Text & "</font><br>" _
+                    & "<font color= ""#666666"">" & " <b> " & " Solicita: " & "</b>" & nombre_emisor & "</font><br>" _
+                    & "<font color= ""#666666"">" & " <b> " & "Departamento: " & "</b>" & departamento_usuario & "</font>" _
                     & "<h3>" & "<b> " & "Lista de productos que se solicita cotización " & "</b></h3>" & tables
             End With
             ' Display opens the draft for the user to review and send.
