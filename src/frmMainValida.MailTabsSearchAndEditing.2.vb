@@ -34,8 +34,8 @@ Partial Public Class frmMainValida
             End Using
         End Using
 
-        ' The creator's own row. CoordinadorAutorizante only acts as a flag here: any nonzero
-        ' value enables the next lookup.
+        ' The creator's own row. A nonzero CoordinadorAutorizante enables the next lookup, of
+        ' that coordinator.
         Using cmdGetUserInfo As New SqlCommand("SELECT nombre_completo, correo, id_autorizante1, CoordinadorAutorizante FROM Usuarios WHERE id_usuario = @usuarioRequi", conexion)
             cmdGetUserInfo.Parameters.AddWithValue("@usuarioRequi", IdUserCreated)
             Using readerUser As SqlDataReader = cmdGetUserInfo.ExecuteReader()
@@ -49,9 +49,8 @@ Partial Public Class frmMainValida
         End Using
 
         If CoordinadorAutorizante <> 0 Then
-            ' The query uses Id_Validador (id_autorizante1), not the CoordinadorAutorizante value.
             Using cmdCoordinador As New SqlCommand("SELECT nombre_completo, correo FROM Usuarios WHERE id_usuario = @usuarioRequi", conexion)
-                cmdCoordinador.Parameters.AddWithValue("@usuarioRequi", Id_Validador)
+                cmdCoordinador.Parameters.AddWithValue("@usuarioRequi", CoordinadorAutorizante)
                 Using readerCoor As SqlDataReader = cmdCoordinador.ExecuteReader()
                     If readerCoor.Read() Then
                         NOMBRECoordinador = readerCoor("nombre_completo").ToString()
@@ -61,8 +60,7 @@ Partial Public Class frmMainValida
             End Using
         End If
 
-        ' Runs whether or not the flag is set. It reads the same id_autorizante1 user as the block
-        ' above, so when both run, CorreoSolicitante equals CoordinadorCorreo.
+        ' Runs whether or not the flag is set. It reads the id_autorizante1 user.
         Using cmdCoordinador As New SqlCommand("SELECT nombre_completo, correo FROM Usuarios WHERE id_usuario = @usuarioRequi", conexion)
             cmdCoordinador.Parameters.AddWithValue("@usuarioRequi", Id_Validador)
             Using readerCoor As SqlDataReader = cmdCoordinador.ExecuteReader()

@@ -30,7 +30,7 @@ Partial Public Class frmMainValida
         Dim EmailEmisor As String = String.Empty
         Dim NameEmisor As String = String.Empty
 
-        'JEFE DE ÁREA / AUTORIZANTE1
+        'JEFE DE ÁREA / COORDINADOR
         Dim EmailJefeArea As String = String.Empty
         Dim NameJefeArea As String = String.Empty
         'REPRESENTANTE DIRECCION
@@ -70,11 +70,11 @@ Partial Public Class frmMainValida
             End Using
         End Using
         ' The area-chief recipient is looked up only when the creator has a nonzero
-        ' CoordinadorAutorizante. The lookup itself uses idAutorizante1. When the coordinator is
+        ' CoordinadorAutorizante, and is that coordinator. When the coordinator is
         ' 0, EmailJefeArea stays empty and no row is queued for it.
         If idCoordinador <> 0 Then
             Using comand As New SqlClient.SqlCommand("SELECT nombre_completo, correo FROM Usuarios WHERE id_usuario = @usuarioRequi", conexion)
-                comand.Parameters.AddWithValue("@usuarioRequi", idAutorizante1)
+                comand.Parameters.AddWithValue("@usuarioRequi", idCoordinador)
                 Using dtr As SqlDataReader = comand.ExecuteReader()
                     If dtr.Read() Then
                         NameJefeArea = dtr("nombre_completo").ToString()

@@ -118,6 +118,24 @@ Public Class PurchasingTests
         Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM FailedEmails WHERE Subject = @p0", "REQ AUTORIZADA FOLIO #" & req)))
     End Sub
 
+    ' "Aut Compras" on a requisition whose creator has a coordinator: the notice is queued for the creator, the
+    ' creator's authorizer and the coordinator, once each.
+    <Fact>
+    Public Sub AutComprasTickNotifiesTheCreatorsCoordinator()
+        Dim coordinador = CInt(Valor("INSERT INTO Usuarios (nombre_usuario, [contraseña_usuario], nombre_completo, correo, IdTipoUsuario, id_departamento, id_unidadNegocio) VALUES ('coordina', '1234', 'COORDINA PRUEBA', 'coordina@empresa.example', 1, 17, 1); SELECT SCOPE_IDENTITY()"))
+        Dim auxiliar = CInt(Valor("INSERT INTO Usuarios (nombre_usuario, [contraseña_usuario], nombre_completo, correo, id_autorizante1, IdTipoUsuario, id_departamento, id_unidadNegocio, CoordinadorAutorizante) VALUES ('auxiliar', '1234', 'AUXILIAR PRUEBA', 'auxiliar@empresa.example', 2, 1, 17, 1, @p0); SELECT SCOPE_IDENTITY()", coordinador))
+        Dim req = Requisicion(verificada:=0)
+        Valor("UPDATE requisicion SET IdUserCreated = @p0 WHERE id_requi = @p1", auxiliar, req)
+        Dim det = Linea(req, 3)
+        Using m = Principal(Of frmMainValida)("compras")
+            Responder("Yes", "Los cambios se aplicarán a todas las partidas")
+            Ejecutar(Sub() ClicCelda(Grid(m), Fila(m, det), 0))
+        End Using
+        For Each correo In {"auxiliar@empresa.example", "autoriza@empresa.example", "coordina@empresa.example"}
+            Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM FailedEmails WHERE RTRIM(Subject) = @p0 AND EmailAddress = @p1", "REQ AUTORIZADA FOLIO #" & req, correo)))
+        Next
+    End Sub
+
     ' "Lista compra" on a pending line, "Crear Lista", one product moved to the list and "Guardar Lista".
     <Fact>
     Public Sub ListaCompraButtonBuildsAPurchaseList()
