@@ -507,6 +507,14 @@ Public Class frmSynContpaq
                 End If
             Next
 
+            ' A refused movement leaves no partial document: the posted document is deleted with the
+            ' movements it got, so its lines stay pending and a retry posts each of them once.
+            If Not String.IsNullOrEmpty(Resultado) AndAlso Folio <> 0 Then
+                ret = SDKCommer.fBuscarIdDocumento(Folio)
+                If ret = 0 Then ret = SDKCommer.fBorraDocumento()
+                Resultado += SDKCommer.rError(ret)
+            End If
+
             Return Resultado
 
         Catch ex As Exception

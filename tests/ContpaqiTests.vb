@@ -71,4 +71,38 @@ Public Class ContpaqiTests
         End Using
         Assert.Contains(File.ReadAllLines(journal).Skip(antes), Function(l) l.EndsWith(vbTab & "EMP001" & vbTab & "2.5" & vbTab & "2" & vbTab & "12.5"))
     End Sub
+
+    ' Purchase sync of an order whose second line has no price: CONTPAQi refuses that movement, so the document is
+    ' deleted with the movement it got and both lines stay pending; once the price is set, "SINCRONIZAR" again posts
+    ' each line once.
+    <Fact>
+    Public Sub PurchaseSyncRefusedMovementLeavesNoPartialDocument()
+        Dim lista = WarehouseJobsTests.Lista(RequisicionDeEmpaque(7, 3))
+        Valor("UPDATE ListaCompra SET FacturaRecibida = 1, Xml_Id = 2 WHERE id_ListaCompra = @p0", lista)
+        Valor("UPDATE requisicion_detalle SET Xml_Id = 2 WHERE id_ListaCompra = @p0", lista)
+        Dim sinPrecio = CInt(Valor("SELECT MAX(id_detalle) FROM requisicion_detalle WHERE id_ListaCompra = @p0", lista))
+        Valor("UPDATE requisicion_detalle SET precio_unitario = 0 WHERE id_detalle = @p0", sinPrecio)
+        Dim journal = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "contpaqi", "journal.tsv")
+        Dim antes = If(File.Exists(journal), File.ReadAllLines(journal).Length, 0)
+        Dim pendientes = 0
+        Luego(Of frmSynContpaq)(Sub(f)
+                                    Dim g = f.dgvOrdenMaterial
+                                    ClicCelda(g, g.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("id_ListaCompra").Value) = lista).Index, g.Columns("orden_compra").Index)
+                                    Clic(f, "btnSyncSingle")
+                                    pendientes = CInt(Valor("SELECT COUNT(*) FROM requisicion_detalle WHERE id_ListaCompra = @p0 AND IsCompraSyncContpaq = 0", lista))
+                                    Valor("UPDATE requisicion_detalle SET precio_unitario = 12.5 WHERE id_detalle = @p0", sinPrecio)
+                                    Clic(f, "btnSyncSingle")
+                                    f.Close()
+                                End Sub)
+        Using m = Principal(Of frmPanelAdministrador)("admin")
+            Ejecutar(Sub() Clic(m, "btnSynContpaq"))
+        End Using
+        Assert.Contains(Mensajes, Function(t) t.Contains("el precio del movimiento no puede ser cero"))
+        Assert.Equal(2, pendientes)
+        Assert.Contains("Compra capturada correctamente.", Mensajes)
+        ' The movements that stand in CONTPAQi: those of documents not deleted afterwards.
+        Dim nuevas = File.ReadAllLines(journal).Skip(antes).Where(Function(l) Not l.StartsWith("#")).Select(Function(l) l.Split(ControlChars.Tab)).ToList()
+        Dim borrados = nuevas.Where(Function(c) c(1) = "DEL").Select(Function(c) c(2)).ToList()
+        Assert.Equal({"EMP001 7", "EMP001 3"}, nuevas.Where(Function(c) c(1) = "MOV" AndAlso Not borrados.Contains(c(2))).Select(Function(c) c(4) & " " & c(5)))
+    End Sub
 End Class

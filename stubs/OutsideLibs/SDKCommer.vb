@@ -1,8 +1,9 @@
 ' Stand-in for the CONTPAQi Comercial SDK wrapper module REQUISICIONES.SDKCommer (the real one declares the
 ' Windows DLL functions of the accounting program, which is not rebuilt here). Sessions and the open company
-' are kept in memory; every posted document and movement is appended as a tab-separated line to a journal
-' a person can check: AppSettings("ContpaqiJournal"), or the REQUIS_CONTPAQI_JOURNAL environment variable, or
-' $HOME/contpaqi/journal.tsv. Functions return 0 on success; the few errors are the ones the callers imply.
+' are kept in memory; every posted document and movement, and each deleted document, is appended as a
+' tab-separated line to a journal a person can check: AppSettings("ContpaqiJournal"), or the
+' REQUIS_CONTPAQI_JOURNAL environment variable, or $HOME/contpaqi/journal.tsv. Functions return 0 on success;
+' the few errors are the ones the callers imply.
 Imports System.Configuration
 Imports System.Globalization
 Imports System.IO
@@ -29,7 +30,7 @@ Namespace REQUISICIONES
 
         Private Const ErrNoSystem = 1, ErrNoSession = 2, ErrNoCompany = 3, ErrNoDocument = 4, ErrNoPrice = 5
         Private sistema As String, usuario As String, empresa As String
-        Private lastId As Integer
+        Private lastId As Integer, actual As Integer
         Private ReadOnly documentos As New HashSet(Of Integer)
 
         ''' <summary>The real module calls kernel32 to move to the SDK folder; here nothing changes.</summary>
@@ -87,6 +88,23 @@ Namespace REQUISICIONES
             Return 0
         End Function
 
+        ''' <summary>Makes a posted document the current one (the record fBorraDocumento acts on).</summary>
+        Public Function fBuscarIdDocumento(aIdDocumento As Integer) As Integer
+            If empresa Is Nothing Then Return ErrNoCompany
+            If Not documentos.Contains(aIdDocumento) Then Return ErrNoDocument
+            actual = aIdDocumento
+            Return 0
+        End Function
+
+        ''' <summary>Deletes the current document with its movements.</summary>
+        Public Function fBorraDocumento() As Integer
+            If empresa Is Nothing Then Return ErrNoCompany
+            If Not documentos.Remove(actual) Then Return ErrNoDocument
+            Journal("DEL", actual)
+            actual = 0
+            Return 0
+        End Function
+
         Public Function rError(iError As Integer) As String
             Select Case iError
                 Case 0 : Return ""
@@ -106,7 +124,8 @@ Namespace REQUISICIONES
             Directory.CreateDirectory(IO.Path.GetDirectoryName(path))
             If Not File.Exists(path) Then
                 File.WriteAllText(path, "# hora  DOC  id  concepto  serie  folio  fecha  cliente/proveedor  moneda  tipo de cambio  empresa" & Environment.NewLine &
-                                        "# hora  MOV  id documento  id movimiento  producto  unidades  almacén  precio" & Environment.NewLine)
+                                        "# hora  MOV  id documento  id movimiento  producto  unidades  almacén  precio" & Environment.NewLine &
+                                        "# hora  DEL  id documento (borrado con sus movimientos)" & Environment.NewLine)
             End If
             Dim line = Date.Now.ToString("s") & vbTab & String.Join(vbTab, fields.Select(Function(f) Convert.ToString(f, CultureInfo.InvariantCulture)?.Replace(vbTab, " ")))
             File.AppendAllText(path, line & Environment.NewLine)
