@@ -258,6 +258,14 @@ Public Class frmSyncComercial
                 End If
             Next
 
+            ' A refused movement leaves no partial document: the posted document is deleted with the
+            ' movements it got, so its lines stay pending and a retry posts each of them once.
+            If mError <> "" Then
+                rc = fBuscarIdDocumento(aDocumento)
+                If rc = 0 Then rc = fBorraDocumento()
+                mError += rError(rc)
+            End If
+
             ' Each nonzero SDK return code adds its message. Any non-empty result makes the caller
             ' skip flagging.
             Return mError
