@@ -22,9 +22,8 @@ Public Class frmLlenarListaCompra
     End Function
 
     ''' <summary>
-    ''' These are set by Button3_Click and read by Button4_Click. They are not cleared after an
-    ''' insert, so a second quotation inserted without a new upload stores the previous file name
-    ''' and path.
+    ''' These are set by Button3_Click and read by Button4_Click. They are cleared after an
+    ''' insert, so a second quotation inserted without a new upload stores no file name or path.
     ''' </summary>
     Dim SRutaFinal As String = ""
     Dim SnombreFinal As String = ""
@@ -830,7 +829,8 @@ Public Class frmLlenarListaCompra
     "VALUES (@NombreArchivo, @RutaArchivo, 0, 1, @IdRequi, @IdListaCompra, 0, @FechaEntrega, @Importe, @IdProveedor, @idTipoCambio, @idMoneda, @importemx); SELECT SCOPE_IDENTITY();"
 
                 Using comando As New SqlClient.SqlCommand(query, conexion)
-                    ' SnombreFinal and SRutaFinal come from the last upload in Button3_Click.
+                    ' SnombreFinal and SRutaFinal come from this quotation's upload in Button3_Click,
+                    ' or are empty without one.
                     comando.Parameters.AddWithValue("@NombreArchivo", SnombreFinal)
                     comando.Parameters.AddWithValue("@RutaArchivo", SRutaFinal)
                     comando.Parameters.AddWithValue("@IdRequi", idRequi)
@@ -887,6 +887,8 @@ Public Class frmLlenarListaCompra
                 txtImporte.Text = 0
                 dtpEntregaEstimada.Value = Today
                 txtTipoArchivo.Text = ""
+                SnombreFinal = ""
+                SRutaFinal = ""
 
                 formato_DgvArchivos()
                 cargar_dgvArchivos()

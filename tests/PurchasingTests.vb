@@ -221,6 +221,43 @@ Public Class PurchasingTests
         Assert.Equal(4, CInt(Dato("requisicion", "status_requi", "id_requi", req)))
     End Sub
 
+    ' Two quotations inserted one after the other, a file uploaded for the first one only: the second
+    ' quotation has no file of its own and does not point at the first one's document.
+    <Fact>
+    Public Sub SecondQuotationWithoutUploadHasNoFile()
+        Dim req = Requisicion()
+        Dim lista = PurchasingTests.Lista(req, 4)
+        Dim det = Linea(req, 4, lista, Producto("ARTICULO DOS COTIZACIONES"), cantidad:=2)
+        Dim archivo = Path.Combine(Path.GetTempPath(), "cotizacion.pdf")
+        File.WriteAllText(archivo, "%PDF-1.4")
+        Using m = Principal(Of frmMainValida)("compras")
+            Luego(Of frmCrearListasCompra)(Sub(f)
+                                                   ClicCelda(Control(Of DataGridView)(f, "dgvListaCompra"), 0, 8)
+                                                   f.Close()
+                                               End Sub)
+            Luego(Of frmLlenarListaCompra)(Sub(f)
+                                                   Dim detalle = Control(Of DataGridView)(f, "DgvDetalle")
+                                                   Clic(f, "Button3")
+                                                   For Each proveedor In {1, 2}
+                                                       Control(Of ComboBox)(f, "cbProveedores").SelectedValue = proveedor
+                                                       Control(Of ComboBox)(f, "cbTipoMoneda").SelectedValue = 1
+                                                       Escribir(detalle, 0, 5, CStr(10 * proveedor))
+                                                       Clic(f, "Button4")
+                                                   Next
+                                                   f.Close()
+                                               End Sub)
+            Cuando(Of Form)(Sub(d)
+                                d.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = archivo
+                                d.AcceptButton.PerformClick()
+                            End Sub)
+            Ejecutar(Sub() ClicCelda(Grid(m), Fila(m, det), 3))
+        End Using
+        Dim primero = CStr(Valor("SELECT nombre_archivo FROM archivos WHERE id_ListaCompra = @p0 AND id_proveedor = 1", lista))
+        Assert.StartsWith("COT" & req & "-", primero)
+        Assert.Equal("", CStr(Valor("SELECT nombre_archivo FROM archivos WHERE id_ListaCompra = @p0 AND id_proveedor = 2", lista)))
+        Assert.Equal("", CStr(Valor("SELECT ruta_archivo FROM archivos WHERE id_ListaCompra = @p0 AND id_proveedor = 2", lista)))
+    End Sub
+
     ' A list in transit with two lines bought from supplier 1 and two quotation files, the second one principal.
     Private Shared Function ListaEnTransito(ByRef req As Integer, ByRef det As Integer) As Integer
         req = Requisicion(4)
