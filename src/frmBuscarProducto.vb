@@ -230,8 +230,8 @@ Public Class frmBuscarProducto
                 ' The picked ID goes back to the caller through the shared idProducto, not through
                 ' a form property.
                 idProducto = dgv_Productos.Rows(e.RowIndex).Cells("ID").Value
-                Me.Dispose()
                 Me.DialogResult = DialogResult.OK
+                Me.Close() ' not Dispose: Mono's modal loop never ends for a form disposed inside it
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)

@@ -384,6 +384,28 @@ Public Class PurchasingTests
         Assert.Equal(3, CInt(Dato("requisicion_detalle", "producto", "id_detalle", det)))
     End Sub
 
+    ' "Cambiar articulo", the search button and a double click on a product of the catalog: the dialog closes
+    ' with that product chosen, which "Guardar" puts on the line.
+    <Fact>
+    Public Sub CambiarArticuloPicksTheProductFromTheSearch()
+        Dim det = Linea(Requisicion(), 3, producto:=1)
+        Dim elegido As Object = Nothing
+        Using m = Principal(Of frmMainValida)("compras")
+            Luego(Of frmChangePartidaProduct)(Sub(f)
+                                                      Clic(f, "Button7")
+                                                      elegido = Control(Of ComboBox)(f, "cboProducts").SelectedValue
+                                                      Clic(f, "Button5")
+                                                  End Sub)
+            Luego(Of frmBuscarProducto)(Sub(b)
+                                           Dim g = Control(Of DataGridView)(b, "dgv_Productos")
+                                           ClicCelda(g, g.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("ID").Value) = 2).Index, g.Columns("NOMBRE").Index, doble:=True)
+                                       End Sub)
+            Ejecutar(Sub() Menu(m, det, "Cambiar articulo"))
+        End Using
+        Assert.Equal(2, CInt(elegido))
+        Assert.Equal(2, CInt(Dato("requisicion_detalle", "producto", "id_detalle", det)))
+    End Sub
+
     ' "Historial articulo" lists every request of the line's product.
     <Fact>
     Public Sub HistorialArticuloListsEveryRequestOfTheProduct()
