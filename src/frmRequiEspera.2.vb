@@ -61,9 +61,9 @@ Public Class frmRequiEspera
         End If
         If Not (READ.Item(3) Is DBNull.Value) Then
         End If
-        ' The business-unit name (column 7) is shown only when fecha_revision (column 4) has a
-        ' value. Otherwise the label keeps the "-" set in Load.
-        If Not (READ.Item(4) Is DBNull.Value) Then
+        ' The business-unit name (column 7) is shown when it has a value. Otherwise the label
+        ' keeps the "-" set in Load.
+        If Not (READ.Item(7) Is DBNull.Value) Then
             lblUnidadNegocio.Text = READ.Item(7)
         End If
         txtObservacionesS.Text = READ.Item(1).ToString()

@@ -62,7 +62,7 @@ Public Class frmRequiEspera
         Dim datos As SqlClient.SqlDataReader
         ' Joins the requisition to its dates and business unit with INNER JOINs, so no row comes
         ' back if either related record is missing. Columns are read by position: 0 is the
-        ' emission date, 1 the observation, 2 id_usuario, 4 fecha_revision and 7 the unit name.
+        ' emission date, 1 the observation, 2 id_usuario and 7 the unit name.
         instruccion = New SqlClient.SqlCommand("select fecha_emision, observacion_solicita, id_usuario, observacion_autoriza, fecha_revision, monto_aprobado, fecha_revision, UN.nombre_unidadNegocio
         FROM REQUISICION
         INNER JOIN fechas_requisicion on requisicion.id_requi= fechas_requisicion.id_requi 
@@ -80,9 +80,9 @@ Public Class frmRequiEspera
             lblFechaSolic.Text = Format(datos(0), "dd/MM/yyyy HH:mm:ss")
         End If
 
-        ' The business unit name is shown only when fecha_revision (column 4) is non-null;
-        ' otherwise the label keeps the "-" set in Load.
-        If datos(4) IsNot DBNull.Value Then
+        ' The business unit name (column 7) is shown when it is non-null; otherwise the label
+        ' keeps the "-" set in Load.
+        If datos(7) IsNot DBNull.Value Then
 
             lblUnidadNegocio.Text = datos(7)
         End If
