@@ -112,6 +112,7 @@ Public Class frmLogin
                         ElseIf ConsultarTipoUsuario(txtUsuario.Text) = 2 Then
                             frmMainAutoriza.ShowDialog()
                         ElseIf ConsultarTipoUsuario(txtUsuario.Text) = 3 Then
+                            isShopping = True
                             frmMainValida.ShowDialog()
                         ElseIf ConsultarTipoUsuario(txtUsuario.Text) = 4 Then
                             frmMainAlmacen.ShowDialog()
@@ -157,6 +158,7 @@ Public Class frmLogin
                         ElseIf ConsultarTipoUsuario(txtUsuario.Text) = 2 Then
                             frmMainAutoriza.ShowDialog()
                         ElseIf ConsultarTipoUsuario(txtUsuario.Text) = 3 Then
+                            isShopping = True
                             frmMainValida.ShowDialog()
                         ElseIf ConsultarTipoUsuario(txtUsuario.Text) = 4 Then
                             frmMainAlmacen.ShowDialog()

@@ -44,6 +44,27 @@ Public Class LoginTests
         End Using
     End Sub
 
+    ' Purchasing (type 3) logging in by Enter, in the password box or the user box, works as purchasing, as with "Iniciar".
+    <Fact>
+    Public Sub PurchasingLoginByEnterWorksAsPurchasing()
+        Dim vistos As New List(Of Boolean)
+        For Each caja In {"txtContraseña", "txtUsuario"}
+            isShopping = False
+            Using f As New frmLogin
+                Cuando(Of frmMainValida)(Sub(m)
+                                             vistos.Add(isShopping)
+                                             m.Dispose()
+                                         End Sub)
+                Ejecutar(Sub()
+                             f.Show()
+                             Escribir(f, "compras", "1234")
+                             Tecla(Control(Of TextBox)(f, caja), Keys.Enter)
+                         End Sub)
+            End Using
+        Next
+        Assert.Equal({True, True}, vistos.ToArray())
+    End Sub
+
     ' With "Recordar contraseña" ticked the next login comes filled in; a params.txt among the temporary files
     ' (user and password encrypted) logs in by itself.
     <Fact>
