@@ -504,8 +504,8 @@ Public Class frmRequiRevisionS
     ''' <summary>
     ''' Recipients come from the current user (usuarioID), not from the requester. The required
     ''' recipient is their id_autorizante1, which the INNER JOIN demands, and id_autorizante2 is
-    ''' optional. With no matching row the main address stays Nothing and To.Add throws before the
-    ''' Try block.
+    ''' optional. With no matching row the main address stays Nothing, and it is then neither added
+    ''' to the recipients nor recorded.
     ''' </summary>
     Private Sub enviarCorreo()
         Dim solicitanteCorreo As String
@@ -621,7 +621,9 @@ Public Class frmRequiRevisionS
         mensaje.Priority = MailPriority.Normal
 
         With mensaje
-            .[To].Add(solicitanteCorreo)
+            If Not String.IsNullOrEmpty(solicitanteCorreo) Then
+                .[To].Add(solicitanteCorreo)
+            End If
 
             If Not String.IsNullOrEmpty(correo2) Then
                 .[To].Add(correo2)
@@ -631,7 +633,7 @@ Public Class frmRequiRevisionS
 
         Try
             Dim manejadorDb As New DbManager()
-            manejadorDb.InsertEmailFailed(solicitanteCorreo, $"REQUISICION COMPRA - {solcitanteUserName}: #{folio}", strcuerpo, "Attempt")
+            If Not String.IsNullOrEmpty(solicitanteCorreo) Then manejadorDb.InsertEmailFailed(solicitanteCorreo, $"REQUISICION COMPRA - {solcitanteUserName}: #{folio}", strcuerpo, "Attempt")
 
             If Not String.IsNullOrEmpty(correo2) Then
                 manejadorDb.InsertEmailFailed(correo2, $"REQUISICION COMPRA - {solcitanteUserName}: #{folio}", strcuerpo, "Attempt")
@@ -641,7 +643,7 @@ Public Class frmRequiRevisionS
 
         Catch ex As Exception
             Dim manejadorDb As New DbManager()
-            manejadorDb.InsertEmailFailed(solicitanteCorreo, $"REQUISICION COMPRA - {solcitanteUserName}: #{folio}", strcuerpo, ex.Message)
+            If Not String.IsNullOrEmpty(solicitanteCorreo) Then manejadorDb.InsertEmailFailed(solicitanteCorreo, $"REQUISICION COMPRA - {solcitanteUserName}: #{folio}", strcuerpo, ex.Message)
 
             If Not String.IsNullOrEmpty(correo2) Then
                 manejadorDb.InsertEmailFailed(correo2, $"REQUISICION COMPRA - {solcitanteUserName}: #{folio}", strcuerpo, ex.Message)

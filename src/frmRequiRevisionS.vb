@@ -655,9 +655,11 @@ Public Class frmRequiRevisionS
         Message.Priority = MailPriority.Normal
 
         With Message
-            ' The first approver's address is added unconditionally, and the second is added only
-            ' when present.
-            .To.Add(correoUsuario)
+            ' Each approver's address is added only when present. A user without a first approver
+            ' finds no row above, so correoUsuario stays Nothing.
+            If Not String.IsNullOrEmpty(correoUsuario) Then
+                .To.Add(correoUsuario)
+            End If
             If Not String.IsNullOrEmpty(correoCoordinador) Then
                 .To.Add(correoCoordinador)
             End If
@@ -670,7 +672,7 @@ Public Class frmRequiRevisionS
             Dim dbManager As New DbManager()
 
             ' Insert email attempt record
-            dbManager.InsertEmailFailed(correoUsuario, $"REQUISICION COMPRA - {nombreUsuarioSolicita}: #{folioSelected}", emailBody, "Attempt")
+            If Not String.IsNullOrEmpty(correoUsuario) Then dbManager.InsertEmailFailed(correoUsuario, $"REQUISICION COMPRA - {nombreUsuarioSolicita}: #{folioSelected}", emailBody, "Attempt")
             If Not String.IsNullOrEmpty(correoCoordinador) Then
                 dbManager.InsertEmailFailed(correoCoordinador, $"REQUISICION COMPRA - {nombreUsuarioSolicita}: #{folioSelected}", emailBody, "Attempt")
             End If
@@ -681,7 +683,7 @@ Public Class frmRequiRevisionS
             Dim dbManager As New DbManager()
 
             ' Insert email attempt record with the error message
-            dbManager.InsertEmailFailed(correoUsuario, $"REQUISICION COMPRA - {nombreUsuarioSolicita}: #{folioSelected}", emailBody, ex.Message)
+            If Not String.IsNullOrEmpty(correoUsuario) Then dbManager.InsertEmailFailed(correoUsuario, $"REQUISICION COMPRA - {nombreUsuarioSolicita}: #{folioSelected}", emailBody, ex.Message)
             ' Insert email attempt record with the error message for CC email
             If Not String.IsNullOrEmpty(correoCoordinador) Then
                 ' In the catch the recipients are recorded again with ex.Message as status. A

@@ -205,6 +205,35 @@ Public Class RequisitionTests
         Assert.True(CBool(Valor("SELECT flag_autorizado FROM requisicion WHERE id_requi = @p0", folio)))
     End Sub
 
+    ' "Editar" of a requisition sent back for review ("EN REVISION"), by a requester who has no first approver: FIRMAR Y
+    ' ENVIAR submits it again, and no mail is queued without an address.
+    <Fact>
+    Public Sub ResubmitWithoutFirstApprover()
+        Dim folio = Requisicion(1, 2)
+        Valor("UPDATE requisicion SET observacion_autoriza = 'FALTA COTIZACION', requi_leida = 1 WHERE id_requi = @p0", folio)
+        Valor("UPDATE Usuarios SET id_autorizante1 = NULL WHERE id_usuario = 1")
+        Try
+            Using m = Principal(Of frmMainSolicita)("solicita")
+                Luego(Of frmRequisicionesS)(Sub(f)
+                                                f.cmbFiltro.SelectedValue = 2
+                                                Tecla(f.txtSearch, Keys.Enter)
+                                                ClicCelda(f.dgv_Requisiciones, Fila(f.dgv_Requisiciones, "ID", folio), 12)
+                                                f.Close()
+                                            End Sub)
+                Luego(Of frmRequiRevisionS)(Sub(f)
+                                                f.txtObservacionesS.Text = "LIMPIEZA DE OFICINAS CON COTIZACION"
+                                                Clic(f, "Button2")
+                                            End Sub)
+                Ejecutar(Sub() Clic(m, "btnMisRequisiciones"))
+            End Using
+        Finally
+            Valor("UPDATE Usuarios SET id_autorizante1 = 2 WHERE id_usuario = 1")
+        End Try
+        Assert.Contains("Actualizado", Mensajes)
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM requisicion WHERE terminado = 1 AND requi_leida = 0 AND observacion_solicita = 'LIMPIEZA DE OFICINAS CON COTIZACION' AND id_requi = @p0", folio)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM FailedEmails WHERE (EmailAddress IS NULL OR EmailAddress = '') AND Subject LIKE @p0", "%: #" & folio)))
+    End Sub
+
     ' "Editar" with a quantity typed in words in the line grid: the form stays open and the line keeps its quantity.
     <Fact>
     Public Sub EditQuantityInWordsKeepsLine()
