@@ -289,7 +289,7 @@ Public Class frmVerficarProductos
 
     ''' <summary>
     ''' Two-step action. The first click asks for confirmation and switches to edit mode
-    ''' (modificarOpc = 1). The next click saves.
+    ''' (modificarOpc = 1). The next click saves the current row; with no current row it does nothing.
     ''' </summary>
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         Dim rutaImagen As String = String.Empty
@@ -309,6 +309,7 @@ Public Class frmVerficarProductos
             modificarOpc = 1
             HABILITARBOTONES()
         ElseIf (modificarOpc = 1) Then
+            If dgvDetalle1.CurrentRow Is Nothing Then Exit Sub
             Dim idProducto = dgvDetalle1.CurrentRow.Cells(0).Value
             Dim fotoValor As String = Nothing
             ' The SQL text only ever gets one of two fixed tokens. "prod_foto" keeps the stored
@@ -535,6 +536,7 @@ Public Class frmVerficarProductos
     Private Sub btn_validar_Click(sender As Object, e As EventArgs) Handles btn_validar.Click
         ' Marks the item as validated by the current usuarioID. NULL prod_nuevo takes it out of
         ' the pending list.
+        If dgvDetalle1.CurrentRow Is Nothing Then Exit Sub
         Dim Id As Object = dgvDetalle1.CurrentRow.Cells(0).Value
 
         Dim query As String = "UPDATE Productos SET prod_nuevo = @prod_nuevo,  IdUserValido = @usuarioID WHERE id_producto = @id_producto"

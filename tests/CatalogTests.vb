@@ -225,6 +225,26 @@ Public Class CatalogTests
         Assert.True(File.Exists(Raiz & CStr(Valor("SELECT prod_foto FROM productos WHERE id_producto = @p0", id))))
     End Sub
 
+    ' The administrator's product verification with no product pending: "VALIDAR" and a second "MODIFICAR" do nothing
+    ' and the window stays usable.
+    <Fact>
+    Public Sub VerificarSinPendientesNoFalla()
+        Valor("UPDATE productos SET prod_nuevo = NULL WHERE prod_nuevo = 0")
+        Dim abierta = False
+        Using m = Principal(Of frmPanelAdministrador)("admin")
+            Luego(Of frmVerficarProductos)(Sub(f)
+                                              Clic(f, "btn_validar")
+                                              Clic(f, "Button5")
+                                              Clic(f, "Button5")
+                                              abierta = f.Visible
+                                              f.Close()
+                                          End Sub)
+            Responder("Yes", "deseas modificar")
+            Ejecutar(Sub() Clic(m, "btnVerificarProductos"))
+        End Using
+        Assert.True(abierta)
+    End Sub
+
     ' The supplier list of "Proveedores"; "Eliminar" disables the supplier and the rebuilt list lacks it; the
     ' same search then finds nothing and leaves the list empty, without an error.
     <Fact>
